@@ -77,6 +77,47 @@ Imports System.ComponentModel
         End Set
     End Property
 
+    ''' <summary>
+    ''' Applies the sheet. The driver gets it (roll width by length) as its output paper and the
+    ''' page, which is the sheet scaled down where the host cannot hold it, as its input paper; the
+    ''' document's page is then set to that page, landscape for a banner, and the roll width and
+    ''' length are kept. A length outside the driver's user-defined paper range is refused with
+    ''' its message, and False is returned.
+    ''' </summary>
+    Public Function CommitSetting() As Boolean Implements BannerPanelBaseIF.CommitSetting
+        Dim dstSize As Size = m_settingControl.PaperSizeMm10
+        Dim minLength As Integer = m_common.SDKSetting.DrvUDPMinSize.Height
+        Dim maxLength As Integer = m_common.SDKSetting.DrvUDPMaxSize.Height
+        If dstSize.Height < minLength Then
+            Dim exTooSmall As New ExceptionInPaperTooSmall(minLength)
+            exTooSmall.ShowErrMsgBox()
+            Return False
+        ElseIf dstSize.Height > maxLength Then
+            ' Formatted as the print wizard does: whole mm, and inches truncated to two decimals.
+            MsgBox(String.Format(My.Resources.Resource.ERR_TooLongRollLen, CInt(Math.Truncate(maxLength / 10)), Math.Truncate(maxLength / 2.54) / 100), MsgBoxStyle.Exclamation, My.Resources.Resource.RCSTR_Warning)
+            Return False
+        End If
+
+        Dim srcSize As Size = m_common.CreateNewSrcPaperSize(dstSize)
+        m_common.UserPaparSpaceAllocate()
+        m_common.AddPaperSizes(srcSize, dstSize)
+
+        ' Word takes the page as it lies; PowerPoint takes it upright and turns it for a landscape
+        ' slide, so for a landscape slide it is given turned.
+        Dim isBanner As Boolean = (RCD_BannerPrintingWizard.SettingMode.Banner = SettingMode)
+        m_common.Orientation = IIf(isBanner, ORIENTATION.LANDSCAPE, ORIENTATION.PORTRAIT)
+        Dim pageSize As Size = IIf(isBanner, New Size(srcSize.Height, srcSize.Width), srcSize)
+        If m_common.AppliType = APPLI_TYPE.APPLI_POWERPOINT AndAlso m_common.Orientation = ORIENTATION.LANDSCAPE Then
+            pageSize = New Size(pageSize.Height, pageSize.Width)
+        End If
+        m_common.SrcPaperSize(m_common.Orientation) = pageSize
+
+        m_common.SDKSetting.PS_RollWidthMm10 = CUInt(dstSize.Width)
+        m_common.UISettings.BannerPaperLength = dstSize.Height
+        m_common.UISettings.Commit()
+        Return True
+    End Function
+
     Public Sub GoPrev() Implements BannerPanelBaseIF.GoPrev
         m_logicalParent.GoSelection()
     End Sub

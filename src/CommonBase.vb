@@ -805,7 +805,7 @@ Friend MustInherit Class CommonBase
         If (m_regRollWidth Is Nothing) Then
             noItem = True
         Else
-            For Each item In SDKSetting(False)
+            For Each item In SDKSetting.PS_RollWidthItemList(False)
                 If (item.uiRollWidth = SDKSetting.PS_RollWidthMm10) Then
                     noItem = False
                     Exit For
@@ -1212,14 +1212,14 @@ Friend MustInherit Class CommonBase
         SDKSetting.PS_FullBleed = True
         ' The roll width must be one the printer allows for borderless printing. Otherwise the
         ' first entry is used, so that list must not be empty.
-        For Each item As RollWidthItem In SDKSetting(True)
+        For Each item As RollWidthItem In SDKSetting.PS_RollWidthItemList(True)
             If (SDKSetting.PS_RollWidthMm10 = item.uiRollWidth) Then
                 isFound = True
                 Exit For
             End If
         Next
         If (Not isFound) Then
-            SDKSetting.PS_RollWidthMm10 = SDKSetting(True)(0).uiRollWidth
+            SDKSetting.PS_RollWidthMm10 = SDKSetting.PS_RollWidthItemList(True)(0).uiRollWidth
         End If
         If (UISettings.RotationSetting = PlugInUISettings.UISettingDataSet.ROTATION._NA) Then
             If (Orientation = ORIENTATION.PORTRAIT) Then

@@ -19,7 +19,7 @@ Partial Friend Class CommonExcel
 	''' EnumPrinters 関数の結果として返される PRINTER_INFO_4 構造体
 	''' </summary>
 	''' <remarks></remarks>
-	<StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)> _
+	<StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Unicode)> _
 	 Private Structure PRINTER_INFO_4
 		Public pPrinterName As String
 		Public pServerName As String
@@ -30,7 +30,7 @@ Partial Friend Class CommonExcel
 	''' <remarks></remarks>
 	Private Declare Unicode Function EnumPrinters Lib "winspool.drv" Alias "EnumPrintersW" ( _
 	   ByVal flags As Int32, _
-	   ByVal pName As String, _
+	   ByVal pName As IntPtr, _
 	   ByVal Level As Int32, _
 	   ByVal pPrinterEnum As IntPtr, _
 	   ByVal cbBuf As Int32, _
@@ -665,7 +665,7 @@ Partial Friend Class CommonExcel
 	''' <value></value>
 	''' <returns></returns>
 	''' <remarks></remarks>
-	Default Public Overrides Property SrcPaperSize(Optional ByVal _orientation As ORIENTATION = ORIENTATION.PORTRAIT) As System.Drawing.Size
+	Public Overrides Property SrcPaperSize(Optional ByVal _orientation As ORIENTATION = ORIENTATION.PORTRAIT) As System.Drawing.Size
 		Get
 			Dim paperSizeInfo_com As New LPSDKControllerLib.PAPERSIZEINFO_COM
 			If Not SDKSetting.SDKObj.GetPaperSizeInfoFromID(SDKSetting.SrcPaperSizeID, paperSizeInfo_com) Then
@@ -884,7 +884,7 @@ Partial Friend Class CommonExcel
 
 		' The first call passes no buffer, only to learn the required size, and is expected to
 		' fail with error 122 (insufficient buffer).
-		bl = EnumPrinters(CInt(PRINTER_ENUM_LOCAL), Nothing, 4, Pbuf, 0, pcbNeeded, pcReturned)
+		bl = EnumPrinters(CInt(PRINTER_ENUM_LOCAL), IntPtr.Zero, 4, Pbuf, 0, pcbNeeded, pcReturned)
 
 		If Not Marshal.GetLastWin32Error = &H7A Or pcbNeeded = 0 Then 'must equal 122 and needed buffer size must not be 0
 			Return rtnDummyPrinter
@@ -892,13 +892,13 @@ Partial Friend Class CommonExcel
 		PinterBuff = Marshal.AllocHGlobal(pcbNeeded)
 		Try
 
-			bl = EnumPrinters(CInt(PRINTER_ENUM_LOCAL), Nothing, 4, PinterBuff, pcbNeeded, pcbNeeded, pcReturned)
-			Dim nextPrinterBuff As Integer
+			bl = EnumPrinters(CInt(PRINTER_ENUM_LOCAL), IntPtr.Zero, 4, PinterBuff, pcbNeeded, pcbNeeded, pcReturned)
+			Dim nextPrinterBuff As Long
 			' With one local printer or none there is nothing to switch to.
 			If bl = False Or pcReturned <= 1 Then
 				Return rtnDummyPrinter
 			End If
-			nextPrinterBuff = CInt(Int(PinterBuff.ToInt32))
+			nextPrinterBuff = PinterBuff.ToInt64
 			Dim printerInfo2 As PRINTER_INFO_4
 			Dim printerInfo(pcReturned - 1) As PRINTER_INFO_4
 			Dim i As Integer
@@ -1138,6 +1138,15 @@ Partial Friend Class CommonExcel
 #Region "印刷範囲の取得機能"
 
 #Region "アクティブシートに改ページがあるか調べるメソッド"
+	''' <summary>
+	''' True when the active sheet's paper size is one of the printer driver's papers, the papers whose
+	''' size GetPaperSizeInfoFromID gives to the print area calculations.
+	''' </summary>
+	Private Function ChkExcelPageSize() As Boolean
+		Dim paperSizeInfo_com As New LPSDKControllerLib.PAPERSIZEINFO_COM
+		Return SDKSetting.SDKObj.GetPaperSizeInfoFromID(CUInt(m_appliObj.ActiveSheet.PageSetup.PaperSize), paperSizeInfo_com)
+	End Function
+
 	''' <summary>
 	''' Returns the number of page breaks left once the print area is shrunk to the last used
 	''' cell, or -1 when the print area cannot be set, for example while an object is selected.

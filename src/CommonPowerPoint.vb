@@ -240,7 +240,7 @@ Friend Class CommonPowerPoint
         Return returnSize
     End Function
 
-    Default Public Overrides Property SrcPaperSize(Optional ByVal _orientation As ORIENTATION = ORIENTATION.PORTRAIT) As System.Drawing.Size
+    Public Overrides Property SrcPaperSize(Optional ByVal _orientation As ORIENTATION = ORIENTATION.PORTRAIT) As System.Drawing.Size
         Get
             With m_appliObj.ActivePresentation
                 Dim slideHeightPoint As Single

@@ -10,7 +10,7 @@ Imports System.Runtime.InteropServices.Expando
 ''' </summary>
 <Guid("6729937d-02f5-4e67-adbe-65cae9bbee01"), _
 ProgId("iPFAddin.Connect")> _
-Public Class ConnectMain : Implements IExt, IRbn
+Partial Public Class ConnectMain : Implements IExt, IRbn
 
     'Structure definition for Toolbar position.
     Private Structure TBarPos
@@ -563,6 +563,9 @@ Public Class ConnectMain : Implements IExt, IRbn
                 ' Nothing to do if Ribbon is already initialized.
             End If
         Finally
+            ' The wait dialog that OnConnection opened for the ribbon is closed on every path.
+            m_commonObj.WaitDlg.CloseDialog()
+
             ' Runs on success and after a handled failure, making the group visible and
             ' forcing Office to re-query every callback.
             If Not m_ribbonCtrl Is Nothing Then

@@ -1,4 +1,3 @@
-<System.Runtime.InteropServices.ComVisible(False)> _
 Friend Class PaperCalcTimeOver
     Inherits System.Windows.Forms.Form
 

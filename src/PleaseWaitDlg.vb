@@ -3,7 +3,6 @@ Imports System.Drawing
 ''' The dialog runs modally on its own thread, so the calling thread keeps working until
 ''' CloseDialog.
 ''' </summary>
-<System.Runtime.InteropServices.ComVisible(False)> _
 Friend Class PleaseWaitDlg
     Inherits System.Windows.Forms.Form
 
@@ -73,7 +72,7 @@ Friend Class PleaseWaitDlg
     ''' Returns at once when waiting dialogs are turned off. A Nothing message keeps the current
     ''' text.
     ''' </summary>
-    Public Overridable Sub ShowDialog( _
+    Public Overridable Overloads Sub ShowDialog( _
         ByVal message As String, _
         Optional ByVal parent As System.Windows.Forms.IWin32Window = Nothing)
 

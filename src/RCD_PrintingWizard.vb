@@ -48,6 +48,31 @@ Partial Friend Class RCD_PrintingWizard
 #Region "Methods"
 
     ''' <summary>
+    ''' Without a setting the wizard starts on its menu; with the setting of the wizard before it (after
+    ''' a preview) it becomes that setting's target, and Shown replays it.
+    ''' </summary>
+    Public Sub New(ByVal comObj As CommonBase, ByVal prtWizSetting As PrintWizSetting)
+        InitializeComponent()
+
+        m_comObj = comObj
+        m_comObj.WizardDlgCur = Me
+
+        If prtWizSetting Is Nothing Then
+            prtWizSetting = New PrintWizSetting()
+        Else
+            prtWizSetting.TargetPrtWiz = Me
+        End If
+        Me.PrtWizSetting = prtWizSetting
+
+        If m_comObj.AppliType = APPLI_TYPE.APPLI_EXCEL Then
+            m_menuControls = New UC_PrintMenuForExcel(Me, m_comObj)
+        Else
+            m_menuControls = New UC_PrintMenu(Me, m_comObj)
+        End If
+        Me.Controls.Add(m_menuControls)
+    End Sub
+
+    ''' <summary>
     ''' True while PrtWizSetting still points at a wizard to restore. Shown clears it once settings
     ''' are restored.
     ''' </summary>
@@ -900,7 +925,7 @@ Partial Friend Class RCD_PrintingWizard
                 End If
 
             Case 4
-                If m_comObj.UISettings.NupOrder = LPSDKControllerLib.NUPORDER.NUPORDER_NT Then
+                If m_comObj.UISettings.NupOrder = LPSDKControllerLib.NUPORDER._NUPORDER_LeftToRight_UpToDown Then
                     If m_comObj.Orientation = ORIENTATION.PORTRAIT Then
                         RCPV_Image.BackgroundImage = My.Resources.Resource.pv_4up_p_lt_r
                     Else
@@ -915,7 +940,7 @@ Partial Friend Class RCD_PrintingWizard
                 End If
 
             Case 6
-                If m_comObj.UISettings.NupOrder = LPSDKControllerLib.NUPORDER.NUPORDER_NT Then
+                If m_comObj.UISettings.NupOrder = LPSDKControllerLib.NUPORDER._NUPORDER_LeftToRight_UpToDown Then
                     If m_comObj.Orientation = ORIENTATION.PORTRAIT Then
                         RCPV_Image.BackgroundImage = My.Resources.Resource.pv_6up_p_lt_r
                     Else
@@ -930,7 +955,7 @@ Partial Friend Class RCD_PrintingWizard
                 End If
 
             Case 8
-                If m_comObj.UISettings.NupOrder = LPSDKControllerLib.NUPORDER.NUPORDER_NT Then
+                If m_comObj.UISettings.NupOrder = LPSDKControllerLib.NUPORDER._NUPORDER_LeftToRight_UpToDown Then
                     If m_comObj.Orientation = ORIENTATION.PORTRAIT Then
                         RCPV_Image.BackgroundImage = My.Resources.Resource.pv_8up_p_lt_r
                     Else
@@ -945,7 +970,7 @@ Partial Friend Class RCD_PrintingWizard
                 End If
 
             Case 9
-                If m_comObj.UISettings.NupOrder = LPSDKControllerLib.NUPORDER.NUPORDER_NT Then
+                If m_comObj.UISettings.NupOrder = LPSDKControllerLib.NUPORDER._NUPORDER_LeftToRight_UpToDown Then
                     If m_comObj.Orientation = ORIENTATION.PORTRAIT Then
                         RCPV_Image.BackgroundImage = My.Resources.Resource.pv_9up_p_lt_r
                     Else
@@ -960,7 +985,7 @@ Partial Friend Class RCD_PrintingWizard
                 End If
 
             Case 16
-                If m_comObj.UISettings.NupOrder = LPSDKControllerLib.NUPORDER.NUPORDER_NT Then
+                If m_comObj.UISettings.NupOrder = LPSDKControllerLib.NUPORDER._NUPORDER_LeftToRight_UpToDown Then
                     If m_comObj.Orientation = ORIENTATION.PORTRAIT Then
                         RCPV_Image.BackgroundImage = My.Resources.Resource.pv_16up_p_lt_r
                     Else
@@ -1114,10 +1139,10 @@ Partial Friend Class RCD_PrintingWizard
     ''' </summary>
     Private Function IsRequiredNUPWarning() As Boolean
 
-        Dim shortLen As Integer = Math.Min(m_comObj(ORIENTATION.PORTRAIT).Width, _
-                                                            m_comObj(ORIENTATION.PORTRAIT).Height)
-        Dim longLen As Integer = Math.Max(m_comObj(ORIENTATION.PORTRAIT).Width, _
-                                                            m_comObj(ORIENTATION.PORTRAIT).Height)
+        Dim shortLen As Integer = Math.Min(m_comObj.SrcPaperSize(ORIENTATION.PORTRAIT).Width, _
+                                                            m_comObj.SrcPaperSize(ORIENTATION.PORTRAIT).Height)
+        Dim longLen As Integer = Math.Max(m_comObj.SrcPaperSize(ORIENTATION.PORTRAIT).Width, _
+                                                            m_comObj.SrcPaperSize(ORIENTATION.PORTRAIT).Height)
         ' A sheet more than twice as long as it is wide triggers the warning for 2, 6 and 8 up.
         ' Example: 210 x 594 gives 420 < 594.
         If shortLen * 2 < longLen Then

@@ -911,7 +911,7 @@ Friend Class SDKPrintSettings
     Sub Dispose() Implements System.IDisposable.Dispose
         ' After this SDKObj is Nothing, so every member that calls the SDK then throws
         ' NullReferenceException.
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(SDKObj)
+        If System.Runtime.InteropServices.Marshal.IsComObject(SDKObj) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(SDKObj)
         SDKObj = Nothing
     End Sub
 

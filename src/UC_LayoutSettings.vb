@@ -51,7 +51,7 @@ Partial Friend Class UC_LayoutSettings
             ' Read before DataSource is set: binding the list selects its first item and raises
             ' SelectedIndexChanged, which overwrites PS_RollWidthName with that item.
             Dim strPrvSelRollWidth As String = m_comObj.SDKSetting.PS_RollWidthName
-            Me.RCCMB_RollWidth.DataSource = m_comObj.SDKSetting.Item(m_bNoMargin)
+            Me.RCCMB_RollWidth.DataSource = m_comObj.SDKSetting.PS_RollWidthItemList(m_bNoMargin)
             If strPrvSelRollWidth IsNot Nothing Then
                 ' Restores the earlier roll width and so raises SelectedIndexChanged again with
                 ' it.
@@ -120,7 +120,7 @@ Partial Friend Class UC_LayoutSettings
     Public Overloads Sub ShowHideControls(ByVal state As Integer)
 
         Select Case state
-            Case CInt(PW_STATE.PW_STATE_SIZE)
+            Case CInt(PW_STATE.PW_STATE_LARGE)
                 Me.RCP_ImageSize.Visible = True
                 Me.RCP_Layout.Visible = False
 
@@ -128,7 +128,7 @@ Partial Friend Class UC_LayoutSettings
                 Me.RCP_ImageSize.Visible = False
                 Me.RCP_Layout.Visible = True
 
-            Case CInt(PW_STATE.PW_STATE_PAGE)
+            Case CInt(PW_STATE.PW_STATE_FULLBLEED)
                 Me.RCP_ImageSize.Visible = False
                 Me.RCP_Layout.Visible = False
 

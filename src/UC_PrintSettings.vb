@@ -99,14 +99,14 @@ Friend Class UC_PrintSettings
                 Case APPLI_TYPE.APPLI_EXCEL
                     RCPanel_PageRange.Visible = False
                 Case APPLI_TYPE.APPLI_WORD
-                    RCRB_AllPages.Text = My.Resources.RCSTR_PrintRangeAll
-                    RCRB_CurrentPage.Text = My.Resources.RCSTR_PrintRangeCurrent
-                    RCRB_PageRange.Text = My.Resources.RCSTR_PrintRangeSpecified
+                    RCRB_AllPages.Text = My.Resources.Resource.RCSTR_PrintRangeAll
+                    RCRB_CurrentPage.Text = My.Resources.Resource.RCSTR_PrintRangeCurrent
+                    RCRB_PageRange.Text = My.Resources.Resource.RCSTR_PrintRangeSpecified
                     RCPanel_ConservePaper.Visible = False
                 Case APPLI_TYPE.APPLI_POWERPOINT
-                    RCRB_AllPages.Text = My.Resources.RCSTR_PrintRangeAllPPT
-                    RCRB_CurrentPage.Text = My.Resources.RCSTR_PrintRangeCurrentPPT
-                    RCRB_PageRange.Text = My.Resources.RCSTR_PrintRangeSpecifiedPPT
+                    RCRB_AllPages.Text = My.Resources.Resource.RCSTR_PrintRangeAllPPT
+                    RCRB_CurrentPage.Text = My.Resources.Resource.RCSTR_PrintRangeCurrentPPT
+                    RCRB_PageRange.Text = My.Resources.Resource.RCSTR_PrintRangeSpecifiedPPT
                     RCPanel_ConservePaper.Visible = False
             End Select
 
@@ -116,7 +116,7 @@ Friend Class UC_PrintSettings
             ' the wizard result is set to Cancel.
             RCCMB_MediaType.DataSource = m_comObj.SDKSetting.PS_MediaTypeItemList(m_comObj.SDKSetting.PS_FullBleed)
             If RCCMB_MediaType.DataSource Is Nothing Then
-                MsgBox(My.Resources.ERR_Critical, MsgBoxStyle.Critical, My.Resources.TitleBar_Title)
+                MsgBox(My.Resources.Resource.ERR_Critical, MsgBoxStyle.Critical, My.Resources.Resource.TitleBar_Title)
                 m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
                 Return
             End If
@@ -197,7 +197,7 @@ Friend Class UC_PrintSettings
             End If
 
         Catch ex As Exception
-            MsgBox(My.Resources.ERR_Critical, MsgBoxStyle.Critical, My.Resources.RCSTR_Error)
+            MsgBox(My.Resources.Resource.ERR_Critical, MsgBoxStyle.Critical, My.Resources.Resource.RCSTR_Error)
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         Finally
@@ -221,7 +221,7 @@ Friend Class UC_PrintSettings
             End With
             showPrintButton()
         Catch ex As Exception
-            MsgBox(My.Resources.ERR_Critical, MsgBoxStyle.Critical, My.Resources.RCSTR_Error)
+            MsgBox(My.Resources.Resource.ERR_Critical, MsgBoxStyle.Critical, My.Resources.Resource.RCSTR_Error)
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         End Try
@@ -233,7 +233,7 @@ Friend Class UC_PrintSettings
             m_comObj.SDKSetting.PS_Copies = Convert.ToInt16(RCUD_Copies.Value)
             showPrintButton()
         Catch ex As Exception
-            MsgBox(My.Resources.ERR_Critical, MsgBoxStyle.Critical, My.Resources.RCSTR_Error)
+            MsgBox(My.Resources.Resource.ERR_Critical, MsgBoxStyle.Critical, My.Resources.Resource.RCSTR_Error)
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         End Try
@@ -262,7 +262,7 @@ Friend Class UC_PrintSettings
                 CollectRBTabOrder(RCRB_PageRange)
             End If
         Catch ex As Exception
-            MsgBox(My.Resources.ERR_Critical, MsgBoxStyle.Critical, My.Resources.RCSTR_Error)
+            MsgBox(My.Resources.Resource.ERR_Critical, MsgBoxStyle.Critical, My.Resources.Resource.RCSTR_Error)
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         End Try
@@ -312,7 +312,7 @@ Friend Class UC_PrintSettings
                 CollectRBTabOrder(RCRB_AllPages)
             End If
         Catch ex As Exception
-            MsgBox(My.Resources.ERR_Critical, MsgBoxStyle.Critical, My.Resources.RCSTR_Error)
+            MsgBox(My.Resources.Resource.ERR_Critical, MsgBoxStyle.Critical, My.Resources.Resource.RCSTR_Error)
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         End Try
@@ -327,7 +327,7 @@ Friend Class UC_PrintSettings
                 CollectRBTabOrder(RCRB_CurrentPage)
             End If
         Catch ex As Exception
-            MsgBox(My.Resources.ERR_Critical, MsgBoxStyle.Critical, My.Resources.RCSTR_Error)
+            MsgBox(My.Resources.Resource.ERR_Critical, MsgBoxStyle.Critical, My.Resources.Resource.RCSTR_Error)
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         End Try
@@ -373,7 +373,7 @@ Friend Class UC_PrintSettings
             showPrintButton()
             m_comObj.FromPage = Convert.ToInt32(RCUD_FromPage.Value)
         Catch ex As Exception
-            MsgBox(My.Resources.ERR_Critical, MsgBoxStyle.Critical, My.Resources.RCSTR_Error)
+            MsgBox(My.Resources.Resource.ERR_Critical, MsgBoxStyle.Critical, My.Resources.Resource.RCSTR_Error)
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         End Try
@@ -384,7 +384,7 @@ Friend Class UC_PrintSettings
             showPrintButton()
             m_comObj.ToPage = Convert.ToInt32(RCUD_ToPage.Value)
         Catch ex As Exception
-            MsgBox(My.Resources.ERR_Critical, MsgBoxStyle.Critical, My.Resources.RCSTR_Error)
+            MsgBox(My.Resources.Resource.ERR_Critical, MsgBoxStyle.Critical, My.Resources.Resource.RCSTR_Error)
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         End Try
@@ -420,7 +420,7 @@ Friend Class UC_PrintSettings
         Try
             showPrintButton()
         Catch ex As Exception
-            MsgBox(My.Resources.ERR_Critical, MsgBoxStyle.Critical, My.Resources.RCSTR_Error)
+            MsgBox(My.Resources.Resource.ERR_Critical, MsgBoxStyle.Critical, My.Resources.Resource.RCSTR_Error)
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         End Try
@@ -430,7 +430,7 @@ Friend Class UC_PrintSettings
         Try
             showPrintButton()
         Catch ex As Exception
-            MsgBox(My.Resources.ERR_Critical, MsgBoxStyle.Critical, My.Resources.RCSTR_Error)
+            MsgBox(My.Resources.Resource.ERR_Critical, MsgBoxStyle.Critical, My.Resources.Resource.RCSTR_Error)
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         End Try
@@ -440,7 +440,7 @@ Friend Class UC_PrintSettings
         Try
             showPrintButton()
         Catch ex As Exception
-            MsgBox(My.Resources.ERR_Critical, MsgBoxStyle.Critical, My.Resources.RCSTR_Error)
+            MsgBox(My.Resources.Resource.ERR_Critical, MsgBoxStyle.Critical, My.Resources.Resource.RCSTR_Error)
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         End Try

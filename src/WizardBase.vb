@@ -15,5 +15,19 @@ Partial Friend Class WizardBase
 
 #End Region
 
+    ''' <summary>
+    ''' Frames a phase label: the current phase, whose back colour is m_PhaseClr_SelBack, in
+    ''' m_PhaseClr_SelRect, the others in m_PhaseClr_NrmRect.
+    ''' </summary>
+    Protected Sub Phase_Paint_Base(ByVal sender As Object, ByVal e As PaintEventArgs)
+        Dim phase As Control = CType(sender, Control)
+        Dim frameClr As Color = m_PhaseClr_NrmRect
+        If phase.BackColor.ToArgb() = m_PhaseClr_SelBack.ToArgb() Then
+            frameClr = m_PhaseClr_SelRect
+        End If
+        Using framePen As New Pen(frameClr)
+            e.Graphics.DrawRectangle(framePen, 0, 0, phase.Width - 1, phase.Height - 1)
+        End Using
+    End Sub
 
 End Class

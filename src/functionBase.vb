@@ -64,5 +64,33 @@ Friend Class functionBase
         parent.Controls.Add(m_instance)
     End Sub
 
+    ''' <summary>
+    ''' Draws what the replacement's stock painting leaves out: the copied text in the original's
+    ''' colour, the cut-corner border in the original's border colour and width, and the focus outline.
+    ''' </summary>
+    Public Sub Paint(ByVal pevent As PaintEventArgs, ByVal drawFocus As Boolean)
+        Dim g As Graphics = pevent.Graphics
+        Dim r As Integer = m_round
+        Dim rect As New Rectangle(m_borderThickness \ 2, m_borderThickness \ 2, _
+                                  m_instance.Width - m_borderThickness - 1, m_instance.Height - m_borderThickness - 1)
+        Dim points As Point() = {New Point(rect.Left + r, rect.Top), New Point(rect.Right - r, rect.Top), _
+                                 New Point(rect.Right, rect.Top + r), New Point(rect.Right, rect.Bottom - r), _
+                                 New Point(rect.Right - r, rect.Bottom), New Point(rect.Left + r, rect.Bottom), _
+                                 New Point(rect.Left, rect.Bottom - r), New Point(rect.Left, rect.Top + r)}
+
+        TextRenderer.DrawText(g, m_instance.Text, m_instance.Font, rect, m_baseButton.ForeColor, _
+                              TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter Or TextFormatFlags.WordBreak)
+        If 0 < m_borderThickness Then
+            Using borderPen As New Pen(m_instance.FlatAppearance.BorderColor, m_borderThickness)
+                g.DrawPolygon(borderPen, points)
+            End Using
+        End If
+        If drawFocus Then
+            Using focusPen As New Pen(Color.Black, 1)
+                focusPen.DashPattern = New Single() {1, 2}
+                g.DrawPolygon(focusPen, points)
+            End Using
+        End If
+    End Sub
 
 End Class

@@ -262,7 +262,7 @@ Friend Class iPFRbnController
         Dim bmp As Bitmap = ctrlInst.BMPImage
         If bmp Is Nothing Then Return Nothing
 
-        Dim image As IPictureDisp = PictureCreator.IPictureDisp(bmp)
+        Dim image As IPictureDisp = CType(PictureCreator.IPictureDisp(bmp), IPictureDisp)
         If image Is Nothing Then Return Nothing
 
         Return image

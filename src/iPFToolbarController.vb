@@ -150,7 +150,7 @@ Friend Class iPFToolbarController
             m_btnMenuHelp.Caption = My.Resources.Resource.RCSTR_HM_Help
 			m_btmMenuEnvironmentalSetting = CreateButton(btns, iPFToolbarController.INFOMENU_ENVSET)
 			m_btmMenuEnvironmentalSetting.Caption = My.Resources.Resource.RCSTR_HM_EnvSet
-			Marshal.ReleaseComObject(btns)
+			If Marshal.IsComObject(btns) Then Marshal.ReleaseComObject(btns)
 
             m_cmbPrinters = CreateComboBox(ctrls, iPFToolbarController.ID_PRINTERCOMBOBOX)
             m_cmbPrinters.Width = 180
@@ -171,7 +171,7 @@ Friend Class iPFToolbarController
                 m_btnBannerWiz.TooltipText = My.Resources.Resource.RCSTR_TB_BunnerPrintButtonTip
             End If
 
-            Marshal.ReleaseComObject(ctrls)
+            If Marshal.IsComObject(ctrls) Then Marshal.ReleaseComObject(ctrls)
 
             ' The icons are drawn after both buttons exist; a button that is Nothing is skipped.
             Button_FaceDrawFor2000()
@@ -203,10 +203,10 @@ Friend Class iPFToolbarController
 
         cmdBar = FindCommandBar(bars, m_toolBarName)
         If (Nothing Is cmdBar) Then
-            Marshal.ReleaseComObject(bars)
+            If Marshal.IsComObject(bars) Then Marshal.ReleaseComObject(bars)
             Exit Sub
         End If
-        Marshal.ReleaseComObject(bars)
+        If Marshal.IsComObject(bars) Then Marshal.ReleaseComObject(bars)
 
         m_commandBar = cmdBar
         ctrls = m_commandBar.Controls
@@ -263,8 +263,8 @@ Friend Class iPFToolbarController
             End If
         End If
 
-        Marshal.ReleaseComObject(ctrlsPopup)
-        Marshal.ReleaseComObject(ctrls)
+        If Marshal.IsComObject(ctrlsPopup) Then Marshal.ReleaseComObject(ctrlsPopup)
+        If Marshal.IsComObject(ctrls) Then Marshal.ReleaseComObject(ctrls)
     End Sub
 
     ''' <summary>
