@@ -536,13 +536,13 @@ Friend MustInherit Class CommonBase
     End Sub
 
     Public Function GetRegistSetting(ByVal idx As Integer) As RegistSetting
-        If (Me.m_RegistSettings.rsList.Count < idx) Then Return Nothing
+        If (Me.m_RegistSettings.rsList.Count <= idx) Then Return Nothing
 
         Return m_RegistSettings.rsList(idx)
     End Function
 
     Public Function SetRegistSetting(ByVal idx As Integer) As RegistSetting
-        If (Me.m_RegistSettings.rsList.Count < idx) Then Return Nothing
+        If (Me.m_RegistSettings.rsList.Count <= idx) Then Return Nothing
 
         Dim regSet As SDKPrintSettings = m_RegistSettings.rsList(idx).prnSets
         ' This is called first so that SDKSetting holds the current document's input size before
@@ -876,6 +876,7 @@ Friend MustInherit Class CommonBase
     ''' </summary>
     Public Overridable Function PrintSettingStart() As Boolean
         m_RegistSettings.rsList.Clear()
+        LoadRegistSetting()
         SDKSetting.PS_FullBleed = False
         SDKSetting.CopyTo(Me.m_PrintSettingsSrc)
         SDKSetting.StartPrintSetting(TargetPrinter)

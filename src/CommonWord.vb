@@ -37,7 +37,7 @@ Friend Class CommonWord
         End Get
     End Property
 
-    Private Sub WdEvt_DocumentChange()
+    Private Sub WdEvt_DocumentChange() Handles m_appliObj.DocumentChange
         ' Errors are swallowed so a failing update never propagates back into the document-change
         ' event.
         Try

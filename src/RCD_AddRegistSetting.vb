@@ -19,9 +19,6 @@ Friend Class RCD_AddRegistSetting
         InitializeComponent()
         m_comObj = comObj
 
-        ' The wizard clears the list when it starts, so the stored presets are read first;
-        ' otherwise the next save would overwrite them with the new one alone.
-        m_comObj.LoadRegistSetting()
         FillPresetList()
     End Sub
 

@@ -275,9 +275,9 @@ Namespace Office
 
         ''' <summary>Takes the clipboard's picture as the button face; without one nothing changes.</summary>
         Public Sub PasteFace()
-            If System.Windows.Forms.Clipboard.ContainsImage() Then
-                m_picture = System.Windows.Forms.Clipboard.GetImage()
-            End If
+            Dim img As Image = Nothing
+            If System.Windows.Forms.Clipboard.ContainsImage() Then img = System.Windows.Forms.Clipboard.GetImage()
+            If img IsNot Nothing Then m_picture = img
         End Sub
 
         ''' <summary>Raises Click, as a click by the user does.</summary>
