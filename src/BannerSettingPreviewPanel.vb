@@ -78,11 +78,10 @@ Imports System.ComponentModel
     End Property
 
     ''' <summary>
-    ''' Applies the sheet. The driver gets it (roll width by length) as its output paper and the
-    ''' page, which is the sheet scaled down where the host cannot hold it, as its input paper; the
-    ''' document's page is then set to that page, landscape for a banner, and the roll width and
-    ''' length are kept. A length outside the driver's user-defined paper range is refused with
-    ''' its message, and False is returned.
+    ''' Applies the sheet. The driver gets it (roll width by length) as its destination paper, the
+    ''' document's page becomes the sheet, scaled down where the host cannot hold so large a page,
+    ''' landscape for a banner, and the roll width and length are kept. A length outside the
+    ''' driver's user-defined paper range is refused with its message, and False is returned.
     ''' </summary>
     Public Function CommitSetting() As Boolean Implements BannerPanelBaseIF.CommitSetting
         Dim dstSize As Size = m_settingControl.PaperSizeMm10
@@ -98,12 +97,13 @@ Imports System.ComponentModel
             Return False
         End If
 
-        Dim srcSize As Size = m_common.CreateNewSrcPaperSize(dstSize)
         m_common.UserPaparSpaceAllocate()
-        m_common.AddPaperSizes(srcSize, dstSize)
+        m_common.AddPaperSize(m_common.DstPaperSizeName, dstSize)
+        Dim srcSize As Size = m_common.CreateNewSrcPaperSize(dstSize)
 
-        ' Word takes the page as it lies; PowerPoint takes it upright and turns it for a landscape
-        ' slide, so for a landscape slide it is given turned.
+        ' pageSize is the page as it lies, landscape for a banner. Word's setter takes it so;
+        ' PowerPoint's takes the page upright and turns it when the slide reads as landscape, so
+        ' it is given turned then.
         Dim isBanner As Boolean = (RCD_BannerPrintingWizard.SettingMode.Banner = SettingMode)
         m_common.Orientation = IIf(isBanner, ORIENTATION.LANDSCAPE, ORIENTATION.PORTRAIT)
         Dim pageSize As Size = IIf(isBanner, New Size(srcSize.Height, srcSize.Width), srcSize)
