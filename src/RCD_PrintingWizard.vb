@@ -52,9 +52,10 @@ Partial Friend Class RCD_PrintingWizard
     ''' a preview) it becomes that setting's target, and Shown replays it.
     ''' </summary>
     Public Sub New(ByVal comObj As CommonBase, ByVal prtWizSetting As PrintWizSetting)
+        ' Set before InitializeComponent, whose layout already raises the preview's Resize.
+        m_comObj = comObj
         InitializeComponent()
 
-        m_comObj = comObj
         m_comObj.WizardDlgCur = Me
 
         If prtWizSetting Is Nothing Then

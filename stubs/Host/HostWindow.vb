@@ -15,7 +15,9 @@ Public Class HostWindow
     Private m_refreshQueued As Boolean
     Private m_updating As Boolean
     Private m_tabPage As TabPage
-    Private m_groupBox As GroupBox
+    ' Toolbar: one strip for each of the add-in's bars, and the bars' controls they were built for.
+    Private ReadOnly m_barStrips As New List(Of ToolStrip)
+    Private m_barShape As New List(Of Object)
 
     Public Sub New(ByVal session As HostSession)
         m_session = session
@@ -72,25 +74,25 @@ Public Class HostWindow
 
     Private Sub BuildRibbon()
         Dim tabs As New TabControl()
-        tabs.Height = 150
+        tabs.Height = 110
         tabs.Width = 730
         m_tabPage = New TabPage()
         tabs.TabPages.Add(m_tabPage)
         m_shown(m_session.RibbonTab.Id) = tabs
         For Each group As RibbonElement In m_session.RibbonTab.Children
-            m_groupBox = New GroupBox()
-            m_groupBox.Dock = DockStyle.Left
-            m_groupBox.Width = 700
-            m_shown(group.Id) = m_groupBox
+            Dim box As New GroupBox()
+            box.Dock = DockStyle.Left
+            box.Width = 700
+            m_shown(group.Id) = box
             Dim strip As New ToolStrip()
-            strip.Dock = DockStyle.Fill
+            strip.Dock = DockStyle.Top
             strip.GripStyle = ToolStripGripStyle.Hidden
             strip.LayoutStyle = ToolStripLayoutStyle.HorizontalStackWithOverflow
-            m_groupBox.Controls.Add(strip)
+            box.Controls.Add(strip)
             For Each child As RibbonElement In group.Children
                 strip.Items.Add(RibbonItem(child))
             Next
-            m_tabPage.Controls.Add(m_groupBox)
+            m_tabPage.Controls.Add(box)
         Next
         m_top.Controls.Add(tabs)
         RefreshRibbon(Nothing)
@@ -208,26 +210,57 @@ Public Class HostWindow
 
 #Region "Toolbar"
 
-    ''' <summary>Shows the add-in's visible command bars, afresh from their current state.</summary>
+    ''' <summary>Shows the add-in's command bars as they are now: the strips are built again only
+    ''' when the bars' controls change, else their items are brought up to date.</summary>
     Private Sub BuildToolbars()
-        m_top.SuspendLayout()
-        For Each old As Control In New List(Of Control)(m_top.Controls.Cast(Of Control)())
-            m_top.Controls.Remove(old)
-            old.Dispose()
+        Dim bars As List(Of Global.Office.CommandBar) = m_session.AddInCommandBars()
+        Dim shape As New List(Of Object)
+        For Each bar As Global.Office.CommandBar In bars
+            shape.Add(bar)
+            AddShape(shape, bar.Controls)
         Next
-        For Each bar As Global.Office.CommandBar In m_session.AddInCommandBars()
-            If Not bar.Visible Then Continue For
-            Dim strip As New ToolStrip()
-            strip.GripStyle = ToolStripGripStyle.Hidden
-            strip.Items.Add(New ToolStripLabel(bar.Name) With {.Font = New Font(strip.Font, FontStyle.Bold)})
-            For Each ctrl As Global.Office.CommandBarControl In bar.Controls
-                If Not ctrl.Visible Then Continue For
-                If ctrl.BeginGroup Then strip.Items.Add(New ToolStripSeparator())
-                strip.Items.Add(BarItem(ctrl))
+        If Not shape.SequenceEqual(m_barShape) Then
+            m_barShape = shape
+            m_top.SuspendLayout()
+            For Each strip As ToolStrip In m_barStrips
+                strip.Items.Clear()
+                strip.Visible = False
             Next
-            m_top.Controls.Add(strip)
+            For i As Integer = 0 To bars.Count - 1
+                If i = m_barStrips.Count Then
+                    Dim strip As New ToolStrip()
+                    strip.GripStyle = ToolStripGripStyle.Hidden
+                    m_barStrips.Add(strip)
+                    m_top.Controls.Add(strip)
+                End If
+                Dim items As ToolStripItemCollection = m_barStrips(i).Items
+                items.Add(New ToolStripLabel(bars(i).Name) With {.Font = New Font(m_barStrips(i).Font, FontStyle.Bold)})
+                For Each ctrl As Global.Office.CommandBarControl In bars(i).Controls
+                    If ctrl.BeginGroup Then items.Add(New ToolStripSeparator())
+                    items.Add(BarItem(ctrl))
+                Next
+            Next
+            m_top.ResumeLayout()
+        End If
+        m_updating = True
+        Try
+            For i As Integer = 0 To bars.Count - 1
+                m_barStrips(i).Visible = bars(i).Visible
+                For Each item As ToolStripItem In m_barStrips(i).Items
+                    UpdateItem(item)
+                Next
+            Next
+        Finally
+            m_updating = False
+        End Try
+    End Sub
+
+    Private Shared Sub AddShape(ByVal shape As List(Of Object), ByVal controls As Global.Office.CommandBarControls)
+        For Each ctrl As Global.Office.CommandBarControl In controls
+            shape.Add(ctrl)
+            shape.Add(ctrl.BeginGroup)
+            If TypeOf ctrl Is Global.Office.CommandBarPopup Then AddShape(shape, CType(ctrl, Global.Office.CommandBarPopup).Controls)
         Next
-        m_top.ResumeLayout()
     End Sub
 
     Private Function BarItem(ByVal ctrl As Global.Office.CommandBarControl) As ToolStripItem
@@ -237,42 +270,61 @@ Public Class HostWindow
             Dim combo As New ToolStripComboBox()
             combo.DropDownStyle = ComboBoxStyle.DropDownList
             combo.Width = Math.Max(cb.Width, 160)
-            For i As Integer = 1 To cb.ListCount
-                combo.Items.Add(cb.List(i))
-            Next
-            combo.SelectedIndex = cb.ListIndex - 1
             AddHandler combo.SelectedIndexChanged,
                 Sub()
-                    If combo.SelectedIndex < 0 OrElse combo.SelectedIndex = cb.ListIndex - 1 Then Return
+                    If m_updating OrElse combo.SelectedIndex < 0 Then Return
                     cb.Text = CStr(combo.SelectedItem)
-                    Use(ctrl)
+                    Use(cb)
                 End Sub
             item = combo
         ElseIf TypeOf ctrl Is Global.Office.CommandBarPopup Then
-            Dim menu As New ToolStripDropDownButton(ctrl.Caption)
+            Dim menu As New ToolStripDropDownButton()
             For Each child As Global.Office.CommandBarControl In CType(ctrl, Global.Office.CommandBarPopup).Controls
-                If Not child.Visible Then Continue For
-                Dim entry As New ToolStripMenuItem(child.Caption)
-                entry.Enabled = child.Enabled
+                Dim entry As New ToolStripMenuItem()
+                entry.Tag = child
                 Dim target As Global.Office.CommandBarControl = child
                 AddHandler entry.Click, Sub() Use(target)
                 menu.DropDownItems.Add(entry)
             Next
             item = menu
         Else
-            Dim btn As Global.Office.CommandBarButton = CType(ctrl, Global.Office.CommandBarButton)
-            Dim button As New ToolStripButton(ctrl.Caption)
-            If btn.Style = Global.Office.MsoButtonStyle.msoButtonIconAndCaption AndAlso btn.Picture IsNot Nothing Then
-                button.Image = btn.Picture
-                button.DisplayStyle = ToolStripItemDisplayStyle.ImageAndText
-            End If
+            Dim button As New ToolStripButton()
             AddHandler button.Click, Sub() Use(ctrl)
             item = button
         End If
-        item.Enabled = ctrl.Enabled
-        item.ToolTipText = ctrl.TooltipText
+        item.Tag = ctrl
         Return item
     End Function
+
+    ''' <summary>Brings an item up to date with its command bar control.</summary>
+    Private Sub UpdateItem(ByVal item As ToolStripItem)
+        Dim ctrl As Global.Office.CommandBarControl = TryCast(item.Tag, Global.Office.CommandBarControl)
+        If ctrl Is Nothing Then Return
+        item.Visible = ctrl.Visible
+        item.Enabled = ctrl.Enabled
+        item.ToolTipText = ctrl.TooltipText
+        If TypeOf item Is ToolStripComboBox Then
+            Dim cb As Global.Office.CommandBarComboBox = CType(ctrl, Global.Office.CommandBarComboBox)
+            Dim combo As ToolStripComboBox = CType(item, ToolStripComboBox)
+            combo.Items.Clear()
+            For i As Integer = 1 To cb.ListCount
+                combo.Items.Add(cb.List(i))
+            Next
+            combo.SelectedIndex = cb.ListIndex - 1
+            Return
+        End If
+        item.Text = ctrl.Caption
+        If TypeOf item Is ToolStripDropDownButton Then
+            For Each entry As ToolStripItem In CType(item, ToolStripDropDownButton).DropDownItems
+                UpdateItem(entry)
+            Next
+        ElseIf TypeOf ctrl Is Global.Office.CommandBarButton Then
+            Dim btn As Global.Office.CommandBarButton = CType(ctrl, Global.Office.CommandBarButton)
+            Dim showImage As Boolean = btn.Style = Global.Office.MsoButtonStyle.msoButtonIconAndCaption AndAlso btn.Picture IsNot Nothing
+            item.Image = If(showImage, btn.Picture, Nothing)
+            item.DisplayStyle = If(showImage, ToolStripItemDisplayStyle.ImageAndText, ToolStripItemDisplayStyle.Text)
+        End If
+    End Sub
 
     ''' <summary>Raises the control's Click or Change, then shows the bars as they are now.</summary>
     Private Sub Use(ByVal ctrl As Global.Office.CommandBarControl)

@@ -173,7 +173,7 @@ Namespace LPSDKControllerLib
         Public Function DriverNameToFirstFindFriendlyName(ByVal driverName As String, ByRef friendlyName As String) As Boolean Implements IController.DriverNameToFirstFindFriendlyName
             For Each name As String In PrinterSettings.InstalledPrinters
                 Dim model As XElement = ModelOf(name)
-                If model IsNot Nothing AndAlso model.@driver = driverName Then
+                If model IsNot Nothing AndAlso String.Equals(model.@driver, driverName, StringComparison.OrdinalIgnoreCase) Then
                     friendlyName = name
                     Return True
                 End If

@@ -79,10 +79,10 @@ Friend Class ModalDriver
             If m_steps.Count = 0 Then Return
             For Each f As Form In forms
                 Dim stepNow As KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)) = m_steps(0)
-                If stepNow.Key(f) Then
+                If stepNow.Key.Invoke(f) Then
                     m_steps.RemoveAt(0)
                     m_busy = False
-                    stepNow.Value(f)
+                    stepNow.Value.Invoke(f)
                     Return
                 End If
             Next
