@@ -9,6 +9,9 @@ bash stubs/winspool/build.sh
 dotnet build -nologo -v q tests/OfficeToolbar.Tests/OfficeToolbar.Tests.vbproj
 [ "$1" = "--no-test" ] && exit 0
 export MONO_IOMAP=all
+# The tests start from an empty registry of their own and write their own print log.
+export MONO_REGISTRY_PATH=$(mktemp -d)
+export OFFICETOOLBAR_PRINT_LOG=$MONO_REGISTRY_PATH/print.log
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 set +e
 mono "$runner" tests/OfficeToolbar.Tests/bin/Debug/net48/OfficeToolbar.Tests.dll -noshadow | tee /tmp/officetoolbar-tests.log
