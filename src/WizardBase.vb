@@ -15,6 +15,10 @@ Partial Friend Class WizardBase
 
 #End Region
 
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
     ''' <summary>
     ''' Frames a phase label: the current phase, whose back colour is m_PhaseClr_SelBack, in
     ''' m_PhaseClr_SelRect, the others in m_PhaseClr_NrmRect.
