@@ -9,12 +9,13 @@ bash stubs/winspool/build.sh
 dotnet build -nologo -v q tests/OfficeToolbar.Tests/OfficeToolbar.Tests.vbproj
 [ "$1" = "--no-test" ] && exit 0
 export MONO_IOMAP=all
-# The tests start from an empty registry of their own and write their own print log.
+# The tests start from an empty registry of their own and write their own print log (Mono keeps
+# the current user's registry under $HOME, the machine's under MONO_REGISTRY_PATH).
 export MONO_REGISTRY_PATH=$(mktemp -d)
 export OFFICETOOLBAR_PRINT_LOG=$MONO_REGISTRY_PATH/print.log
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 set +e
-mono "$runner" tests/OfficeToolbar.Tests/bin/Debug/net48/OfficeToolbar.Tests.dll -noshadow | tee /tmp/officetoolbar-tests.log
+HOME=$MONO_REGISTRY_PATH mono "$runner" tests/OfficeToolbar.Tests/bin/Debug/net48/OfficeToolbar.Tests.dll -noshadow | tee /tmp/officetoolbar-tests.log
 status=${PIPESTATUS[0]}
 set -e
 line=$(grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+" /tmp/officetoolbar-tests.log | tail -1)
