@@ -93,7 +93,7 @@ Imports System.ComponentModel
             Return False
         ElseIf dstSize.Height > maxLength Then
             ' Formatted as the print wizard does: whole mm, and inches truncated to two decimals.
-            MsgBox(String.Format(My.Resources.Resource.ERR_TooLongRollLen, CInt(Math.Truncate(maxLength / 10)), Math.Truncate(maxLength / 2.54) / 100), MsgBoxStyle.Exclamation, My.Resources.Resource.RCSTR_Warning)
+            MsgBox(String.Format(My.Resources.Resource.ERR_CanNotPrintMaxSize, CInt(Math.Truncate(maxLength / 10)), Math.Truncate(maxLength / 2.54) / 100), MsgBoxStyle.Exclamation, My.Resources.Resource.RCSTR_Warning)
             Return False
         End If
 

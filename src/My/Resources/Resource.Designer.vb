@@ -211,6 +211,12 @@ Namespace My.Resources
             End Get
         End Property
         
+        Friend Shared ReadOnly Property ERR_CanNotPrintMaxSize() As String
+            Get
+                Return ResourceManager.GetString("ERR_CanNotPrintMaxSize", resourceCulture)
+            End Get
+        End Property
+        
         Friend Shared ReadOnly Property ERR_CanNotPrintMinSize() As String
             Get
                 Return ResourceManager.GetString("ERR_CanNotPrintMinSize", resourceCulture)
