@@ -16,7 +16,6 @@ Friend Class BannerSettingControl
     Friend WithEvents RCNUD_PageLength As NumericUpDown
 
     Private m_common As CommonBase
-    Private m_settingMode As RCD_BannerPrintingWizard.SettingMode
 
     ''' <summary>
     ''' The width starts at the printer's current roll width, and the length at the last one
@@ -39,43 +38,24 @@ Friend Class BannerSettingControl
         RCNUD_PageLength.Minimum = 1
         RCNUD_PageLength.Maximum = 100000
 
-        Dim rollWidths As RollWidthItemList = commonObj.SDKSetting.PS_RollWidthItemList(False)
-        If rollWidths IsNot Nothing Then
-            For Each item As RollWidthItem In rollWidths
-                RCCB_PageWidth.Items.Add(item)
-                If item.uiRollWidth = commonObj.SDKSetting.PS_RollWidthMm10 Then
-                    RCCB_PageWidth.SelectedItem = item
-                End If
-            Next
-        End If
-        If RCCB_PageWidth.SelectedIndex < 0 AndAlso RCCB_PageWidth.Items.Count > 0 Then
-            RCCB_PageWidth.SelectedIndex = 0
-        End If
+        For Each item As RollWidthItem In commonObj.SDKSetting.PS_RollWidthItemList(False)
+            RCCB_PageWidth.Items.Add(item)
+            If item.uiRollWidth = commonObj.SDKSetting.PS_RollWidthMm10 Then
+                RCCB_PageWidth.SelectedItem = item
+            End If
+        Next
 
         Dim lengthMm10 As Integer = commonObj.UISettings.BannerPaperLength
         If lengthMm10 <= 0 Then lengthMm10 = 3 * PaperSizeMm10.Width
-        Dim length As Decimal = Math.Round(CDec(commonObj.Mm2Regional(CDec(lengthMm10) / 10)), RCNUD_PageLength.DecimalPlaces)
-        RCNUD_PageLength.Value = Math.Min(Math.Max(length, RCNUD_PageLength.Minimum), RCNUD_PageLength.Maximum)
+        RCNUD_PageLength.Value = Math.Round(CDec(commonObj.Mm2Regional(CDec(lengthMm10) / 10)), RCNUD_PageLength.DecimalPlaces)
     End Sub
 
     Public Property SettingMode() As RCD_BannerPrintingWizard.SettingMode
-        Get
-            Return m_settingMode
-        End Get
-        Set(ByVal value As RCD_BannerPrintingWizard.SettingMode)
-            m_settingMode = value
-        End Set
-    End Property
 
-    ''' <summary>
-    ''' Width is 0 when the printer lists no roll width.
-    ''' </summary>
     Public ReadOnly Property PaperSizeMm10() As Size
         Get
-            Dim item As RollWidthItem = TryCast(RCCB_PageWidth.SelectedItem, RollWidthItem)
-            Dim widthMm10 As Integer = 0
-            If item IsNot Nothing Then widthMm10 = CInt(item.uiRollWidth)
-            Return New Size(widthMm10, CInt(m_common.Regional2Mm(RCNUD_PageLength.Value) * 10))
+            Dim item As RollWidthItem = CType(RCCB_PageWidth.SelectedItem, RollWidthItem)
+            Return New Size(CInt(item.uiRollWidth), CInt(m_common.Regional2Mm(RCNUD_PageLength.Value) * 10))
         End Get
     End Property
 
