@@ -15,7 +15,7 @@ export MONO_REGISTRY_PATH=$(mktemp -d)
 export OFFICETOOLBAR_PRINT_LOG=$MONO_REGISTRY_PATH/print.log
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 set +e
-HOME=$MONO_REGISTRY_PATH mono "$runner" tests/OfficeToolbar.Tests/bin/Debug/net48/OfficeToolbar.Tests.dll -noshadow | tee "$MONO_REGISTRY_PATH/tests.log"
+HOME=$MONO_REGISTRY_PATH mono "$runner" tests/OfficeToolbar.Tests/bin/Debug/net48/OfficeToolbar.Tests.dll -noshadow 2>&1 | tee "$MONO_REGISTRY_PATH/tests.log"
 status=${PIPESTATUS[0]}
 set -e
 line=$(grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+" "$MONO_REGISTRY_PATH/tests.log" | tail -1)

@@ -28,11 +28,13 @@ Friend Module TestHost
 
     ''' <summary>
     ''' Forgets what earlier runs stored (last printer, toolbar position, presets, temporary
-    ''' papers) and turns the start screen off, as a user who ticked its box.
+    ''' papers) and turns the start screen and the waiting dialog off, as a user who ticked their boxes.
     ''' </summary>
     Public Sub ResetStore()
         Registry.CurrentUser.DeleteSubKeyTree(PlugInKey, False)
         Options.ShowBootSprash = False
+        ' The waiting dialog runs on a second UI thread, which Mono's X11 layer does not always survive.
+        Options.IsShowWaitingDlg = False
     End Sub
 
     ''' <summary>Starts the add-in in the program's stand-in host, after a clean store.</summary>
