@@ -1,6 +1,7 @@
 ' Stand-in for the PowerPoint type library (Microsoft.Office.Interop.PowerPoint): an in-memory
 ' PowerPoint whose presentations are text files, one slide for each block of lines between blank
-' lines. PrintOut writes one line to the print log. Enum values are the ones PowerPoint documents.
+' lines. A file that cannot be written opens read-only: its print options cannot be changed.
+' PrintOut writes one line to the print log. Enum values are the ones PowerPoint documents.
 
 Imports System.IO
 Imports System.Runtime.InteropServices
@@ -150,10 +151,11 @@ Namespace Microsoft.Office.Interop.PowerPoint
         Private ReadOnly m_name As String
         Private ReadOnly m_slides As Slides
         Private ReadOnly m_pageSetup As New PageSetup()
-        Private ReadOnly m_printOptions As New PrintOptions()
+        Private ReadOnly m_printOptions As PrintOptions
 
         Friend Sub New(ByVal fileName As String)
             m_name = Path.GetFileName(fileName)
+            m_printOptions = New PrintOptions((File.GetAttributes(fileName) And FileAttributes.ReadOnly) <> 0)
             Dim count As Integer = 0
             Dim inBlock As Boolean = False
             For Each line As String In File.ReadAllLines(fileName)
@@ -287,15 +289,22 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Property
     End Class
 
+    ''' <summary>The print options of a presentation; those of a read-only one cannot be changed.</summary>
     Public Class PrintOptions
+        Private ReadOnly m_readOnly As Boolean
         Private m_printer As String
+        Private m_fitToPage As MsoTriState = MsoTriState.msoFalse
+        Private m_printInBackground As MsoTriState = MsoTriState.msoTrue
+        Private m_rangeType As PpPrintRangeType = PpPrintRangeType.ppPrintAll
+        Private m_printColorType As PpPrintColorType = PpPrintColorType.ppPrintColor
 
-        Friend Sub New()
+        Friend Sub New(ByVal isReadOnly As Boolean)
+            m_readOnly = isReadOnly
             m_printer = HostPrinters.DefaultName()
-            FitToPage = MsoTriState.msoFalse
-            PrintInBackground = MsoTriState.msoTrue
-            RangeType = PpPrintRangeType.ppPrintAll
-            PrintColorType = PpPrintColorType.ppPrintColor
+        End Sub
+
+        Private Sub CheckWritable()
+            If m_readOnly Then Throw New COMException("PrintOptions: the presentation is read-only.")
         End Sub
 
         ''' <summary>The printer this presentation prints on; set to an installed printer's name.</summary>
@@ -304,6 +313,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
                 Return m_printer
             End Get
             Set(ByVal value As String)
+                CheckWritable()
                 Dim name As String = HostPrinters.Resolve(value)
                 If name Is Nothing Then Throw New COMException("Printer not found: " & value)
                 m_printer = name
@@ -311,9 +321,44 @@ Namespace Microsoft.Office.Interop.PowerPoint
         End Property
 
         Public Property FitToPage() As MsoTriState
+            Get
+                Return m_fitToPage
+            End Get
+            Set(ByVal value As MsoTriState)
+                CheckWritable()
+                m_fitToPage = value
+            End Set
+        End Property
+
         Public Property PrintInBackground() As MsoTriState
+            Get
+                Return m_printInBackground
+            End Get
+            Set(ByVal value As MsoTriState)
+                CheckWritable()
+                m_printInBackground = value
+            End Set
+        End Property
+
         Public Property RangeType() As PpPrintRangeType
+            Get
+                Return m_rangeType
+            End Get
+            Set(ByVal value As PpPrintRangeType)
+                CheckWritable()
+                m_rangeType = value
+            End Set
+        End Property
+
         Public Property PrintColorType() As PpPrintColorType
+            Get
+                Return m_printColorType
+            End Get
+            Set(ByVal value As PpPrintColorType)
+                CheckWritable()
+                m_printColorType = value
+            End Set
+        End Property
     End Class
 
 End Namespace

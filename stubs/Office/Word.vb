@@ -1,7 +1,7 @@
 ' Stand-in for the Word type library (Microsoft.Office.Interop.Word): an in-memory Word whose
 ' documents are text files. A form feed starts a new section; pages are counted from the lines
-' that fit a page. PrintOut writes one line to the print log. Enum values are the ones Word
-' documents.
+' that fit a page. A file that cannot be written opens as a document protected for reading only.
+' PrintOut writes one line to the print log. Enum values are the ones Word documents.
 
 Imports System.Drawing
 Imports System.IO
@@ -31,6 +31,7 @@ Namespace Microsoft.Office.Interop.Word
 
     Public Enum WdProtectionType
         wdNoProtection = -1
+        wdAllowOnlyReading = 3
     End Enum
 
     Public Enum WdPrintOutRange
@@ -269,10 +270,12 @@ Namespace Microsoft.Office.Interop.Word
         Private ReadOnly m_name As String
         Private ReadOnly m_sections As Sections
         Private ReadOnly m_pageSetup As PageSetup
+        Private ReadOnly m_protection As WdProtectionType = WdProtectionType.wdNoProtection
 
         Friend Sub New(ByVal app As Application, ByVal fileName As String)
             m_app = app
             m_name = Path.GetFileName(fileName)
+            If (File.GetAttributes(fileName) And FileAttributes.ReadOnly) <> 0 Then m_protection = WdProtectionType.wdAllowOnlyReading
             m_sections = New Sections(File.ReadAllText(fileName).Split(ChrW(12)))
             m_pageSetup = New PageSetup(m_sections)
         End Sub
@@ -304,7 +307,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public ReadOnly Property ProtectionType() As WdProtectionType
             Get
-                Return WdProtectionType.wdNoProtection
+                Return m_protection
             End Get
         End Property
 
