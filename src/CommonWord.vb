@@ -336,12 +336,12 @@ Friend Class CommonWord
                 Case RANGE.CURRENT
                     ' Background:=False makes PrintOut return only after spooling, so the previous
                     ' printer is not restored while the job is still being built.
-                    ActiveDocument.PrintOut(Background:=False, Range:=Word.WdPrintOutRange.wdPrintCurrentPage)
+                    ActiveDocument.PrintOut(Background:=False, Range:=Word.WdPrintOutRange.wdPrintCurrentPage, Copies:=SDKSetting.PS_Copies)
                 Case RANGE.FROMTO
                     ActiveDocument.PrintOut(Background:=False, Range:=Word.WdPrintOutRange.wdPrintFromTo, _
-                                            From:=FromPage.ToString(), To:=ToPage.ToString())
+                                            From:=FromPage.ToString(), To:=ToPage.ToString(), Copies:=SDKSetting.PS_Copies)
                 Case Else    ''Case RANGE.ALLDOCUMENT
-                    ActiveDocument.PrintOut(Background:=False)
+                    ActiveDocument.PrintOut(Background:=False, Copies:=SDKSetting.PS_Copies)
             End Select
 
             If SDKSetting.PS_Preview Then
