@@ -328,12 +328,12 @@ Friend Class CommonPowerPoint
                 ' Example: page 2000x1000, minimum 3000x1500, no margin gives ratio 1.5 and a
                 ' 3000x1500 result.
                 ratio = Math.Max(moniWidthMinRatio, moniHeightMinRatio)
-                drvDestPageSize.Width = SDKSetting.DrvUDPMinSize.Width
+                drvDestPageSize.Width = SDKSetting.DrvUDPMinSize.Width - marginSize.Width
                 drvDestPageSize.Height = Math.Truncate(drvPageSize.Height * ratio)
             ElseIf (drvJobSize.Height < SDKSetting.DrvUDPMinSize.Height) Then
                 ratio = Math.Max(moniWidthMinRatio, moniHeightMinRatio)
                 drvDestPageSize.Width = Math.Truncate(drvPageSize.Width * ratio)
-                drvDestPageSize.Height = SDKSetting.DrvUDPMinSize.Height
+                drvDestPageSize.Height = SDKSetting.DrvUDPMinSize.Height - marginSize.Height
             ElseIf (drvJobSize.Width > SDKSetting.DrvUDPMaxSize.Width) Then
                 ' Width is capped at the maximum less the margin and height follows the same
                 ' ratio. Example: maximum 10000, margin 100, page 20000x5000 gives ratio 0.495,
