@@ -905,6 +905,7 @@ Partial Friend Class RCD_PrintingWizard
             ' The 8 px frame is scaled from 96 DPI and kept at least 1. Example: at 144 DPI it
             ' becomes 12.
             dBindingSize = Math.Max(CInt(Math.Floor(dBindingSize * objGraphics.DpiX / 96)), 1)
+            objGraphics.Dispose()
         End If
 
         RCPV_Image.Left = Me.RCPV_Paper.Left + dBindingSize + 1
