@@ -206,15 +206,21 @@ Partial Friend Class UC_LayoutSettings
         ' Draw the ListView item.
 
         Dim itmPosition As Rectangle
+        Dim itmBackColor As Color
         itmPosition = e.Bounds
         If e.Item.Selected Then
             If RCLV_Layout.Focused Then
-                e.Item.BackColor = ColorTranslator.FromWin32(&H80C0FF)
+                itmBackColor = ColorTranslator.FromWin32(&H80C0FF)
             Else
-                e.Item.BackColor = ColorTranslator.FromWin32(&HC0E0FF)
+                itmBackColor = ColorTranslator.FromWin32(&HC0E0FF)
             End If
         Else
-            e.Item.BackColor = ColorTranslator.FromWin32(&HFFFFFF)
+            itmBackColor = ColorTranslator.FromWin32(&HFFFFFF)
+        End If
+        ' Setting an item's colour repaints it even when the colour is the same, so it is set
+        ' only when it changes; otherwise every paint would ask for the next one.
+        If e.Item.BackColor <> itmBackColor Then
+            e.Item.BackColor = itmBackColor
         End If
 
         e.DrawBackground()
