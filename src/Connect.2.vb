@@ -113,6 +113,7 @@ Partial Public Class ConnectMain
 
             m_commonObj.WaitDlg.CloseDialog() '2016.12.1
             CommonBase.SetFocusToApp() '2016.12.1
+            Call New BootSplash(m_commonObj).ShowDialog()
 
         Catch expBase As ExceptionBase
             expBase.ShowErrMsgBox()

@@ -571,6 +571,7 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
             If Not m_ribbonCtrl Is Nothing Then
                 m_ribbonCtrl.SetVisible("PrintPlugInGroup", True)
                 m_ribbonCtrl.Invalidate()
+                Call New BootSplash(m_commonObj).ShowDialog()
             End If
 
         End Try
