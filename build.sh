@@ -12,9 +12,12 @@ export MONO_IOMAP=all
 # The tests start from an empty registry of their own and write their own print log.
 export MONO_REGISTRY_PATH=$(mktemp -d)
 export OFFICETOOLBAR_PRINT_LOG=$MONO_REGISTRY_PATH/print.log
+# The help viewer the start command names, for the tests that open the help.
+export MONO_HELP_VIEWER="$PWD/stubs/help-viewer.sh"
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 set +e
-mono "$runner" tests/OfficeToolbar.Tests/bin/Debug/net48/OfficeToolbar.Tests.dll -noshadow | tee /tmp/officetoolbar-tests.log
+# Mono keeps HKEY_CURRENT_USER under $HOME/.mono/registry (MONO_REGISTRY_PATH holds only the machine's part).
+HOME=$MONO_REGISTRY_PATH mono "$runner" tests/OfficeToolbar.Tests/bin/Debug/net48/OfficeToolbar.Tests.dll -noshadow | tee /tmp/officetoolbar-tests.log
 status=${PIPESTATUS[0]}
 set -e
 line=$(grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+" /tmp/officetoolbar-tests.log | tail -1)
