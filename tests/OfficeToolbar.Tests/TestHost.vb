@@ -38,6 +38,11 @@ Friend Module TestHost
     ''' <summary>Starts the add-in in the program's stand-in host, after a clean store.</summary>
     Public Function StartHost(ByVal program As String, ByVal version As Integer) As HostSession
         ResetStore()
+        Return RestartHost(program, version)
+    End Function
+
+    ''' <summary>Starts the add-in on what earlier sessions stored, as the program's next start does.</summary>
+    Public Function RestartHost(ByVal program As String, ByVal version As Integer) As HostSession
         Dim session As New HostSession(program, version, NewDocument(program))
         session.Start()
         Return session
