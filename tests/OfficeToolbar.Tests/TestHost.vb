@@ -54,12 +54,31 @@ Friend Module TestHost
 
     ''' <summary>The lines the print log gets while act runs.</summary>
     Public Function PrintLogOf(ByVal act As Action) As List(Of String)
+        Dim before As Integer = PrintLog().Length
+        act()
+        Return PrintLog().Skip(before).ToList()
+    End Function
+
+    Private Function PrintLog() As String()
         Dim path As String = Environment.GetEnvironmentVariable("OFFICETOOLBAR_PRINT_LOG")
         If String.IsNullOrEmpty(path) Then path = IO.Path.Combine(IO.Path.GetTempPath(), "officetoolbar-print.log")
-        Dim before As Integer = If(IO.File.Exists(path), IO.File.ReadAllLines(path).Length, 0)
-        act()
-        Dim lines As String() = If(IO.File.Exists(path), IO.File.ReadAllLines(path), New String() {})
-        Return lines.Skip(before).ToList()
+        Return If(IO.File.Exists(path), IO.File.ReadAllLines(path), New String() {})
+    End Function
+
+    ''' <summary>
+    ''' The print log line of the help viewer (stubs/help-viewer.sh) that act opened: the file it
+    ''' was given and whether it is there. The viewer runs on its own, so its line is waited for.
+    ''' </summary>
+    Public Function HelpOpened(ByVal act As Action) As String
+        Dim giveUpAt As Date = Date.Now.AddSeconds(10)
+        Dim isHelp As Func(Of String, Boolean) = Function(l) l.StartsWith("Help" & vbTab)
+        Return PrintLogOf(Sub()
+                              Dim before As Integer = PrintLog().Count(isHelp)
+                              act()
+                              Do While PrintLog().Count(isHelp) = before AndAlso Date.Now < giveUpAt
+                                  Threading.Thread.Sleep(100)
+                              Loop
+                          End Sub).FirstOrDefault(isHelp)
     End Function
 
 End Module
