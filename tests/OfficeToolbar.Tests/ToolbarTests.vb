@@ -69,16 +69,10 @@ Public Class ToolbarTests
     Public Sub EachButtonAndMenuEntryReachesItsJob()
         Dim session As HostSession = StartHost("word", 11)
         Try
-            Using drv As New ModalDriver()
-                drv.OnForm(Of RCD_PrintingWizard)(Sub(w) w.Close()) _
-                   .OnForm(Of RCD_BannerPrintingWizard)(Sub(w) w.Close()) _
-                   .OnForm(Of RCD_VersionInfo)(Sub(d) d.OK_Button.PerformClick()) _
-                   .OnForm(Of PlugInOptions)(Sub(d) d.Cancel_Button.PerformClick())
-                For Each tag As String In {TB.ID_PRINTWIZBUTTON, TB.ID_BANNERWIZBUTTON, TB.INFOMENU_VERSION, TB.INFOMENU_ENVSET}
-                    ControlOf(session, tag).Execute()
-                Next
-                Assert.True(drv.Done)
-            End Using
+            Assert.True(Opens(Of RCD_PrintingWizard)(session, TB.ID_PRINTWIZBUTTON, Sub(w) w.Close()))
+            Assert.True(Opens(Of RCD_BannerPrintingWizard)(session, TB.ID_BANNERWIZBUTTON, Sub(w) w.Close()))
+            Assert.True(Opens(Of RCD_VersionInfo)(session, TB.INFOMENU_VERSION, Sub(d) d.OK_Button.PerformClick()))
+            Assert.True(Opens(Of PlugInOptions)(session, TB.INFOMENU_ENVSET, Sub(d) d.Cancel_Button.PerformClick()))
             Assert.EndsWith("/OfficeToolbar_H.htm" & vbTab & "found", HelpOpened(Sub() ControlOf(session, TB.INFOMENU_HELP).Execute()))
         Finally
             session.Close()
@@ -104,6 +98,15 @@ Public Class ToolbarTests
             session.Close()
         End Try
     End Sub
+
+    ''' <summary>Whether using the control with the tag opened a T, which answer then closed.</summary>
+    Private Shared Function Opens(Of T As Form)(ByVal session As HostSession, ByVal tag As String, ByVal answer As Action(Of T)) As Boolean
+        Using drv As New ModalDriver()
+            drv.OnForm(answer)
+            ControlOf(session, tag).Execute()
+            Return drv.Done
+        End Using
+    End Function
 
     ''' <summary>The add-in's control with the tag, on its bar or in its menu.</summary>
     Private Shared Function ControlOf(ByVal session As HostSession, ByVal tag As String) As Global.Office.CommandBarControl
