@@ -13,6 +13,8 @@ export MONO_IOMAP=all
 # the current user's registry under $HOME, the machine's under MONO_REGISTRY_PATH).
 export MONO_REGISTRY_PATH=$(mktemp -d)
 export OFFICETOOLBAR_PRINT_LOG=$MONO_REGISTRY_PATH/print.log
+# The help viewer the start command names, for the tests that open the help.
+export MONO_HELP_VIEWER="$PWD/stubs/help-viewer.sh"
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 set +e
 HOME=$MONO_REGISTRY_PATH mono "$runner" tests/OfficeToolbar.Tests/bin/Debug/net48/OfficeToolbar.Tests.dll -noshadow 2>&1 | tee "$MONO_REGISTRY_PATH/tests.log"
