@@ -21,7 +21,7 @@ Public Class HelpMenuTests
             Assert.False(Options.bDataCentering)
             Assert.True(Options.UseXLRapidAnalysis)
             Assert.True(Options.PPTIsHighResoMode)
-            Assert.True(Options.IsShowWaitingDlg)
+            Assert.False(Options.IsShowWaitingDlg)
 
             Dim shown As Boolean() = Nothing
             Using drv As New ModalDriver()

@@ -4,21 +4,6 @@ Imports TB = OfficeToolbar.iPFToolbarController
 
 ''' <summary>Issue: the toolbar start (host versions 9 to 11): the add-in's CommandBar.</summary>
 Public Class ToolbarTests
-    Implements IDisposable
-
-    ''' <summary>
-    ''' The progress window runs on a thread of its own. Under Mono the toolbar's clipboard calls
-    ''' (the button faces), made while it is up, wait out X selection timeouts, and so do the
-    ''' progress windows after them. The toolbar's jobs do not rest on it: these tests run with
-    ''' it off.
-    ''' </summary>
-    Public Sub New()
-        Options.IsShowWaitingDlg = False
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Options.IsShowWaitingDlg = True
-    End Sub
 
     <Fact>
     Public Sub ToolbarShowsItsControlsAndThePrintersWithTheActiveOneChosenInEachProgram()
