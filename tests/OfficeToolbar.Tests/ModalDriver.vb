@@ -12,6 +12,7 @@ Friend Class ModalDriver
     Private ReadOnly m_timer As New Timer()
     Private ReadOnly m_steps As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
     Private m_busy As Boolean
+    Private ReadOnly m_seen As New HashSet(Of Form)
     Private ReadOnly m_giveUpAt As Date = Date.Now.AddSeconds(60)
 
     ''' <summary>The texts of the message boxes answered, in order.</summary>
@@ -78,11 +79,14 @@ Friend Class ModalDriver
             End If
             If m_steps.Count = 0 Then Return
             For Each f As Form In forms
+                ' A form is answered from the tick after the one that first saw it, once its Load
+                ' and Shown handlers have run.
+                If m_seen.Add(f) Then Continue For
                 Dim stepNow As KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)) = m_steps(0)
                 If stepNow.Key.Invoke(f) Then
                     m_steps.RemoveAt(0)
-                    m_busy = False
-                    stepNow.Value.Invoke(f)
+                    ' Posted, so that a window the step opens is answered by the next ticks.
+                    f.BeginInvoke(New Action(Sub() stepNow.Value.Invoke(f)))
                     Return
                 End If
             Next
