@@ -80,4 +80,70 @@ Public Class ExcelPrintWizardTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub SelectedCellsPrintAtTheirMeasuredSizeScaledByTheImageSize()
+        Options.UseXLRapidAnalysis = False
+        Dim session As HostSession = StartExcel("RollPrinter44")
+        Try
+            Sheet(session).Range("B2:K50").Select()
+            Dim log As List(Of String) = PrintLogOf(
+                Sub()
+                    Using drv As New ModalDriver()
+                        drv.OnForm(Of RCD_PrintingWizard)(
+                            Sub(w)
+                                Choose(w, False)
+                                Page(Of UC_LayoutSettings)(w).RCCMB_RollWidth.Text = "594.0mm (A1)"
+                                Page(Of UC_LayoutSettings)(w).RCUD_ImageSize.Value = 60
+                                w.RCBTN_Next.PerformClick()
+                                w.RCBTN_Print.PerformClick()
+                            End Sub).OnMessage("Yes")
+                        session.Click("btn_printWiz")
+                        Assert.True(drv.Done)
+                        ' The selection fits the smallest paper's width: the wizard asks first.
+                        Assert.Equal(Global.OfficeToolbar.My.Resources.Resource.ERR_ExcelSmallData, drv.Messages.Single())
+                    End Using
+                End Sub)
+            Dim printed As String = log.Single(Function(l) l.StartsWith("Excel"))
+            Dim sdk As String = log.Last(Function(l) l.StartsWith("SDK"))
+            Assert.EndsWith("!$B$2:$K$50", Field(printed, "range"))
+            ' The sheet's paper is the measured selection; fitted to the 594 mm roll less the driver's
+            ' margins (100 x 60) and scaled to 60 %, the output follows both.
+            Dim mm As String() = printed.Split(CChar(vbTab)).Single(Function(f) f.StartsWith("paper=")).Split(" "c)(1).TrimEnd("m"c).Split("x"c)
+            Dim pw As Double = CDbl(mm(0)) * 10, ph As Double = CDbl(mm(1)) * 10
+            Dim output As String() = Text.RegularExpressions.Regex.Match(sdk, " (\d+)x(\d+) ").Groups.Cast(Of Text.RegularExpressions.Group)().Skip(1).Select(Function(g) g.Value).ToArray()
+            Assert.Equal((5940 - 100) * 60 \ 100 + 100, CInt(output(0)))
+            Dim expectedHeight As Double = (ph - 60) * (5940 - 100) / (pw - 100) * 0.6 + 60
+            Assert.InRange(CInt(output(1)), CInt(expectedHeight * 0.99), CInt(expectedHeight * 1.01))
+        Finally
+            session.Close()
+            Options.UseXLRapidAnalysis = True
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CancelPrintsNothingAndLeavesTheSheetAndTheDriverAsTheyWere()
+        Dim session As HostSession = StartExcel("RollPrinter24")
+        Try
+            Dim before As String = PageSetupText(Sheet(session))
+            Dim log As List(Of String) = PrintLogOf(
+                Sub()
+                    Using drv As New ModalDriver()
+                        drv.OnForm(Of RCD_PrintingWizard)(
+                            Sub(w)
+                                Choose(w, True)
+                                Page(Of UC_LayoutSettings)(w).RCCMB_RollWidth.Text = "431.8mm (17in)"
+                                w.RCBTN_Cancel.PerformClick()
+                            End Sub)
+                        session.Click("btn_printWiz")
+                        Assert.True(drv.Done)
+                    End Using
+                End Sub)
+            Assert.DoesNotContain(log, Function(l) l.StartsWith("Excel"))
+            Assert.DoesNotContain(log, Function(l) l.StartsWith("SDK") AndAlso l.Contains(" roll=4318 "))
+            Assert.Equal(before, PageSetupText(Sheet(session)))
+        Finally
+            session.Close()
+        End Try
+    End Sub
+
 End Class
