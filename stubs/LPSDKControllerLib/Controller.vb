@@ -256,10 +256,11 @@ Namespace LPSDKControllerLib
             Return True
         End Function
 
-        ' The print may go ahead without waiting for the preview unless the preview is on.
+        ' Whether the print goes ahead without waiting for the driver's preview program: the
+        ' model's previewPriority (a stand-in driver has no preview program to wait for).
         Public Function IsPriorityPcomPrev(ByRef isPriority As Boolean) As Boolean Implements IController.IsPriorityPcomPrev
             If m_model Is Nothing Then Return False
-            isPriority = Not CBool(Current("preview"))
+            isPriority = Flag(m_model, "previewPriority")
             Return True
         End Function
 

@@ -146,4 +146,36 @@ Public Class ExcelPrintWizardTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub PreviewPrintsWithThePreviewSettingAndReopensTheWizardWithTheSameSettings()
+        Dim session As HostSession = StartExcel("RollPrinter24")
+        Try
+            Dim reopenedRoll As String = Nothing
+            Dim log As List(Of String) = PrintLogOf(
+                Sub()
+                    Using drv As New ModalDriver()
+                        drv.OnForm(Of RCD_PrintingWizard)(
+                            Sub(w)
+                                Choose(w, True)
+                                Page(Of UC_LayoutSettings)(w).RCCMB_RollWidth.Text = "431.8mm (17in)"
+                                w.RCBTN_Next.PerformClick()
+                                Page(Of UC_PrintSettings)(w).RCBTN_PreviewButton.PerformClick()
+                            End Sub).OnForm(Of RCD_PrintingWizard)(
+                            Sub(w)
+                                reopenedRoll = Page(Of UC_LayoutSettings)(w).RCCMB_RollWidth.Text
+                                w.RCBTN_Cancel.PerformClick()
+                            End Sub)
+                        session.Click("btn_printWiz")
+                        Assert.True(drv.Done)
+                    End Using
+                End Sub)
+            Assert.Single(log, Function(l) l.StartsWith("Excel"))
+            Dim sdk As String = log.Single(Function(l) l.StartsWith("SDK") AndAlso l.Contains(" preview=True"))
+            Assert.Equal("4318", Field(sdk, "roll"))
+            Assert.Equal("431.8mm (17in)", reopenedRoll)
+        Finally
+            session.Close()
+        End Try
+    End Sub
+
 End Class
