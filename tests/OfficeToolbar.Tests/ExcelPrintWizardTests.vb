@@ -178,4 +178,40 @@ Public Class ExcelPrintWizardTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub BindingChosenInItsDialogShowsOnThePreviewAndIsKeptForThePrint()
+        ' Rapid analysis turns binding off; the classic measuring offers it.
+        Options.UseXLRapidAnalysis = False
+        Dim session As HostSession = StartExcel("RollPrinter24")
+        Try
+            Dim stripShown As Boolean
+            Using drv As New ModalDriver()
+                drv.OnForm(Of RCD_PrintingWizard)(
+                    Sub(w)
+                        Choose(w, True)
+                        w.RCBTN_BINDING.PerformClick()
+                        stripShown = w.RCPV_Bind_R.Visible AndAlso Not w.RCPV_Bind_L.Visible
+                        w.RCBTN_Next.PerformClick()
+                        w.RCBTN_Print.PerformClick()
+                    End Sub).OnForm(Of RCD_PRINTBINDING)(
+                    Sub(d)
+                        d.CHKBOX_BINDING.Checked = True
+                        d.m_imgCombo.SelectedIndex = 1
+                        d.CMBBOX_BIND_LENGTH.SelectedIndex = 1
+                        d.OK_Button.PerformClick()
+                    End Sub)
+                session.Click("btn_printWiz")
+                Assert.True(drv.Done)
+            End Using
+            Dim ui As PlugInUISettings = CommonBase.Instance.UISettings
+            Assert.True(stripShown)
+            Assert.True(ui.IsBinding)
+            Assert.Equal(BIND_DIRECTION.RIGHT, ui.BindDirection)
+            Assert.Equal(PlugInUISettings.UISettingDataSet.BINDERWIDTH.WIDE, ui.BinderWidthSetting)
+        Finally
+            session.Close()
+            Options.UseXLRapidAnalysis = True
+        End Try
+    End Sub
+
 End Class
