@@ -268,14 +268,16 @@ Namespace Microsoft.Office.Interop.Excel
     Public MustInherit Class _Workbook
         Private ReadOnly m_app As _Application
         Private ReadOnly m_name As String
-        Private ReadOnly m_sheet As Worksheet
+        Private ReadOnly m_sheets As Sheets
         Private ReadOnly m_window As Window
 
         Friend Sub New(ByVal app As _Application, ByVal fileName As String)
             m_app = app
             m_name = Path.GetFileName(fileName)
-            m_sheet = New Worksheet(Me, Path.GetFileNameWithoutExtension(fileName), File.ReadAllLines(fileName))
-            m_window = New Window(m_sheet)
+            Dim sheet As New Worksheet(Me, Path.GetFileNameWithoutExtension(fileName), File.ReadAllLines(fileName))
+            m_sheets = New Sheets(sheet, Me)
+            m_window = New Window(sheet)
+            ActiveSheet = sheet
         End Sub
 
         Friend ReadOnly Property App() As _Application
@@ -296,9 +298,12 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public ReadOnly Property ActiveSheet() As Object
+        Public Property ActiveSheet() As Object
+
+        ''' <summary>The workbook's worksheets: the one read from the file, then those added.</summary>
+        Public ReadOnly Property Worksheets() As Sheets
             Get
-                Return m_sheet
+                Return m_sheets
             End Get
         End Property
 
@@ -341,10 +346,13 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Sheets
-        Private ReadOnly m_list As New List(Of Object)
+        Friend ReadOnly m_list As New List(Of Object)
+        Private ReadOnly m_book As _Workbook
 
-        Friend Sub New(ByVal sheet As Object)
+        ''' <summary>book: the workbook whose sheets these are, to which Add adds; Nothing for a selection.</summary>
+        Friend Sub New(ByVal sheet As Object, Optional ByVal book As _Workbook = Nothing)
             m_list.Add(sheet)
+            m_book = book
         End Sub
 
         Public ReadOnly Property Count() As Integer
@@ -352,6 +360,14 @@ Namespace Microsoft.Office.Interop.Excel
                 Return m_list.Count
             End Get
         End Property
+
+        ''' <summary>Adds an empty worksheet after the others; it becomes the active and only selected sheet.</summary>
+        Public Function Add() As Object
+            Dim sheet As New Worksheet(m_book, "Sheet" & (m_list.Count + 1).ToString(), New String() {})
+            m_list.Add(sheet)
+            sheet.Select()
+            Return sheet
+        End Function
     End Class
 
     Public Class Worksheet
@@ -450,6 +466,19 @@ Namespace Microsoft.Office.Interop.Excel
                 Return XlSheetType.xlWorksheet
             End Get
         End Property
+
+        ''' <summary>
+        ''' Selects the sheet and makes it active; with Replace False it joins the selected sheets
+        ''' (a group) and the active sheet stays.
+        ''' </summary>
+        Public Sub [Select](Optional ByVal Replace As Object = True)
+            Dim selected As List(Of Object) = m_book.Window.SelectedSheets.m_list
+            If CBool(Replace) Then
+                selected.Clear()
+                m_book.ActiveSheet = Me
+            End If
+            If Not selected.Contains(Me) Then selected.Add(Me)
+        End Sub
 
         ''' <summary>Sheets here are never protected.</summary>
         Public ReadOnly Property ProtectContents() As Boolean
