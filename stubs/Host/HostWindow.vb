@@ -33,6 +33,7 @@ Public Class HostWindow
         m_docLabel.Text = "Document: " & IO.Path.GetFileName(session.Document)
         Controls.Add(m_docLabel)
         Controls.Add(m_top)
+        If session.Program = "excel" Then Controls.Add(ExcelBar())
         AddHandler session.Invalidated, AddressOf OnRibbonInvalidated
     End Sub
 
@@ -69,6 +70,60 @@ Public Class HostWindow
             Return fallback
         End Try
     End Function
+
+#Region "Excel's cells and sheets"
+
+    ''' <summary>
+    ''' As in Excel: the name box selects the cells typed in (such as B2:K50); a sheet tab makes
+    ''' its sheet the active and only selected one, Ctrl and a tab adds it to the selected sheets
+    ''' (shown in bold), and + adds a sheet.
+    ''' </summary>
+    Private Function ExcelBar() As FlowLayoutPanel
+        Dim bar As New FlowLayoutPanel() With {.Dock = DockStyle.Bottom, .AutoSize = True}
+        Dim nameBox As New TextBox() With {.Width = 100}
+        AddHandler nameBox.KeyDown,
+            Sub(sender, e)
+                If e.KeyCode <> Keys.Enter Then Return
+                Safe("select " & nameBox.Text, False, Function()
+                                                          m_session.Application.ActiveSheet.Range(nameBox.Text).Select()
+                                                          Return True
+                                                      End Function)
+            End Sub
+        bar.Controls.Add(New Label() With {.Text = "Cells:", .AutoSize = True, .Anchor = AnchorStyles.Left})
+        bar.Controls.Add(nameBox)
+        ShowSheetTabs(bar)
+        Return bar
+    End Function
+
+    Private Sub ShowSheetTabs(ByVal bar As FlowLayoutPanel)
+        While bar.Controls.Count > 2
+            bar.Controls.RemoveAt(2)
+        End While
+        Dim book As Object = m_session.Application.ActiveWorkbook
+        Dim selected As Object = m_session.Application.ActiveWindow.SelectedSheets
+        For i As Integer = 1 To CInt(book.Worksheets.Count)
+            Dim sheet As Object = book.Worksheets.Item(i)
+            Dim tab As New Button() With {.Text = CStr(sheet.Name), .AutoSize = True}
+            For j As Integer = 1 To CInt(selected.Count)
+                If selected.Item(j) Is sheet Then tab.Font = New Font(tab.Font, FontStyle.Bold)
+            Next
+            AddHandler tab.Click,
+                Sub()
+                    sheet.Select(Control.ModifierKeys <> Keys.Control)
+                    ShowSheetTabs(bar)
+                End Sub
+            bar.Controls.Add(tab)
+        Next
+        Dim add As New Button() With {.Text = "+", .Width = 30}
+        AddHandler add.Click,
+            Sub()
+                book.Worksheets.Add()
+                ShowSheetTabs(bar)
+            End Sub
+        bar.Controls.Add(add)
+    End Sub
+
+#End Region
 
 #Region "Ribbon"
 

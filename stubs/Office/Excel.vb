@@ -361,6 +361,13 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
+        ''' <summary>The sheet at Index, from 1.</summary>
+        Default Public ReadOnly Property Item(ByVal Index As Object) As Object
+            Get
+                Return m_list(CInt(Index) - 1)
+            End Get
+        End Property
+
         ''' <summary>Adds an empty worksheet after the others; it becomes the active and only selected sheet.</summary>
         Public Function Add() As Object
             Dim sheet As New Worksheet(m_book, "Sheet" & (m_list.Count + 1).ToString(), New String() {})
