@@ -157,6 +157,9 @@ Imports System.ComponentModel
                 LABEL_WidthInfo.Text = String.Format(UnitInfoFormat, value.Height / m_common.RegionalTruncPos)
                 LABEL_HeightInfo.Text = String.Format(UnitInfoFormat, value.Width / m_common.RegionalTruncPos)
             End If
+            ' Setting Location here, once the size is set, raises LocationChanged, which moves the
+            ' roll images and the labels after the sheet.
+            PV_Paper.Location = PV_Paper_Location
 
             ' The 10 mm margin is brought into the same units as value by multiplying by
             ' RegionalTruncPos, then scaled by mag like the sheet.
@@ -224,9 +227,6 @@ Imports System.ComponentModel
     End Sub
 
     Private Sub PV_Paper_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles PV_Paper.SizeChanged
-        ' Setting Location here raises LocationChanged, which moves the roll images and the labels
-        ' after the sheet.
-        PV_Paper.Location = PV_Paper_Location
         IMG_PRoll.Width = PRollWidth
         IMG_LRoll.Height = LRollHeight
         PV_R.Location = PV_R_Location

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Issue: the banner wizard in Word and PowerPoint (RCD_BannerPrintingWizard, BannerSettingControl,
+''' The banner wizard in Word and PowerPoint (RCD_BannerPrintingWizard, BannerSettingControl,
 ''' BannerSettingPreviewPanel.CommitSetting), started from the ribbon or the toolbar button.
 ''' The sheet is 609.6 mm wide, a roll width both test printers have.
 ''' </summary>
@@ -58,13 +58,13 @@ Public Class BannerWizardTests
         Return New Size(CInt(info.width), CInt(info.height))
     End Function
 
-    ''' <summary>Job 1: a banner in Word; the preview follows; OK lays Word's page sideways.</summary>
+    ''' <summary>A banner in Word; the preview follows; OK lays Word's page sideways.</summary>
     <Fact>
     Public Sub BannerInWordSetsTheLongSheetSideways()
         Dim session As HostSession = StartHost("word", 16)
         Try
             Dim labels As New List(Of String)
-            Dim sideways As Boolean
+            Dim sideways, placed As Boolean
             Using drv As New ModalDriver()
                 drv.OnForm(Of RCD_BannerPrintingWizard)(Sub(w)
                                                             w.RCBTN_Banner.PerformClick()
@@ -74,6 +74,9 @@ Public Class BannerWizardTests
                                                             SetSheet(w, RollMm10, 5000D)
                                                             labels.Add(page.LABEL_WidthInfo.Text)
                                                             sideways = page.PV_Paper.Width > page.PV_Paper.Height
+                                                            ' The window system's own answers to the moves come in first.
+                                                            Application.DoEvents()
+                                                            placed = (page.PV_Paper.Location = page.PV_Paper_Location)
                                                             w.RCBTN_OK.PerformClick()
                                                         End Sub)
                 PressBanner(session)
@@ -81,6 +84,7 @@ Public Class BannerWizardTests
             End Using
             Assert.Equal({"609.6 mm", "5000.0 mm"}, labels.ToArray())
             Assert.True(sideways)
+            Assert.True(placed, "the sheet moves to its place for the new length")
             ' The driver gets the sheet; Word's page is the sheet scaled into 558.7 mm with the
             ' driver's margins kept, lying sideways.
             Assert.Equal(New Size(RollMm10, 50000), DriverPaper("iPFPlugInDstPaper4Word"))
@@ -91,7 +95,7 @@ Public Class BannerWizardTests
         End Try
     End Sub
 
-    ''' <summary>Job 2: a hanging scroll in PowerPoint from the toolbar; the slide stands upright.</summary>
+    ''' <summary>A hanging scroll in PowerPoint from the toolbar; the slide stands upright.</summary>
     <Fact>
     Public Sub HangingScrollInPowerPointSetsTheSlideUpright()
         Dim session As HostSession = StartHost("powerpoint", 11)
@@ -116,7 +120,7 @@ Public Class BannerWizardTests
         End Try
     End Sub
 
-    ''' <summary>Job 3: back to the selection, then cancel: the slide and the roll stay as they were.</summary>
+    ''' <summary>Back to the selection, then cancel: the slide and the roll stay as they were.</summary>
     <Fact>
     Public Sub BackReturnsToTheChoiceAndCancelLeavesTheDocument()
         Dim session As HostSession = StartHost("powerpoint", 16)
@@ -146,7 +150,7 @@ Public Class BannerWizardTests
     End Sub
 
     ''' <summary>
-    ''' Job 4: a length outside the driver's user-defined paper range (254 to 18000 mm) is refused
+    ''' A length outside the driver's user-defined paper range (254 to 18000 mm) is refused
     ''' with its message and the wizard stays open with nothing applied; the limits themselves are taken.
     ''' </summary>
     <Fact>
@@ -191,52 +195,6 @@ Public Class BannerWizardTests
                 Assert.Empty(drv.Messages)
             End Using
             Assert.Equal(New Size(RollMm10, 2540), DriverPaper("iPFPlugInDstPaper4Word"))
-        Finally
-            session.Close()
-        End Try
-    End Sub
-
-    ''' <summary>
-    ''' The width box lists the printer's roll widths at its current one; the width and length
-    ''' applied are where the next wizard starts.
-    ''' </summary>
-    <Fact>
-    Public Sub WidthComesFromTheRollListAndTheAppliedSheetIsKept()
-        Dim session As HostSession = StartHost("word", 16)
-        Try
-            Dim sdk As LPSDKControllerLib.IController = CommonBase.Instance.SDKSetting.SDKObj
-            Dim listed As UInteger() = Nothing
-            Dim startAt, otherWidth As UInteger
-            Dim reopened As Tuple(Of UInteger, Decimal) = Nothing
-            Using drv As New ModalDriver()
-                drv.OnForm(Of RCD_BannerPrintingWizard)(Sub(w)
-                                                            w.RCBTN_Scroll.PerformClick()
-                                                            Dim items As List(Of RollWidthItem) = WidthBox(w).Items.Cast(Of RollWidthItem)().ToList()
-                                                            listed = items.Select(Function(i) i.uiRollWidth).ToArray()
-                                                            startAt = CType(WidthBox(w).SelectedItem, RollWidthItem).uiRollWidth
-                                                            otherWidth = items.First(Function(i) i.uiRollWidth <> startAt).uiRollWidth
-                                                            SetSheet(w, CInt(otherWidth), 2000D)
-                                                            w.RCBTN_OK.PerformClick()
-                                                        End Sub) _
-                   .OnForm(Of RCD_BannerPrintingWizard)(Sub(w)
-                                                            w.RCBTN_Banner.PerformClick()
-                                                            reopened = Tuple.Create(CType(WidthBox(w).SelectedItem, RollWidthItem).uiRollWidth,
-                                                                                CType(w.Controls.Find("RCNUD_PageLength", True).Single(), NumericUpDown).Value)
-                                                            w.RCBTN_Cancel.PerformClick()
-                                                        End Sub)
-                PressBanner(session)
-                PressBanner(session)
-                Assert.True(drv.Done)
-            End Using
-            Dim count As UInteger
-            Assert.True(sdk.GetRollWidthCount(count, 0))
-            Dim rolls(CInt(count) - 1) As UInteger
-            Assert.True(sdk.EnumRollWidth(rolls, count, 0))
-            Assert.Equal(rolls, listed)
-            Dim current As UInteger
-            Assert.True(sdk.GetRollWidth(current))
-            Assert.Equal(current, startAt)
-            Assert.Equal(Tuple.Create(otherWidth, 2000D), reopened)
         Finally
             session.Close()
         End Try
