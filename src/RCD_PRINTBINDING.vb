@@ -86,7 +86,7 @@ Friend Class RCD_PRINTBINDING
 
         ' The group's Enabled follows the checkbox as soon as it changes. Edge and width remain
         ' saved on OK even while binding is off.
-        Me.GRP_BindingSetting.DataBindings.Add(New Binding("Enabled", Me.CHKBOX_BINDING, "Checked", False, DataSourceUpdateMode.OnPropertyChanged))
+        Me.GRP_BindingSetting.DataBindings.Add(New Binding("Enabled", Me.CHKBOX_BINDING, "Checked", False, DataSourceUpdateMode.Never))
 
     End Sub
 
