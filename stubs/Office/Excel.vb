@@ -1,7 +1,7 @@
 ' Stand-in for the Excel type library (Microsoft.Office.Interop.Excel): an in-memory Excel whose
 ' workbooks are CSV files read into one worksheet. Page breaks are worked out from the paper, the
-' margins, the zoom and fixed cell sizes; PrintOut writes one line to the print log. Enum values
-' are the ones Excel documents.
+' margins, the zoom and fixed cell sizes; PrintOut writes one line to the print log. The sheet of
+' a file that cannot be written is protected. Enum values are the ones Excel documents.
 
 Imports System.Drawing
 Imports System.Globalization
@@ -275,6 +275,7 @@ Namespace Microsoft.Office.Interop.Excel
             m_app = app
             m_name = Path.GetFileName(fileName)
             Dim sheet As New Worksheet(Me, Path.GetFileNameWithoutExtension(fileName), File.ReadAllLines(fileName))
+            sheet.m_protected = (File.GetAttributes(fileName) And FileAttributes.ReadOnly) <> 0
             m_sheets = New Sheets(sheet, Me)
             m_window = New Window(sheet)
             ActiveSheet = sheet
@@ -487,10 +488,12 @@ Namespace Microsoft.Office.Interop.Excel
             If Not selected.Contains(Me) Then selected.Add(Me)
         End Sub
 
-        ''' <summary>Sheets here are never protected.</summary>
+        Friend m_protected As Boolean
+
+        ''' <summary>The sheet of a file that cannot be written is protected.</summary>
         Public ReadOnly Property ProtectContents() As Boolean
             Get
-                Return False
+                Return m_protected
             End Get
         End Property
 
