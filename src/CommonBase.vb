@@ -876,7 +876,6 @@ Friend MustInherit Class CommonBase
     ''' </summary>
     Public Overridable Function PrintSettingStart() As Boolean
         m_RegistSettings.rsList.Clear()
-        LoadRegistSetting()
         SDKSetting.PS_FullBleed = False
         SDKSetting.CopyTo(Me.m_PrintSettingsSrc)
         SDKSetting.StartPrintSetting(TargetPrinter)

@@ -19,6 +19,7 @@ Friend Class RCD_AddRegistSetting
         InitializeComponent()
         m_comObj = comObj
 
+        m_comObj.LoadRegistSetting()
         FillPresetList()
     End Sub
 
@@ -74,10 +75,6 @@ Friend Class RCD_AddRegistSetting
     End Sub
 
     Private Sub Delete_Button_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Delete_Button.Click
-        If Me.LB_PresetList.SelectedIndex < 0 Then
-            Return
-        End If
-
         If MsgBox(My.Resources.Resource.RCSTR_PW_DeleteConfirm, MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, My.Resources.Resource.RCSTR_Warning) <> MsgBoxResult.Yes Then
             Return
         End If
