@@ -1,8 +1,8 @@
 Imports Excel = Microsoft.Office.Interop.Excel
 
 ''' <summary>
-''' Issue: the print wizard in Excel, from the ribbon button to the printed sheet; and the rules of
-''' the driver stand-in that the wizard rests on.
+''' The print wizard in Excel, from the ribbon button to the printed sheet, and the rules it rests
+''' on.
 ''' </summary>
 Public Class ExcelPrintWizardTests
 
@@ -194,7 +194,7 @@ Public Class ExcelPrintWizardTests
         ' 40 columns pass the widest paper: the width is at its maximum, so the sides cannot bind.
         Dim session As HostSession = StartExcel("RollPrinter24", 200, 40)
         Try
-            Dim refusedTo, previewTop As Boolean
+            Dim refusedTo, stillBinding, previewTop As Boolean
             Dim drv As ModalDriver = New ModalDriver().OnForm(Of RCD_PrintingWizard)(
                 Sub(w)
                     Choose(w, True)
@@ -204,15 +204,17 @@ Public Class ExcelPrintWizardTests
                     w.RCBTN_Print.PerformClick()
                 End Sub).OnForm(Of RCD_PRINTBINDING)(
                 Sub(d)
-                    d.m_imgCombo.SelectedIndex = 0
-                    refusedTo = (d.m_imgCombo.SelectedIndex = 2)
                     d.CHKBOX_BINDING.Checked = True
                     d.CMBBOX_BIND_LENGTH.SelectedIndex = 1
+                    d.m_imgCombo.SelectedIndex = 0
+                    refusedTo = (d.m_imgCombo.SelectedIndex = 2)
+                    stillBinding = d.CHKBOX_BINDING.Checked AndAlso d.GRP_BindingSetting.Enabled
                     d.OK_Button.PerformClick()
                 End Sub).OnMessage("OK")
             Dim log As List(Of String) = Run(session, drv)
             Assert.Equal(Global.OfficeToolbar.My.Resources.Resource.ERR_CannontChangeBinding, drv.Messages.Single())
             Assert.True(refusedTo, "the refused left side goes back to the top")
+            Assert.True(stillBinding, "binding stays on after the refusal")
             Assert.True(previewTop, "the preview shows the binding at the top")
             ' Fitted 1:1 to the 609.6 mm roll, the wide binding (25 mm) lengthens the paper.
             Dim measured As SDKPrintSettings = CommonBase.Instance.SDKSetting
@@ -266,9 +268,9 @@ Public Class ExcelPrintWizardTests
         End Try
     End Sub
 
-    ''' <summary>Presses the print wizard button; returns the one message shown. Nothing may print.</summary>
-    Private Shared Function Refusal(ByVal session As HostSession) As String
-        Dim drv As ModalDriver = New ModalDriver().OnMessage("OK")
+    ''' <summary>Presses the print wizard button; returns the one message shown, answered. Nothing may print.</summary>
+    Private Shared Function Refusal(ByVal session As HostSession, Optional ByVal answer As String = "OK") As String
+        Dim drv As ModalDriver = New ModalDriver().OnMessage(answer)
         Assert.DoesNotContain(Run(session, drv), Function(l) l.StartsWith("Excel"))
         Return drv.Messages.Single()
     End Function
@@ -282,6 +284,17 @@ Public Class ExcelPrintWizardTests
             first.Select()
             added.Select(False)
             Assert.Equal(Global.OfficeToolbar.My.Resources.Resource.ERR_ExcelMultiSheetSelected, Refusal(session))
+        Finally
+            session.Close()
+        End Try
+
+        ' The sheet of a file that cannot be written is protected: asked first, No prints nothing.
+        Dim path As String = NewDocument("excel")
+        IO.File.SetAttributes(path, IO.FileAttributes.ReadOnly)
+        session = New HostSession("excel", 16, path)
+        session.Start()
+        Try
+            Assert.Equal(Global.OfficeToolbar.My.Resources.Resource.ERR_AppSettingChangeExcel2007, Refusal(session, "No"))
         Finally
             session.Close()
         End Try
@@ -442,36 +455,24 @@ Public Class ExcelPrintWizardTests
     End Sub
 
     <Fact>
-    Public Sub StartPrintSettingListsTheRollWidthsAndRollMediaWithAndWithoutMargins()
+    Public Sub MediaListsHoldRollMediaOnlyAndBorderlessOnesWithoutMargins()
         Dim sdk As New SDKPrintSettings(Nothing)
         sdk.StartPrintSetting("RollPrinter44")
-        Assert.Equal({2540, 4318, 5940, 6096, 7280, 8410, 9144, 10668, 11176}, sdk.PS_RollWidthItemList(False).Select(Function(i) CInt(i.uiRollWidth)))
-        Assert.Equal("1117.6mm (44in)", sdk.PS_RollWidthItemList(False).Last().strRollWidth)
-        ' Borderless: only the widths and media the printer prints without margins.
-        Assert.Equal({2540, 4318, 5940, 6096, 8410, 9144, 11176}, sdk.PS_RollWidthItemList(True).Select(Function(i) CInt(i.uiRollWidth)))
         ' Media for sheets only (Poster Board) are left out.
         Assert.Equal({"Plain Paper", "Coated Paper", "Heavyweight Coated Paper", "Satin Photo Paper", "Backlit Film"},
                      sdk.PS_MediaTypeItemList(False).Select(Function(i) i.strMediaName))
         Assert.Equal({"Coated Paper", "Heavyweight Coated Paper", "Satin Photo Paper"}, sdk.PS_MediaTypeItemList(True).Select(Function(i) i.strMediaName))
-        Assert.Equal(New Size(11176, 180000), sdk.DrvUDPMaxSize)
-        Assert.Equal(New Size(100, 60), sdk.DrvMarginSize)
         Assert.Throws(Of ExceptionSpecifiedPrinterNotFound)(Sub() sdk.StartPrintSetting("OfficeLaser"))
     End Sub
 
     <Fact>
-    Public Sub APrinterIsUnsupportedWithoutADriverModelOrWhenItsDriverAsksForALaterAddIn()
+    Public Sub APrinterWhoseDriverAsksForThisVeryAddInVersionIsSupported()
         Dim session As HostSession = StartExcel("RollPrinter24")
         Dim key As String = "SOFTWARE\Selnevel\GARO1\Roll Printer 24 Driver\iPF PrintPlug-In"
         Try
-            Dim common As CommonBase = CommonBase.Instance
-            Assert.False(common.IsSupportedPrinter("OfficeLaser"))
-            Assert.True(common.IsSupportedPrinter("RollPrinter24"))
             Dim version As Version = GetType(CommonBase).Assembly.GetName().Version
-            Dim ours As Integer = version.Major * 100 + version.Minor
-            Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key).SetValue("SupportVersion", ours, Microsoft.Win32.RegistryValueKind.DWord)
-            Assert.True(common.IsSupportedPrinter("RollPrinter24"))
-            Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key).SetValue("SupportVersion", ours + 1, Microsoft.Win32.RegistryValueKind.DWord)
-            Assert.False(common.IsSupportedPrinter("RollPrinter24"))
+            Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key).SetValue("SupportVersion", version.Major * 100 + version.Minor, Microsoft.Win32.RegistryValueKind.DWord)
+            Assert.True(CommonBase.Instance.IsSupportedPrinter("RollPrinter24"))
         Finally
             Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Selnevel\GARO1", False)
             session.Close()

@@ -1,6 +1,6 @@
 Imports R = OfficeToolbar.My.Resources.Resource
 
-''' <summary>Issue: options, version information, help and the boot splash.</summary>
+''' <summary>The options, version information, help and boot splash jobs.</summary>
 Public Class HelpMenuTests
 
     <Fact>

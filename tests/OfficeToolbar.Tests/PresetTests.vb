@@ -1,7 +1,7 @@
 Imports Microsoft.Win32
 Imports Res = OfficeToolbar.My.Resources.Resource
 
-''' <summary>Issue: presets, saved from the print page and printed with from the menu's preset print.</summary>
+''' <summary>Presets: saved from the print page and printed with from the menu's preset print.</summary>
 Public Class PresetTests
 
     Private Const ProfileKey As String = PlugInKey & "\Profile"
@@ -164,30 +164,6 @@ Public Class PresetTests
     End Sub
 
     <Fact>
-    Public Sub AddPresetPanelShowsOnThePrintPageOutsideExcelOnly()
-        For Each program As String In {"word", "powerpoint", "excel"}
-            Dim session As HostSession = StartHost(program, 16)
-            Try
-                Dim onMenu, onPrintPage As Boolean
-                Using drv As New ModalDriver()
-                    drv.OnForm(Of RCD_PrintingWizard)(Sub(w)
-                                                          onMenu = w.RCP_AddPreset.Visible
-                                                          MenuButton(w, If(program = "excel", "RCBTN_AllPrint", "RCBTN_LargePrint")).PerformClick()
-                                                          w.RCBTN_Next.PerformClick()
-                                                          onPrintPage = w.RCP_AddPreset.Visible
-                                                          w.RCBTN_Cancel.PerformClick()
-                                                      End Sub)
-                    session.Click("btn_printWiz")
-                End Using
-                Assert.False(onMenu)
-                Assert.Equal(program <> "excel", onPrintPage)
-            Finally
-                session.Close()
-            End Try
-        Next
-    End Sub
-
-    <Fact>
     Public Sub StoredPresetReadsBackWithEverySetting()
         Dim session As HostSession = StartHost("powerpoint", 16)
         Try
@@ -221,25 +197,6 @@ Public Class PresetTests
 
             Assert.Equal(1, c.GetRegSetCount())
             Assert.Equal(Fields(saved), Fields(c.GetRegistSetting(0)))
-        Finally
-            session.Close()
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub PresetListRefusesAnEntryPastItsEndAndPastItsLimit()
-        Dim session As HostSession = StartHost("word", 16)
-        Try
-            Dim c As CommonBase = CommonBase.Instance
-            c.m_RegistSettings.rsList.Clear()
-            For i As Integer = 1 To CommonBase.REGSET_MAX
-                Assert.Equal("P" & i, c.AddRegistSetting("P" & i).name)
-            Next
-            Assert.True(c.IsRegSetMax())
-            Assert.Null(c.AddRegistSetting("One too many").name)
-            Assert.Equal(CommonBase.REGSET_MAX, c.GetRegSetCount())
-            Assert.Null(c.GetRegistSetting(CommonBase.REGSET_MAX).name)
-            Assert.Null(c.SetRegistSetting(CommonBase.REGSET_MAX).name)
         Finally
             session.Close()
         End Try

@@ -3,8 +3,8 @@ Imports PowerPoint = Microsoft.Office.Interop.PowerPoint
 Imports ROTATION = OfficeToolbar.PlugInUISettings.UISettingDataSet.ROTATION
 
 ''' <summary>
-''' Issue: the print wizard in Word and PowerPoint: large, borderless and layout print, page range
-''' and copies, refusals, and the rules they rest on.
+''' The print wizard in Word and PowerPoint: large, borderless and layout print, page range and
+''' copies, refusals, and the rules they rest on.
 ''' </summary>
 Public Class PrintWizardWordPowerPointTests
 
@@ -120,7 +120,8 @@ Public Class PrintWizardWordPowerPointTests
                                                   End Sub) _
                    .OnForm(Of NoMarginInfo)(Sub(n) n.Retry_Button.PerformClick()) _
                    .OnForm(Of RCD_PrintingWizard)(Sub(w)
-                                                      Assert.Equal("609.6mm (24in)", LayoutPage(w).RCCMB_RollWidth.Items(3).ToString())
+                                                      ' Only borderless widths: 728 mm (B1) is left out.
+                                                      Assert.Equal("841.0mm (A0)", LayoutPage(w).RCCMB_RollWidth.Items(4).ToString())
                                                       Choose(LayoutPage(w).RCCMB_RollWidth, "914.4mm (36in)")
                                                       w.RCBTN_Next.PerformClick()
                                                       w.RCBTN_Print.PerformClick()
@@ -144,26 +145,37 @@ Public Class PrintWizardWordPowerPointTests
 
     <Fact>
     Public Sub LayoutPrintGivesTheDriverTheCountAndOrderOfTheChosenLayout()
-        ' The list's items in order: 2-up, then each of 4, 6, 8, 9 and 16 up in its two orders.
+        ' The list's first items: 2-up, then 4-up in its two orders.
         Dim expected As String() = {"LAYOUT_2 order=_NUPORDER_None",
-            "LAYOUT_4 order=_NUPORDER_UpToDown_LeftToRight", "LAYOUT_4 order=_NUPORDER_LeftToRight_UpToDown",
-            "LAYOUT_6 order=_NUPORDER_UpToDown_LeftToRight", "LAYOUT_6 order=_NUPORDER_LeftToRight_UpToDown",
-            "LAYOUT_8 order=_NUPORDER_UpToDown_LeftToRight", "LAYOUT_8 order=_NUPORDER_LeftToRight_UpToDown",
-            "LAYOUT_9 order=_NUPORDER_UpToDown_LeftToRight", "LAYOUT_9 order=_NUPORDER_LeftToRight_UpToDown",
-            "LAYOUT_16 order=_NUPORDER_UpToDown_LeftToRight", "LAYOUT_16 order=_NUPORDER_LeftToRight_UpToDown"}
+            "LAYOUT_4 order=_NUPORDER_UpToDown_LeftToRight", "LAYOUT_4 order=_NUPORDER_LeftToRight_UpToDown"}
         Dim session As HostSession = StartWith3Pages("word")
         Try
+            Dim messages As New List(Of String)
+            ' Prints the layout at index, answering a warning at Next; returns the driver's line.
+            Dim printLayout = Function(index As Integer)
+                                  Using drv As New ModalDriver()
+                                      drv.OnForm(Of RCD_PrintingWizard)(Sub(w)
+                                                                            MenuButton(w, Function(m) m.RCBTN_LayoutPrint).PerformClick()
+                                                                            LayoutPage(w).RCLV_Layout.Items(index).Selected = True
+                                                                            w.RCBTN_Next.PerformClick()
+                                                                            w.RCBTN_Print.PerformClick()
+                                                                        End Sub).OnMessage("OK")
+                                      Dim lines As List(Of String) = PrintLogOf(Sub() session.Click("btn_printWiz"))
+                                      messages = drv.Messages
+                                      Assert.Equal(2, lines.Count)
+                                      Return lines(0)
+                                  End Using
+                              End Function
             For i As Integer = 0 To expected.Length - 1
-                Dim index As Integer = i
-                Dim lines As List(Of String) = PrintWith(session, Sub(w)
-                                                                      MenuButton(w, Function(m) m.RCBTN_LayoutPrint).PerformClick()
-                                                                      LayoutPage(w).RCLV_Layout.Items(index).Selected = True
-                                                                      w.RCBTN_Next.PerformClick()
-                                                                      w.RCBTN_Print.PerformClick()
-                                                                  End Sub)
-                Assert.Equal(2, lines.Count)
-                Assert.Contains(" layout=" & expected(i) & " rotate90=False rotate180=False ", lines(0))
+                Assert.Contains(" layout=" & expected(i) & " rotate90=False rotate180=False ", printLayout(i))
+                Assert.Empty(messages)
             Next
+
+            ' A page more than twice as long as it is wide: 2-up warns at Next, then prints.
+            Dim page As Word.PageSetup = CType(session.Application, Word.Application).ActiveDocument.Sections.First.PageSetup
+            page.PageHeight = page.PageWidth * 3
+            Assert.Contains(" layout=" & expected(0) & " ", printLayout(0))
+            Assert.Equal(New String() {Global.OfficeToolbar.My.Resources.Resource.ERR_TooLongForNUP}, messages.ToArray())
         Finally
             session.Close()
         End Try

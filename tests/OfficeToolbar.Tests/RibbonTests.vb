@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-''' <summary>Issue: the start in the host with the ribbon, the printer list and choice, shutdown.</summary>
+''' <summary>The ribbon start in the host, the printer list and choice, and the shutdown.</summary>
 Public Class RibbonTests
 
     ''' <summary>Where the printer driver keeps its locale and each driver's supported add-in version.</summary>

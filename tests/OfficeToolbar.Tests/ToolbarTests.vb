@@ -2,7 +2,7 @@ Imports Microsoft.Win32
 Imports R = OfficeToolbar.My.Resources.Resource
 Imports TB = OfficeToolbar.iPFToolbarController
 
-''' <summary>Issue: the toolbar start (host versions 9 to 11): the add-in's CommandBar.</summary>
+''' <summary>The toolbar start (host versions 9 to 11): the add-in's CommandBar and its entries.</summary>
 Public Class ToolbarTests
 
     <Fact>
