@@ -104,12 +104,6 @@ Public Class HostSession
         End Get
     End Property
 
-    Public ReadOnly Property Version() As Integer
-        Get
-            Return m_version
-        End Get
-    End Property
-
     ''' <summary>Full path of the open document.</summary>
     Public ReadOnly Property Document() As String
         Get
@@ -135,13 +129,6 @@ Public Class HostSession
     Public ReadOnly Property UsesRibbon() As Boolean
         Get
             Return m_version >= 12
-        End Get
-    End Property
-
-    ''' <summary>The custom UI XML the add-in gave; Nothing before Start or without the ribbon.</summary>
-    Public ReadOnly Property RibbonXml() As String
-        Get
-            Return m_ribbonXml
         End Get
     End Property
 

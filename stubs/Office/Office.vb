@@ -56,12 +56,6 @@ Namespace Office
 
         Private ReadOnly m_bars As New List(Of CommandBar)
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return m_bars.Count
-            End Get
-        End Property
-
         ''' <summary>A bar by its 1-based place or by its name.</summary>
         Default Public ReadOnly Property Item(ByVal Index As Object) As CommandBar
             Get
