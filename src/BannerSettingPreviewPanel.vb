@@ -252,6 +252,7 @@ Imports System.ComponentModel
         ' The previous frame is overdrawn in white before the current one is drawn.
         e.Graphics.DrawRectangle(Pens.White, prevRect)
         e.Graphics.DrawRectangle(CurrentFrame, DrRec)
+        CurrentFrame.Dispose()
         prevRect = DrRec
     End Sub
 

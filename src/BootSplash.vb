@@ -301,6 +301,7 @@ Partial Friend NotInheritable Class BootSplash
                               -CType(thickness / 2, Integer))
             e.Graphics.DrawRectangle(pen, rectangle)
         End If
+        pen.Dispose()
 
     End Sub
 

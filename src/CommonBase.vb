@@ -1436,6 +1436,10 @@ Friend MustInherit Class CommonBase
     ''' </summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         WaitDlg.Dispose()
+        FinWaitDlg.Dispose()
+        DlgParent = Nothing
+        m_PrintSettingsBK.Dispose()
+        m_PrintSettingsSrc.Dispose()
         SDKSetting.Dispose()
         SDKSetting = Nothing
         m_instance = Nothing

@@ -1378,6 +1378,8 @@ Partial Friend Class CommonExcel
 			m_curTM = curSheet.PageSetup.TopMargin
 			m_curRM = curSheet.PageSetup.RightMargin
 			m_curBM = curSheet.PageSetup.BottomMargin
+			m_curHM = curSheet.PageSetup.HeaderMargin
+			m_curFM = curSheet.PageSetup.FooterMargin
 			m_curLeftHeader = curSheet.PageSetup.LeftHeader
 			m_curRightHeader = curSheet.PageSetup.RightHeader
 			m_curCenterHeader = curSheet.PageSetup.CenterHeader
@@ -2273,8 +2275,8 @@ RestoreCalc:
 			End If
 
 			minPages = Math.Min(hPages, vPages)
-			marginW = Math.Max(CInt(Math.Truncate(LeftMargin + RightMargin) * 100), SDKSetting.DrvMarginSize.Width)
-			marginH = Math.Max(CInt(TopMargin + BottomMargin) * 100, SDKSetting.DrvMarginSize.Height)
+			marginW = Math.Max(CInt((LeftMargin + RightMargin) * 100), SDKSetting.DrvMarginSize.Width)
+			marginH = Math.Max(CInt((TopMargin + BottomMargin) * 100), SDKSetting.DrvMarginSize.Height)
 			Dim zoom As Integer
 			areaSize = New System.Drawing.Size(baseSize.Width - marginW, baseSize.Height - marginH)
 			scaledSize = New System.Drawing.Size(CInt(areaSize.Width * hPages / minPages), CInt(areaSize.Height * vPages / minPages))
@@ -2747,7 +2749,7 @@ RestoreCalc:
 					newSize.Width = m_pSwapHeight
 					newSize.Width = Math.Min(newSize.Width, SDKSetting.DrvUDPMaxSize.Width)
 					newSize.Width = Math.Max(newSize.Width, SDKSetting.DrvUDPMinSize.Width)
-					newSize.Height = CInt(Int((newSize.Width - SDKSetting.DrvMarginSize.Width) * (SDKSetting.DrvUDPMaxSize.Height - SDKSetting.DrvMarginSize.Height) / (SDKSetting.DrvUDPMaxSize.Width - SDKSetting.DrvMarginSize.Width)))
+					newSize.Height = CInt(Int(CLng(newSize.Width - SDKSetting.DrvMarginSize.Width) * (SDKSetting.DrvUDPMaxSize.Height - SDKSetting.DrvMarginSize.Height) / (SDKSetting.DrvUDPMaxSize.Width - SDKSetting.DrvMarginSize.Width)))
 					SDKSetting.PS_InPaperWidth = newSize.Width
 					SDKSetting.PS_InPaperHeight = newSize.Height
 				Else

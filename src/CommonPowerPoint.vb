@@ -328,7 +328,7 @@ Friend Class CommonPowerPoint
                 ' Example: page 2000x1000, minimum 3000x1500, no margin gives ratio 1.5 and a
                 ' 3000x1500 result.
                 ratio = Math.Max(moniWidthMinRatio, moniHeightMinRatio)
-                drvDestPageSize.Width = SDKSetting.DrvUDPMinSize.Width - marginSize.Width
+                drvDestPageSize.Width = Math.Max(SDKSetting.DrvUDPMinSize.Width - marginSize.Width, Math.Truncate(drvPageSize.Width * ratio))
                 drvDestPageSize.Height = Math.Truncate(drvPageSize.Height * ratio)
             ElseIf (drvJobSize.Height < SDKSetting.DrvUDPMinSize.Height) Then
                 ratio = Math.Max(moniWidthMinRatio, moniHeightMinRatio)

@@ -130,7 +130,7 @@ Friend Class CommonWord
     Public Overrides Property SrcPaperSize(Optional ByVal _orientation As ORIENTATION = ORIENTATION.PORTRAIT) As Size
         Get
             Dim h, w As Single
-            With m_appliObj.ActiveDocument
+            With ActiveDocument
                 ' With no sections, the document-level page setup is used; otherwise only the
                 ' first section is read.
                 If .Sections.Count = 0 Then
@@ -150,7 +150,7 @@ Friend Class CommonWord
 
         Set(ByVal Value As Size)
             ''突き合わせは「プリンタ」単位で行なう
-            With m_appliObj.ActiveDocument
+            With ActiveDocument
                 ' The target printer is selected before the page setup changes, so the custom size
                 ' and margins are matched against that printer's paper list.
                 ActivePrinter = TargetPrinter       'バグ修正No.528 '2011/09/13
@@ -187,7 +187,7 @@ Friend Class CommonWord
 
     Public Overrides Property Orientation() As ORIENTATION
         Get
-            With m_appliObj.ActiveDocument
+            With ActiveDocument
                 ' Only the first section decides the orientation that is reported.
                 If .Sections.First.PageSetup.Orientation = Word.WdOrientation.wdOrientPortrait Then
                     Return ORIENTATION.PORTRAIT
@@ -197,7 +197,7 @@ Friend Class CommonWord
             End With
         End Get
         Set(ByVal Value As ORIENTATION)
-            With m_appliObj.ActiveDocument
+            With ActiveDocument
                 If ORIENTATION.PORTRAIT = Value Then
                     ' The setter applies to the whole document's page setup, not to each section
                     ' separately.
@@ -229,7 +229,7 @@ Friend Class CommonWord
     '//2011/08/31 7.10.0000 Offset Size - Net対応 <<<
 
     Public Overrides Function IsMultiPageLayoutInRange() As Boolean
-        With m_appliObj.ActiveDocument
+        With ActiveDocument
             ' A document with a single section never counts as a multi-layout range.
             If 1 >= .Sections.Count Then
                 ''文書単位
@@ -384,10 +384,12 @@ Friend Class CommonWord
                     trayIdx += 1
                 Next
             End With
-            ' Clearing the lists lets the next SetAppli take a fresh backup.
+        Catch e As Exception
+        Finally
+            ' Clearing the lists lets the next SetAppli take a fresh backup, also after a failed
+            ' restore.
             m_FirstTrayBackupDic = Nothing
             m_OthersTrayBackupDic = Nothing
-        Catch e As Exception
         End Try
         Return MyBase.ResetSettings()
     End Function

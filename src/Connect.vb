@@ -672,11 +672,16 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
                 '==private============================================================
                 m_commonObj.LockActiveDocument()
 
-                Dim dlgResult As DialogResult = ShowPrintWizardDlg()
+                ' A failed wizard or relisting ends as a cancel: the document is unlocked and the
+                ' settings are restored before its error is shown.
+                Dim dlgResult As DialogResult = DialogResult.Cancel
+                Try
+                    dlgResult = ShowPrintWizardDlg()
+                Finally
+                    m_commonObj.UnlockActiveDocument()
 
-                m_commonObj.UnlockActiveDocument()
-
-                m_commonObj.PrintSettingEnd(dlgResult = DialogResult.Cancel)
+                    m_commonObj.PrintSettingEnd(dlgResult = DialogResult.Cancel)
+                End Try
 
                 '====================================================================
             End If
@@ -805,18 +810,21 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
             bannerPrintWiz = Nothing
 
 
-            If dlgResult = DialogResult.No Then
-                'Printing process was interrupted because the printer was deleted.
-                '  to Select Printer. call ListingPrinter by Dlg PrinterSetting
-                ListingPrinter()
+            Try
+                If dlgResult = DialogResult.No Then
+                    'Printing process was interrupted because the printer was deleted.
+                    '  to Select Printer. call ListingPrinter by Dlg PrinterSetting
+                    ListingPrinter()
 
-            End If
+                End If
 
-            ' Runs for every result, including No after relisting.
-            m_commonObj.PrintSettingEnd(dlgResult = DialogResult.Cancel)
+            Finally
+                ' Runs for every result, including No after relisting, and when relisting fails.
+                m_commonObj.PrintSettingEnd(dlgResult = DialogResult.Cancel)
 
 
-            CommonBase.SetFocusToApp()
+                CommonBase.SetFocusToApp()
+            End Try
             '==========================================================================================
 
         Catch ex As ExceptionBase

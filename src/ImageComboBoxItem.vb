@@ -58,10 +58,12 @@ Partial Friend Class ImageComboBoxItem
 
         If _enabled Then
             g.DrawImage(Me.colorImage, imageBounds)
-            g.DrawString(Me.Text, Me.Label_Text.Font, New SolidBrush(e.ForeColor), textPoint)
+            Using textBrush As New SolidBrush(e.ForeColor)
+                g.DrawString(Me.Text, Me.Label_Text.Font, textBrush, textPoint)
+            End Using
         Else
             g.DrawImage(Me.grayImage, imageBounds)
-            g.DrawString(Me.Text, Me.Label_Text.Font, New SolidBrush(SystemColors.GrayText), textPoint)
+            g.DrawString(Me.Text, Me.Label_Text.Font, SystemBrushes.GrayText, textPoint)
         End If
 
     End Sub

@@ -39,7 +39,10 @@ Friend Class RCControlPainter
         Dim path As New GraphicsPath()
         path.AddPolygon(addPoints)
         ' The region clips both painting and mouse hits to the octagon.
+        Dim oldRegion As Region = rcControl.Region
         rcControl.Region = New Region(path)
+        If oldRegion IsNot Nothing Then oldRegion.Dispose()
+        path.Dispose()
 
     End Sub
 #End Region
@@ -77,6 +80,7 @@ Friend Class RCControlPainter
         'Pen の半分幅が内部に入り込まない様に指定
         pen.Alignment = PenAlignment.Outset
         g.DrawPolygon(pen, points)
+        pen.Dispose()
 
         ' The dotted focus outline reuses the border points, so it follows the same cut corners.
         If rcControl.RequiredDrawFocus Then
@@ -86,6 +90,7 @@ Friend Class RCControlPainter
             focusBorder.LineJoin = LineJoin.Round
             pevent.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.Default
             pevent.Graphics.DrawPolygon(focusBorder, points)
+            focusBorder.Dispose()
         End If
 
     End Sub

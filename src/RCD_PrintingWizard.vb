@@ -399,6 +399,8 @@ Partial Friend Class RCD_PrintingWizard
             Me.RCBTN_Close.Enabled = True
             Me.RCBTN_Cancel.Enabled = True
             m_psControls.Enabled = True
+            Me.Enabled = True
+            m_comObj.WaitDlg.CloseDialog()
             Throw New ExceptionAlreadyError
         End Try
 
@@ -1415,6 +1417,7 @@ Partial Friend Class RCD_PrintingWizard
 
             myPen.DashPattern = dashValues
             e.Graphics.DrawLine(myPen, 0, 0, Me.RCPV_CutLine.Width, 0)
+            myPen.Dispose()
 
         Catch ex As ExceptionBase
             ex.ShowErrMsgBox()
@@ -1479,6 +1482,7 @@ Partial Friend Class RCD_PrintingWizard
 
             dlg = New RCD_PRINTBINDING(m_comObj)
             dlg.ShowDialog()
+            dlg.Dispose()
             Me.ChangePreviewImageBinding()
 
         Catch ex As Exception
@@ -1562,6 +1566,7 @@ Partial Friend Class RCD_PrintingWizard
 
             dlg = New RCD_AddRegistSetting(m_comObj)
             dlg.ShowDialog()
+            dlg.Dispose()
 
         Catch ex As ExceptionBase
             ex.ShowErrMsgBox()

@@ -280,7 +280,9 @@ Friend Class SDKPrintSettings
         Dim i As Integer = 0
         Dim mediaTypeCount As UInt32
 
-        SDKObj.GetMediaTypeExCount(mediaTypeCount)
+        If Not SDKObj.GetMediaTypeExCount(mediaTypeCount) Then
+            Return False
+        End If
 
         Dim last As Integer = CInt(mediaTypeCount - 1)
 
@@ -911,7 +913,7 @@ Friend Class SDKPrintSettings
     Sub Dispose() Implements System.IDisposable.Dispose
         ' After this SDKObj is Nothing, so every member that calls the SDK then throws
         ' NullReferenceException.
-        If System.Runtime.InteropServices.Marshal.IsComObject(SDKObj) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(SDKObj)
+        If SDKObj IsNot Nothing AndAlso System.Runtime.InteropServices.Marshal.IsComObject(SDKObj) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(SDKObj)
         SDKObj = Nothing
     End Sub
 

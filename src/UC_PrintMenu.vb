@@ -91,7 +91,9 @@ Friend Class UC_PrintMenu
             ' borderless phase.
             If (False = surpressConfirm) Then
                 Dim noMarginInfo As NoMarginInfo = New NoMarginInfo(m_comObj)
-                Select Case noMarginInfo.ShowDialog()
+                Dim infoResult As DialogResult = noMarginInfo.ShowDialog()
+                noMarginInfo.Dispose()
+                Select Case infoResult
                     Case DialogResult.Retry
                         'OK処理
                     Case DialogResult.Ignore

@@ -298,7 +298,7 @@ Friend Class UC_PrintSettings
         Catch ex As Exception
             Dim LpsEx As ExceptionCriticalError = New ExceptionCriticalError(ex)
             LpsEx.ShowErrMsgBox()
-            m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.OK
+            m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         End Try
     End Sub

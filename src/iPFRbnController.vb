@@ -206,8 +206,11 @@ Friend Class iPFRbnController
             ' target printer.
             If strItem = My.Resources.Resource.RCSTR_TB_CmbItem_SearchPrinter Then
                 m_commonInst.SetCursorBusy()
-                m_connectInst.ListingPrinter()
-                m_commonInst.SetCursorIdle()
+                Try
+                    m_connectInst.ListingPrinter()
+                Finally
+                    m_commonInst.SetCursorIdle()
+                End Try
             Else
                 m_commonInst.TargetPrinter = strItem
             End If
@@ -674,5 +677,17 @@ Friend Class RibbonControls
         MyBase.Add(name, ctrlInstance)
         ctrlInstance.Parent = Me.m_parent
     End Sub
+
+    ''' <summary>
+    ''' A name that is not registered gives Nothing, which the ribbon callbacks answer with their
+    ''' neutral values.
+    ''' </summary>
+    Default Public Shadows ReadOnly Property Item(ByVal name As String) As RibbonControl
+        Get
+            Dim ctrlInstance As RibbonControl = Nothing
+            Me.TryGetValue(name, ctrlInstance)
+            Return ctrlInstance
+        End Get
+    End Property
 End Class
 #End Region

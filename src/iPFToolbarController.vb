@@ -241,7 +241,7 @@ Friend Class iPFToolbarController
             End If
         End If
 
-        Dim ctrlsPopup As Office.CommandBarControls = m_menuIPFMenu.Controls
+        Dim ctrlsPopup As Office.CommandBarControls = If(Nothing Is m_menuIPFMenu, Nothing, m_menuIPFMenu.Controls)
 		If (Not (Nothing Is m_btmMenuEnvironmentalSetting)) Then
 			Dim cmdBarCtrl As Office.CommandBarControl = FindCmdBarControl(ctrlsPopup, iPFToolbarController.INFOMENU_ENVSET)
 			If (Not (Nothing Is cmdBarCtrl)) Then
@@ -263,15 +263,16 @@ Friend Class iPFToolbarController
             End If
         End If
 
-        If Marshal.IsComObject(ctrlsPopup) Then Marshal.ReleaseComObject(ctrlsPopup)
+        If (Not (Nothing Is ctrlsPopup)) AndAlso Marshal.IsComObject(ctrlsPopup) Then Marshal.ReleaseComObject(ctrlsPopup)
         If Marshal.IsComObject(ctrls) Then Marshal.ReleaseComObject(ctrls)
     End Sub
 
     ''' <summary>
     ''' Stores the bar's current layout. If construction failed, visibility is stored as True so the
-    ''' bar is shown next time.
+    ''' bar is shown next time; with no bar at all there is nothing to store.
     ''' </summary>
     Public Sub RegPos()
+        If (Nothing Is m_commandBar) Then Exit Sub
         Dim visible As Boolean
         If (m_toolBarConstructedCorrectly) Then
             visible = m_commandBar.Visible
@@ -575,8 +576,11 @@ Friend Class iPFToolbarController
         ' a printer.
         If (Ctrl.Text = My.Resources.Resource.RCSTR_TB_CmbItem_SearchPrinter) Then
             m_commonObj.SetCursorBusy()
-            m_connectObj.ListingPrinter()
-            m_commonObj.SetCursorIdle()
+            Try
+                m_connectObj.ListingPrinter()
+            Finally
+                m_commonObj.SetCursorIdle()
+            End Try
         End If
     End Sub
 

@@ -219,6 +219,26 @@ Public Class ExcelPrintWizardTests
             ' Fitted 1:1 to the 609.6 mm roll, the wide binding (25 mm) lengthens the paper.
             Dim measured As SDKPrintSettings = CommonBase.Instance.SDKSetting
             Assert.Equal(New Size(measured.PS_InPaperWidth, measured.PS_InPaperHeight + 250), PaperOf(Printed(log)))
+            session.Close()
+
+            ' A sheet with a header, bound at the left: its header margin is left as it was.
+            session = StartExcel("RollPrinter24")
+            Dim headerMargin As Double = Sheet(session).PageSetup.HeaderMargin
+            Sheet(session).PageSetup.CenterHeader = "Title"
+            log = Run(session, New ModalDriver().OnForm(Of RCD_PrintingWizard)(
+                Sub(w)
+                    Choose(w, True)
+                    w.RCBTN_BINDING.PerformClick()
+                    w.RCBTN_Next.PerformClick()
+                    w.RCBTN_Print.PerformClick()
+                End Sub).OnForm(Of RCD_PRINTBINDING)(
+                Sub(d)
+                    d.CHKBOX_BINDING.Checked = True
+                    d.m_imgCombo.SelectedIndex = 0
+                    d.OK_Button.PerformClick()
+                End Sub).OnMessage("Yes"))
+            Printed(log)
+            Assert.Equal(headerMargin, Sheet(session).PageSetup.HeaderMargin)
         Finally
             session.Close()
             Options.UseXLRapidAnalysis = True
@@ -307,6 +327,32 @@ Public Class ExcelPrintWizardTests
         Finally
             session.Close()
         End Try
+
+        ' The printer deleted while the wizard is open, and no supported printer left to list: the
+        ' sheet is as it was and nothing prints.
+        WithQueue("RollPrinter44Spare",
+            Sub()
+                session = StartExcel("RollPrinter44Spare")
+                Try
+                    Dim before As String = PageSetupText(Sheet(session))
+                    Dim drv As ModalDriver = New ModalDriver().OnForm(Of RCD_PrintingWizard)(
+                        Sub(w)
+                            Choose(w, True)
+                            w.RCBTN_Next.PerformClick()
+                            Process.Start("lpadmin", "-x RollPrinter44Spare").WaitForExit()
+                            For Each driver As String In {"Roll Printer 24 Driver", "Roll Printer 44 Driver"}
+                                Microsoft.Win32.Registry.LocalMachine.CreateSubKey(DriverKey & "\" & driver & "\iPF PrintPlug-In").SetValue("SupportVersion", 9999)
+                            Next
+                            w.RCBTN_Print.PerformClick()
+                        End Sub).OnMessage("OK").OnMessage("OK")
+                    Assert.DoesNotContain(Run(session, drv), Function(l) l.StartsWith("Excel"))
+                    Assert.Equal(New String() {Global.OfficeToolbar.My.Resources.Resource.ERR_PrinterNotFound, Global.OfficeToolbar.My.Resources.Resource.ERR_iPFPrinterNotFound}, drv.Messages.ToArray())
+                    Assert.Equal(before, PageSetupText(Sheet(session)))
+                Finally
+                    Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(DriverKey, False)
+                    session.Close()
+                End Try
+            End Sub)
 
         ' The data file's model of this queue has its roll unit switched off.
         WithQueue("RollPrinter36",

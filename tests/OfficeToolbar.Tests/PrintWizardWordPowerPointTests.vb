@@ -171,6 +171,26 @@ Public Class PrintWizardWordPowerPointTests
                 Assert.Empty(messages)
             Next
 
+            ' A long document made active while the wizard is open: the job's document is the one
+            ' measured (no warning) and printed.
+            Dim app As Word.Application = CType(session.Application, Word.Application)
+            Dim jobDoc As Word.Document = app.ActiveDocument
+            Using drv As New ModalDriver()
+                drv.OnForm(Of RCD_PrintingWizard)(Sub(w)
+                                                      Dim other As Word.Document = app.Documents.Open(NewDocument("word"))
+                                                      other.PageSetup.PageHeight = other.PageSetup.PageWidth * 3
+                                                      MenuButton(w, Function(m) m.RCBTN_LayoutPrint).PerformClick()
+                                                      LayoutPage(w).RCLV_Layout.Items(0).Selected = True
+                                                      w.RCBTN_Next.PerformClick()
+                                                      w.RCBTN_Print.PerformClick()
+                                                  End Sub).OnMessage("OK")
+                Dim lines As List(Of String) = PrintLogOf(Sub() session.Click("btn_printWiz"))
+                Assert.Empty(drv.Messages)
+                Assert.Equal(2, lines.Count)
+                Assert.Contains(vbTab & "document=" & jobDoc.Name & vbTab, lines(1))
+            End Using
+            jobDoc.Activate()
+
             ' A page more than twice as long as it is wide: 2-up warns at Next, then prints.
             Dim page As Word.PageSetup = CType(session.Application, Word.Application).ActiveDocument.Sections.First.PageSetup
             page.PageHeight = page.PageWidth * 3
@@ -236,6 +256,37 @@ Public Class PrintWizardWordPowerPointTests
 #Region "Rules"
 
     <Fact>
+    Public Sub PapersHeldByAnotherRunOfTheAddInAreReportedAndTheWizardStaysUsable()
+        Dim session As HostSession = StartWith3Pages("powerpoint")
+        Try
+            ChoosePrinter(session, "RollPrinter24")
+            ' Another process still holds the driver's temporary papers.
+            Dim held As String = PlugInKey & "\TempUserSize\Roll Printer 24 Driver"
+            Microsoft.Win32.Registry.CurrentUser.CreateSubKey(held).SetValue("ProcessId", Process.GetCurrentProcess().Id + 1, Microsoft.Win32.RegistryValueKind.DWord)
+            Dim usable As Boolean = False
+            Dim messages As String() = Nothing
+            Dim lines As List(Of String) = PrintWith(session, Sub(w)
+                                                                  MenuButton(w, Function(m) m.RCBTN_LargePrint).PerformClick()
+                                                                  w.RCBTN_Next.PerformClick()
+                                                                  Using drv As New ModalDriver()
+                                                                      drv.OnMessage("OK")
+                                                                      w.RCBTN_Print.PerformClick()
+                                                                      messages = drv.Messages.ToArray()
+                                                                  End Using
+                                                                  usable = w.Enabled AndAlso w.Visible AndAlso w.RCBTN_Print.Enabled
+                                                                  If Not usable Then w.DialogResult = DialogResult.Cancel : Return
+                                                                  Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(held)
+                                                                  w.RCBTN_Print.PerformClick()
+                                                              End Sub)
+            Assert.Equal(New String() {Global.OfficeToolbar.My.Resources.Resource.ERR_Already}, messages)
+            Assert.True(usable, "the wizard is open and can be used again")
+            Assert.Equal(2, lines.Count)
+        Finally
+            session.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BorderlessNoticeClosesTheWizardOnCancelAndKeepsItsNeverShowChoice()
         Options.ShowNMInfo = True
         Dim session As HostSession = StartHost("powerpoint", 16)
@@ -280,6 +331,10 @@ Public Class PrintWizardWordPowerPointTests
             Assert.Equal(New Size(2030, 2634), ppt.PPTSlideSizeToDrvInPaperSize(False))
             ' Borderless, without margins: raised to 2030 wide.
             Assert.Equal(New Size(2030, 2708), ppt.PPTSlideSizeToDrvInPaperSize(True))
+            ' A 4 x 3.47 in slide, 881 x 1016 across, is short of the minimum height more than of
+            ' the width: both sides grow by 2480 / 1016, and the page keeps its shape.
+            slide.SlideWidth = 288 : slide.SlideHeight = 250
+            Assert.Equal(New Size(2250, 2540), ppt.PPTSlideSizeToDrvInPaperSize(False))
             ' A slide 12347 x 14111 across: the page is lowered to 11076 wide.
             slide.SlideWidth = 4000 : slide.SlideHeight = 3500
             Assert.Equal(New Size(11176, 12718), ppt.PPTSlideSizeToDrvInPaperSize(False))

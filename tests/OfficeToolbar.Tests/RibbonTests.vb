@@ -3,9 +3,6 @@ Imports Microsoft.Win32
 ''' <summary>The ribbon start in the host, the printer list and choice, and the shutdown.</summary>
 Public Class RibbonTests
 
-    ''' <summary>Where the printer driver keeps its locale and each driver's supported add-in version.</summary>
-    Private Const DriverKey As String = "SOFTWARE\Selnevel\GARO1"
-
     <Fact>
     Public Sub RibbonListsTheSupportedPrintersWithTheSearchEntryLastInEachProgram()
         For Each program As String In {"excel", "word", "powerpoint"}
@@ -114,6 +111,43 @@ Public Class RibbonTests
         AddInOf(session).GaroPrinterSelectedIndex = 1
         session.Close()
         Assert.Equal(stored, Registry.CurrentUser.OpenSubKey(PlugInKey).GetValue("LastSelectionWD"))
+    End Sub
+
+    ''' <summary>A control of the ribbon that the add-in has not registered: its Excel print menu.</summary>
+    Private Class UnregisteredControl
+        Implements IRibbonControl
+
+        Public ReadOnly Property Id() As String Implements IRibbonControl.Id
+            Get
+                Return iPFRbnController.RBNMENU_PRINTWIZ
+            End Get
+        End Property
+
+        Public ReadOnly Property Context() As Object Implements IRibbonControl.Context
+            Get
+                Return Nothing
+            End Get
+        End Property
+
+        Public ReadOnly Property Tag() As String Implements IRibbonControl.Tag
+            Get
+                Return ""
+            End Get
+        End Property
+    End Class
+
+    <Fact>
+    Public Sub ACallbackForAControlTheAddInDoesNotHoldGetsANeutralAnswer()
+        Dim session As HostSession = StartHost("excel", 16)
+        Try
+            Dim addIn As ConnectMain = AddInOf(session)
+            Dim control As New UnregisteredControl()
+            Assert.Equal("", addIn.OnRbn_GetLabel(control))
+            Assert.False(addIn.OnRbn_GetEnabled(control))
+            Assert.Equal(0, addIn.OnRbn_GetItemCount(control))
+        Finally
+            session.Close()
+        End Try
     End Sub
 
     <Fact>

@@ -8,6 +8,8 @@ Friend Module TestHost
 
     Public Const PlugInKey As String = "Software\Selnevel\iPF PrintPlug-In"
     Public Const SearchEntry As String = "Search for printers..."
+    ''' <summary>Where the printer driver keeps its locale and each driver's supported add-in version.</summary>
+    Public Const DriverKey As String = "SOFTWARE\Selnevel\GARO1"
 
     ''' <summary>A new document for the program: a CSV sheet for Excel, a text file otherwise.</summary>
     Public Function NewDocument(ByVal program As String) As String
