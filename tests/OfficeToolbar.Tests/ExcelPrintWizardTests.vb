@@ -417,7 +417,7 @@ Public Class ExcelPrintWizardTests
         Options.UseXLRapidAnalysis = False
         Try
             ' rows, columns, top and bottom margin (pt), landscape expected
-            For Each c As Integer() In {New Integer() {60, 12, 54, 0}, New Integer() {60, 12, 144, 0}, New Integer() {20, 60, 54, 1}, New Integer() {200, 40, 54, 0}}
+            For Each c As Integer() In {New Integer() {60, 12, 54, 0}, New Integer() {60, 12, 144, 0}, New Integer() {20, 60, 54, 1}, New Integer() {200, 40, 54, 0}, New Integer() {10, 12, 54, 1}}
                 Dim session As HostSession = StartExcel("RollPrinter24", c(0), c(1))
                 Try
                     Dim p As Excel.PageSetup = Sheet(session).PageSetup
@@ -437,6 +437,12 @@ Public Class ExcelPrintWizardTests
                             Assert.InRange(c(0) * 15 * zoom * toMm10, 0, down - (p.TopMargin + p.BottomMargin) * toMm10)
                             ' Past the widest paper (609.6 mm) the sheet is zoomed out onto it.
                             Assert.Equal(across = 6096, zoom < 1)
+                            If c(0) = 10 Then
+                                ' Small data, four pages across at 400 %: four printable widths of the
+                                ' smallest paper (254 mm) and the sheet's margins.
+                                Dim marginAcross As Double = (p.LeftMargin + p.RightMargin) * toMm10
+                                Assert.InRange(across - marginAcross, 4 * (2540 - marginAcross) - 2, 4 * (2540 - marginAcross) + 2)
+                            End If
                         End Sub)
                 Finally
                     session.Close()

@@ -13,7 +13,9 @@ Friend Class ModalDriver
     Private ReadOnly m_steps As New List(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
     Private m_busy As Boolean
     Private ReadOnly m_seen As New HashSet(Of Form)
-    Private ReadOnly m_giveUpAt As Date = Date.Now.AddSeconds(60)
+    Private m_giveUpAt As Date = Date.Now.AddSeconds(60)
+    ''' <summary>The first exception of a step (a failed assert), raised again at Dispose.</summary>
+    Private m_failure As Exception
 
     ''' <summary>The texts of the message boxes answered, in order.</summary>
     Public ReadOnly Messages As New List(Of String)
@@ -86,7 +88,7 @@ Friend Class ModalDriver
                 If stepNow.Key.Invoke(f) Then
                     m_steps.RemoveAt(0)
                     ' Posted, so that a window the step opens is answered by the next ticks.
-                    f.BeginInvoke(New Action(Sub() stepNow.Value.Invoke(f)))
+                    f.BeginInvoke(New Action(Sub() RunStep(stepNow.Value, f)))
                     Return
                 End If
             Next
@@ -95,9 +97,21 @@ Friend Class ModalDriver
         End Try
     End Sub
 
+    ''' <summary>A step that fails ends the run: the open windows are closed at the next tick.</summary>
+    Private Sub RunStep(ByVal act As Action(Of Form), ByVal f As Form)
+        Try
+            act(f)
+        Catch ex As Exception
+            If m_failure Is Nothing Then m_failure = ex
+            m_steps.Clear()
+            m_giveUpAt = Date.Now
+        End Try
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         m_timer.Stop()
         m_timer.Dispose()
+        If m_failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException("A step failed: " & m_failure.ToString())
     End Sub
 
 End Class
