@@ -398,6 +398,7 @@ Partial Friend Class RCD_PrintingWizard
             Me.RCBTN_Print.Enabled = True
             Me.RCBTN_Close.Enabled = True
             Me.RCBTN_Cancel.Enabled = True
+            Me.RCBTN_AddPreset.Enabled = (m_WizardState <> PW_STATE.PW_STATE_PRESET)
             m_psControls.Enabled = True
             Me.Enabled = True
             m_comObj.WaitDlg.CloseDialog()

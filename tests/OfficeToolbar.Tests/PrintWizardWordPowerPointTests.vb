@@ -273,7 +273,7 @@ Public Class PrintWizardWordPowerPointTests
                                                                       w.RCBTN_Print.PerformClick()
                                                                       messages = drv.Messages.ToArray()
                                                                   End Using
-                                                                  usable = w.Enabled AndAlso w.Visible AndAlso w.RCBTN_Print.Enabled
+                                                                  usable = w.Enabled AndAlso w.Visible AndAlso w.RCBTN_Print.Enabled AndAlso w.RCBTN_AddPreset.Enabled
                                                                   If Not usable Then w.DialogResult = DialogResult.Cancel : Return
                                                                   Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(held)
                                                                   w.RCBTN_Print.PerformClick()
