@@ -340,9 +340,7 @@ Public Class ExcelPrintWizardTests
                             Choose(w, True)
                             w.RCBTN_Next.PerformClick()
                             Process.Start("lpadmin", "-x RollPrinter44Spare").WaitForExit()
-                            For Each driver As String In {"Roll Printer 24 Driver", "Roll Printer 44 Driver"}
-                                Microsoft.Win32.Registry.LocalMachine.CreateSubKey(DriverKey & "\" & driver & "\iPF PrintPlug-In").SetValue("SupportVersion", 9999)
-                            Next
+                            MakeEveryDriverUnsupported()
                             w.RCBTN_Print.PerformClick()
                         End Sub).OnMessage("OK").OnMessage("OK")
                     Assert.DoesNotContain(Run(session, drv), Function(l) l.StartsWith("Excel"))

@@ -38,14 +38,7 @@ Public Class RibbonTests
 
     <Fact>
     Public Sub WithNoSupportedPrinterTheMessageShowsAndTheControlsAreDisabled()
-        ' Each driver asks for an add-in version above this one, so no printer is supported.
-        Dim sdk As New LPSDKControllerLib.Controller()
-        For Each printer As String In Drawing.Printing.PrinterSettings.InstalledPrinters
-            Dim driver As String = ""
-            If sdk.FriendlyNameToDriverName(printer, driver) Then
-                Registry.LocalMachine.CreateSubKey(DriverKey & "\" & driver & "\iPF PrintPlug-In").SetValue("SupportVersion", 9999)
-            End If
-        Next
+        MakeEveryDriverUnsupported()
         Dim session As HostSession = Nothing
         Try
             Using drv As New ModalDriver()

@@ -39,6 +39,20 @@ Friend Module TestHost
         Options.IsShowWaitingDlg = False
     End Sub
 
+    ''' <summary>
+    ''' Each installed printer's driver asks for an add-in version above this one, so no printer
+    ''' is supported; DriverKey is deleted to undo it.
+    ''' </summary>
+    Public Sub MakeEveryDriverUnsupported()
+        Dim sdk As New LPSDKControllerLib.Controller()
+        For Each printer As String In Drawing.Printing.PrinterSettings.InstalledPrinters
+            Dim driver As String = ""
+            If sdk.FriendlyNameToDriverName(printer, driver) Then
+                Registry.LocalMachine.CreateSubKey(DriverKey & "\" & driver & "\iPF PrintPlug-In").SetValue("SupportVersion", 9999)
+            End If
+        Next
+    End Sub
+
     ''' <summary>Starts the add-in in the program's stand-in host, after a clean store.</summary>
     Public Function StartHost(ByVal program As String, ByVal version As Integer) As HostSession
         ResetStore()
