@@ -1,10 +1,6 @@
 Imports System.Runtime.InteropServices
 Imports System.Drawing
 
-Imports OfficeToolbar.CmnConstants
-Imports OfficeToolbar.CmnConstManage
-Imports OfficeToolbar.CmnConstRegistry
-
 <System.Runtime.InteropServices.ComVisibleAttribute(False)> _
 Friend Class CommonPowerPoint
     Inherits CommonBase

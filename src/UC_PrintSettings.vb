@@ -1,7 +1,6 @@
 Imports System.Windows.Forms
 Imports System.Runtime.InteropServices
 
-Imports Common
 
 ''' <summary>
 ''' 個人印刷設定ダイアログクラス

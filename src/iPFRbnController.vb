@@ -1,6 +1,5 @@
 Option Strict On
 Option Explicit On
-Imports iPFCommon
 Imports System.Runtime.InteropServices
 
 ''' <summary>

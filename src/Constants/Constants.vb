@@ -1,7 +1,6 @@
 Option Strict On
 Option Explicit On
 Imports System.Runtime.InteropServices
-Imports PFAddin_COMMON.CommonBase
 
 
 
