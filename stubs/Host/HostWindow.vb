@@ -256,8 +256,7 @@ Public Class HostWindow
             combo.SelectedIndex = If(sel >= 0 AndAlso sel < combo.Items.Count, sel, -1)
         Else
             item.Text = label.Replace(vbCr, "")
-            Dim img As Image = TryCast(m_session.Image(id), Image)
-            item.Image = img
+            item.Image = TryCast(m_session.Image(id), Image)
         End If
     End Sub
 

@@ -74,7 +74,7 @@ Namespace LPSDKControllerLib
         End Function
 
         ' The custom papers of the current printer's driver.
-        Private Function Customs() As List(Of Paper)
+        Private Function CustomPapers() As List(Of Paper)
             Dim driver As String = If(m_model Is Nothing, "", m_model.@driver)
             If Not s_customPapers.ContainsKey(driver) Then s_customPapers(driver) = New List(Of Paper)
             Return s_customPapers(driver)
@@ -82,7 +82,7 @@ Namespace LPSDKControllerLib
 
         ' Custom papers first, then the standard papers of the data file.
         Private Function Papers() As IEnumerable(Of Paper)
-            Return Customs().Concat(s_data.<paper>.Select(Function(p) New Paper With {
+            Return CustomPapers().Concat(s_data.<paper>.Select(Function(p) New Paper With {
                 .Id = CUInt(p.@id), .Name = p.@name, .Width = CInt(p.@width), .Height = CInt(p.@height)}))
         End Function
 
@@ -126,16 +126,16 @@ Namespace LPSDKControllerLib
         ' the margins keep their size. False when the page or the roll leaves nothing to print.
         Private Function FitToRoll(ByRef width As Integer, ByRef height As Integer, ByVal roll As Integer,
                                    ByVal noMargin As Boolean, ByVal rollOver As Boolean) As Boolean
-            Dim mW As Integer = If(noMargin, 0, UserPaper("marginWidth"))
-            Dim mH As Integer = If(noMargin, 0, UserPaper("marginHeight"))
-            If width <= mW OrElse height <= mH Then Return False
+            Dim marginW As Integer = If(noMargin, 0, UserPaper("marginWidth"))
+            Dim marginH As Integer = If(noMargin, 0, UserPaper("marginHeight"))
+            If width <= marginW OrElse height <= marginH Then Return False
             If rollOver Then
-                If roll <= mH Then Return False
-                width = CInt(Math.Floor((width - mW) * CDbl(roll - mH) / (height - mH))) + mW
+                If roll <= marginH Then Return False
+                width = CInt(Math.Floor((width - marginW) * CDbl(roll - marginH) / (height - marginH))) + marginW
                 height = roll
             Else
-                If roll <= mW Then Return False
-                height = CInt(Math.Floor((height - mH) * CDbl(roll - mW) / (width - mW))) + mH
+                If roll <= marginW Then Return False
+                height = CInt(Math.Floor((height - marginH) * CDbl(roll - marginW) / (width - marginW))) + marginH
                 width = roll
             End If
             Return True
@@ -312,7 +312,7 @@ Namespace LPSDKControllerLib
             If shortSide < UserPaper("minWidth") OrElse shortSide > UserPaper("maxWidth") OrElse
                longSide < UserPaper("minHeight") OrElse longSide > UserPaper("maxHeight") Then Return False
 
-            Dim list As List(Of Paper) = Customs()
+            Dim list As List(Of Paper) = CustomPapers()
             Dim p As Paper = list.FirstOrDefault(Function(c) String.Equals(c.Name, paperName, StringComparison.OrdinalIgnoreCase))
             If p Is Nothing Then
                 Dim firstId As UInteger = CUInt(s_data.@customPaperFirstId)
@@ -327,7 +327,7 @@ Namespace LPSDKControllerLib
         ' A name that is not there is already deleted.
         Public Function DeleteCustomPaper(ByVal paperName As String) As Boolean Implements IController.DeleteCustomPaper
             If m_model Is Nothing Then Return False
-            Customs().RemoveAll(Function(c) String.Equals(c.Name, paperName, StringComparison.OrdinalIgnoreCase))
+            CustomPapers().RemoveAll(Function(c) String.Equals(c.Name, paperName, StringComparison.OrdinalIgnoreCase))
             Return True
         End Function
 
@@ -355,7 +355,7 @@ Namespace LPSDKControllerLib
             If m_model Is Nothing Then Return True
             If paperNames Is Nothing OrElse paperNames.Length < count OrElse String.IsNullOrEmpty(regPath) Then Return False
             Dim names As String() = paperNames.Take(count).ToArray()
-            Customs().RemoveAll(Function(c) names.Contains(c.Name, StringComparer.OrdinalIgnoreCase))
+            CustomPapers().RemoveAll(Function(c) names.Contains(c.Name, StringComparer.OrdinalIgnoreCase))
             Registry.CurrentUser.DeleteSubKeyTree(regPath & "\" & m_model.@driver.Replace("\", "!"), False)
             Return True
         End Function

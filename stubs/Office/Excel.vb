@@ -530,12 +530,12 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>The cells of an A1 or R1C1 address, such as "$A$1:$C$5" or "R1C1:R5C3".</summary>
         Public ReadOnly Property Range(ByVal Cell1 As Object, Optional ByVal Cell2 As Object = Nothing) As Range
             Get
-                Dim b As Integer() = ParseAddress(CStr(Cell1))
+                Dim bounds As Integer() = ParseAddress(CStr(Cell1))
                 If Cell2 IsNot Nothing Then
-                    Dim b2 As Integer() = ParseAddress(CStr(Cell2))
-                    b = New Integer() {Math.Min(b(0), b2(0)), Math.Min(b(1), b2(1)), Math.Max(b(2), b2(2)), Math.Max(b(3), b2(3))}
+                    Dim otherBounds As Integer() = ParseAddress(CStr(Cell2))
+                    bounds = New Integer() {Math.Min(bounds(0), otherBounds(0)), Math.Min(bounds(1), otherBounds(1)), Math.Max(bounds(2), otherBounds(2)), Math.Max(bounds(3), otherBounds(3))}
                 End If
-                Return New Range(Me, b(0), b(1), b(2), b(3))
+                Return New Range(Me, bounds(0), bounds(1), bounds(2), bounds(3))
             End Get
         End Property
 
@@ -588,8 +588,8 @@ Namespace Microsoft.Office.Interop.Excel
         ''' other, and a new page starts where the next one would pass the printable width or height.
         ''' </summary>
         Private Function CountBreaks(ByVal zoom As Integer, ByVal vertical As Boolean) As Integer
-            Dim b As Integer() = PrintBounds()
-            If b Is Nothing Then Return 0
+            Dim bounds As Integer() = PrintBounds()
+            If bounds Is Nothing Then Return 0
             Dim page As SizeF = m_pageSetup.PagePoints()
             Dim avail As Double
             Dim cellSize As Double
@@ -597,11 +597,11 @@ Namespace Microsoft.Office.Interop.Excel
             If vertical Then
                 avail = page.Width - m_pageSetup.LeftMargin - m_pageSetup.RightMargin
                 cellSize = ColumnWidth * zoom / 100.0
-                count = b(3) - b(1) + 1
+                count = bounds(3) - bounds(1) + 1
             Else
                 avail = page.Height - m_pageSetup.TopMargin - m_pageSetup.BottomMargin
                 cellSize = RowHeight * zoom / 100.0
-                count = b(2) - b(0) + 1
+                count = bounds(2) - bounds(0) + 1
             End If
             Dim breaks As Integer = 0
             Dim used As Double = 0
@@ -664,12 +664,12 @@ Namespace Microsoft.Office.Interop.Excel
             If ActivePrinter IsNot Nothing Then m_book.App.ActivePrinter = CStr(ActivePrinter)
             If Preview IsNot Nothing AndAlso CBool(Preview) Then Return
             If m_book.App.PrinterName = "" Then Throw ExcelErrors.Fail("No printer is installed.")
-            Dim b As Integer() = PrintBounds()
-            Dim what As String = m_name & "!" & If(b Is Nothing, "(empty)", New Range(Me, b(0), b(1), b(2), b(3)).Address())
+            Dim bounds As Integer() = PrintBounds()
+            Dim rangeText As String = m_name & "!" & If(bounds Is Nothing, "(empty)", New Range(Me, bounds(0), bounds(1), bounds(2), bounds(3)).Address())
             If From IsNot Nothing OrElse [To] IsNot Nothing Then
-                what &= " pages " & If(From Is Nothing, "1", CStr(From)) & "-" & If([To] Is Nothing, CStr(PageCount()), CStr([To]))
+                rangeText &= " pages " & If(From Is Nothing, "1", CStr(From)) & "-" & If([To] Is Nothing, CStr(PageCount()), CStr([To]))
             End If
-            m_pageSetup.Log(m_book.Name, PrintLog.Copies(Copies), what)
+            m_pageSetup.Log(m_book.Name, PrintLog.Copies(Copies), rangeText)
         End Sub
     End Class
 
@@ -808,8 +808,8 @@ Namespace Microsoft.Office.Interop.Excel
                 If String.IsNullOrEmpty(value) Then
                     m_printArea = ""
                 Else
-                    Dim b As Integer() = Worksheet.ParseAddress(value)
-                    m_printArea = Range.FormatA1(b(0), b(1), b(2), b(3))
+                    Dim bounds As Integer() = Worksheet.ParseAddress(value)
+                    m_printArea = Range.FormatA1(bounds(0), bounds(1), bounds(2), bounds(3))
                 End If
             End Set
         End Property
@@ -820,10 +820,10 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Friend Sub Log(ByVal document As String, ByVal copies As Integer, ByVal what As String)
+        Friend Sub Log(ByVal document As String, ByVal copies As Integer, ByVal rangeText As String)
             PrintLog.Write("Excel", document, m_app.PrinterName,
                            PrintLog.Paper(CInt(m_paperSize).ToString(), m_paperMm.Width, m_paperMm.Height),
-                           Orientation = XlPageOrientation.xlPortrait, copies, what)
+                           Orientation = XlPageOrientation.xlPortrait, copies, rangeText)
         End Sub
     End Class
 

@@ -208,18 +208,18 @@ Namespace Microsoft.Office.Interop.PowerPoint
                             Optional ByVal PrintToFile As String = "", Optional ByVal Copies As Integer = 0,
                             Optional ByVal Collate As MsoTriState = MsoTriState.msoCTrue)
             If m_printOptions.ActivePrinter = "" Then Throw New COMException("No printer is installed.")
-            Dim what As String
+            Dim rangeText As String
             If From <> -1 OrElse [To] <> -1 Then
-                what = If(From = -1, 1, From).ToString() & "-" & If([To] = -1, m_slides.Count, [To]).ToString()
+                rangeText = If(From = -1, 1, From).ToString() & "-" & If([To] = -1, m_slides.Count, [To]).ToString()
             ElseIf m_printOptions.RangeType = PpPrintRangeType.ppPrintCurrent Then
-                what = "1"
+                rangeText = "1"
             Else
-                what = "1-" & m_slides.Count.ToString()
+                rangeText = "1-" & m_slides.Count.ToString()
             End If
             PrintLog.Write("PowerPoint", m_name, m_printOptions.ActivePrinter,
                            PrintLog.Paper("slide", m_pageSetup.SlideWidth * 25.4 / 72.0, m_pageSetup.SlideHeight * 25.4 / 72.0),
                            m_pageSetup.SlideOrientation = MsoOrientation.msoOrientationVertical,
-                           PrintLog.Copies(Copies), what)
+                           PrintLog.Copies(Copies), rangeText)
         End Sub
     End Class
 
@@ -252,7 +252,7 @@ Namespace Microsoft.Office.Interop.PowerPoint
             End Get
             Set(ByVal value As Single)
                 m_width = value
-                FollowSize()
+                UpdateOrientationFromSize()
             End Set
         End Property
 
@@ -262,12 +262,12 @@ Namespace Microsoft.Office.Interop.PowerPoint
             End Get
             Set(ByVal value As Single)
                 m_height = value
-                FollowSize()
+                UpdateOrientationFromSize()
             End Set
         End Property
 
         ''' <summary>A slide wider than high is horizontal, a higher one vertical; a square one keeps its orientation.</summary>
-        Private Sub FollowSize()
+        Private Sub UpdateOrientationFromSize()
             If m_width > m_height Then m_orientation = MsoOrientation.msoOrientationHorizontal
             If m_height > m_width Then m_orientation = MsoOrientation.msoOrientationVertical
         End Sub

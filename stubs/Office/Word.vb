@@ -339,20 +339,20 @@ Namespace Microsoft.Office.Interop.Word
                             Optional ByVal From As Object = Nothing, Optional ByVal [To] As Object = Nothing,
                             Optional ByVal Copies As Object = Nothing)
             If m_app.PrinterName = "" Then Throw New COMException("No printer is installed.")
-            Dim what As String
+            Dim rangeText As String
             Select Case If(Range Is Nothing, WdPrintOutRange.wdPrintAllDocument, CType(CInt(Range), WdPrintOutRange))
                 Case WdPrintOutRange.wdPrintCurrentPage
                     ' The insertion point stays at the start of the document.
-                    what = "1"
+                    rangeText = "1"
                 Case WdPrintOutRange.wdPrintFromTo
-                    what = CStr(From) & "-" & CStr([To])
+                    rangeText = CStr(From) & "-" & CStr([To])
                 Case Else
-                    what = "1-" & PageCount().ToString()
+                    rangeText = "1-" & PageCount().ToString()
             End Select
             Dim ps As PageSetup = m_sections.First.PageSetup
             PrintLog.Write("Word", m_name, m_app.PrinterName,
                            PrintLog.Paper(CInt(ps.PaperSize).ToString(), m_app.PointsToMillimeters(ps.PageWidth), m_app.PointsToMillimeters(ps.PageHeight)),
-                           ps.Orientation = WdOrientation.wdOrientPortrait, PrintLog.Copies(Copies), what)
+                           ps.Orientation = WdOrientation.wdOrientPortrait, PrintLog.Copies(Copies), rangeText)
         End Sub
     End Class
 
@@ -443,7 +443,7 @@ Namespace Microsoft.Office.Interop.Word
             Return list
         End Function
 
-        Private ReadOnly Property Main() As PageSetup
+        Private ReadOnly Property FirstTarget() As PageSetup
             Get
                 Return Targets()(0)
             End Get
@@ -467,7 +467,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public Property PageWidth() As Single
             Get
-                Return Main.m_width
+                Return FirstTarget.m_width
             End Get
             Set(ByVal value As Single)
                 For Each t As PageSetup In Targets() : t.m_width = value : Next
@@ -476,7 +476,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public Property PageHeight() As Single
             Get
-                Return Main.m_height
+                Return FirstTarget.m_height
             End Get
             Set(ByVal value As Single)
                 For Each t As PageSetup In Targets() : t.m_height = value : Next
@@ -486,7 +486,7 @@ Namespace Microsoft.Office.Interop.Word
         ''' <summary>Turning the page swaps its width and height.</summary>
         Public Property Orientation() As WdOrientation
             Get
-                Return Main.m_orientation
+                Return FirstTarget.m_orientation
             End Get
             Set(ByVal value As WdOrientation)
                 For Each t As PageSetup In Targets()
@@ -527,7 +527,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public Property LeftMargin() As Single
             Get
-                Return Main.m_left
+                Return FirstTarget.m_left
             End Get
             Set(ByVal value As Single)
                 For Each t As PageSetup In Targets() : t.m_left = value : Next
@@ -536,7 +536,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public Property RightMargin() As Single
             Get
-                Return Main.m_right
+                Return FirstTarget.m_right
             End Get
             Set(ByVal value As Single)
                 For Each t As PageSetup In Targets() : t.m_right = value : Next
@@ -545,7 +545,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public Property TopMargin() As Single
             Get
-                Return Main.m_top
+                Return FirstTarget.m_top
             End Get
             Set(ByVal value As Single)
                 For Each t As PageSetup In Targets() : t.m_top = value : Next
@@ -554,7 +554,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public Property BottomMargin() As Single
             Get
-                Return Main.m_bottom
+                Return FirstTarget.m_bottom
             End Get
             Set(ByVal value As Single)
                 For Each t As PageSetup In Targets() : t.m_bottom = value : Next
@@ -563,7 +563,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public Property FirstPageTray() As WdPaperTray
             Get
-                Return Main.m_firstTray
+                Return FirstTarget.m_firstTray
             End Get
             Set(ByVal value As WdPaperTray)
                 For Each t As PageSetup In Targets() : t.m_firstTray = value : Next
@@ -572,7 +572,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public Property OtherPagesTray() As WdPaperTray
             Get
-                Return Main.m_otherTray
+                Return FirstTarget.m_otherTray
             End Get
             Set(ByVal value As WdPaperTray)
                 For Each t As PageSetup In Targets() : t.m_otherTray = value : Next

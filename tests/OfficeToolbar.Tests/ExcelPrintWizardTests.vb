@@ -39,8 +39,7 @@ Public Class ExcelPrintWizardTests
         Dim menu As UC_PrintMenuForExcel = Page(Of UC_PrintMenuForExcel)(w)
         Dim hidden As Button = If(wholeSheet, menu.RCBTN_AllPrint, menu.RCBTN_SelectPrint)
         ' The designer's button is hidden; the round-cornered one in its place takes the click.
-        Dim btn As Button = menu.Controls.OfType(Of RoundCornerButton)().Single(Function(b) b.Location = hidden.Location)
-        btn.PerformClick()
+        menu.Controls.OfType(Of RoundCornerButton)().Single(Function(b) b.Location = hidden.Location).PerformClick()
     End Sub
 
     ''' <summary>The value of key=value in a print log line.</summary>
@@ -56,7 +55,7 @@ Public Class ExcelPrintWizardTests
     End Function
 
     ''' <summary>Presses the ribbon's print wizard button while drv answers; returns the print log lines.</summary>
-    Private Shared Function Run(ByVal session As HostSession, ByVal drv As ModalDriver) As List(Of String)
+    Private Shared Function RunPrintWizard(ByVal session As HostSession, ByVal drv As ModalDriver) As List(Of String)
         Return PrintLogOf(
             Sub()
                 Using drv
@@ -194,7 +193,7 @@ Public Class ExcelPrintWizardTests
         ' 40 columns pass the widest paper: the width is at its maximum, so the sides cannot bind.
         Dim session As HostSession = StartExcel("RollPrinter24", 200, 40)
         Try
-            Dim refusedTo, stillBinding, previewTop As Boolean
+            Dim backToTop, stillBinding, previewTop As Boolean
             Dim drv As ModalDriver = New ModalDriver().OnForm(Of RCD_PrintingWizard)(
                 Sub(w)
                     Choose(w, True)
@@ -207,13 +206,13 @@ Public Class ExcelPrintWizardTests
                     d.CHKBOX_BINDING.Checked = True
                     d.CMBBOX_BIND_LENGTH.SelectedIndex = 1
                     d.m_imgCombo.SelectedIndex = 0
-                    refusedTo = (d.m_imgCombo.SelectedIndex = 2)
+                    backToTop = (d.m_imgCombo.SelectedIndex = 2)
                     stillBinding = d.CHKBOX_BINDING.Checked AndAlso d.GRP_BindingSetting.Enabled
                     d.OK_Button.PerformClick()
                 End Sub).OnMessage("OK")
-            Dim log As List(Of String) = Run(session, drv)
+            Dim log As List(Of String) = RunPrintWizard(session, drv)
             Assert.Equal(Global.OfficeToolbar.My.Resources.Resource.ERR_CannontChangeBinding, drv.Messages.Single())
-            Assert.True(refusedTo, "the refused left side goes back to the top")
+            Assert.True(backToTop, "the refused left side goes back to the top")
             Assert.True(stillBinding, "binding stays on after the refusal")
             Assert.True(previewTop, "the preview shows the binding at the top")
             ' Fitted 1:1 to the 609.6 mm roll, the wide binding (25 mm) lengthens the paper.
@@ -225,7 +224,7 @@ Public Class ExcelPrintWizardTests
             session = StartExcel("RollPrinter24")
             Dim headerMargin As Double = Sheet(session).PageSetup.HeaderMargin
             Sheet(session).PageSetup.CenterHeader = "Title"
-            log = Run(session, New ModalDriver().OnForm(Of RCD_PrintingWizard)(
+            log = RunPrintWizard(session, New ModalDriver().OnForm(Of RCD_PrintingWizard)(
                 Sub(w)
                     Choose(w, True)
                     w.RCBTN_BINDING.PerformClick()
@@ -254,7 +253,7 @@ Public Class ExcelPrintWizardTests
             Dim sdkLines As New List(Of String)
             For pageNo As Integer = 1 To 3
                 Dim lastPage As Integer = pageNo
-                Dim log As List(Of String) = Run(session, New ModalDriver().OnForm(Of RCD_PrintingWizard)(
+                Dim log As List(Of String) = RunPrintWizard(session, New ModalDriver().OnForm(Of RCD_PrintingWizard)(
                     Sub(w)
                         If lastPage >= 2 Then
                             Choose(w, True)
@@ -291,7 +290,7 @@ Public Class ExcelPrintWizardTests
     ''' <summary>Presses the print wizard button; returns the one message shown, answered. Nothing may print.</summary>
     Private Shared Function Refusal(ByVal session As HostSession, Optional ByVal answer As String = "OK") As String
         Dim drv As ModalDriver = New ModalDriver().OnMessage(answer)
-        Assert.DoesNotContain(Run(session, drv), Function(l) l.StartsWith("Excel"))
+        Assert.DoesNotContain(RunPrintWizard(session, drv), Function(l) l.StartsWith("Excel"))
         Return drv.Messages.Single()
     End Function
 
@@ -343,7 +342,7 @@ Public Class ExcelPrintWizardTests
                             MakeEveryDriverUnsupported()
                             w.RCBTN_Print.PerformClick()
                         End Sub).OnMessage("OK").OnMessage("OK")
-                    Assert.DoesNotContain(Run(session, drv), Function(l) l.StartsWith("Excel"))
+                    Assert.DoesNotContain(RunPrintWizard(session, drv), Function(l) l.StartsWith("Excel"))
                     Assert.Equal(New String() {Global.OfficeToolbar.My.Resources.Resource.ERR_PrinterNotFound, Global.OfficeToolbar.My.Resources.Resource.ERR_iPFPrinterNotFound}, drv.Messages.ToArray())
                     Assert.Equal(before, PageSetupText(Sheet(session)))
                 Finally
@@ -380,7 +379,7 @@ Public Class ExcelPrintWizardTests
                     End If
                     Return lookup(id)
                 End Function
-            Dim log As List(Of String) = Run(session, New ModalDriver().OnForm(Of RCD_PrintingWizard)(
+            Dim log As List(Of String) = RunPrintWizard(session, New ModalDriver().OnForm(Of RCD_PrintingWizard)(
                 Sub(w) Choose(w, True)).OnForm(Of PaperCalcTimeOver)(
                 Sub(d)
                     d.CB_NeverShow.Checked = True
@@ -402,7 +401,7 @@ Public Class ExcelPrintWizardTests
 
     ''' <summary>Opens the wizard on the whole sheet, lets look see its layout page, then cancels.</summary>
     Private Shared Sub OnLayoutPage(ByVal session As HostSession, ByVal look As Action(Of RCD_PrintingWizard))
-        Run(session, New ModalDriver().OnForm(Of RCD_PrintingWizard)(
+        RunPrintWizard(session, New ModalDriver().OnForm(Of RCD_PrintingWizard)(
             Sub(w)
                 Choose(w, True)
                 look(w)
@@ -415,27 +414,27 @@ Public Class ExcelPrintWizardTests
         Options.UseXLRapidAnalysis = False
         Try
             ' rows, columns, top and bottom margin (pt), landscape expected
-            For Each c As Integer() In {New Integer() {60, 12, 54, 0}, New Integer() {60, 12, 144, 0}, New Integer() {20, 60, 54, 1}, New Integer() {200, 40, 54, 0}, New Integer() {10, 12, 54, 1}}
-                Dim session As HostSession = StartExcel("RollPrinter24", c(0), c(1))
+            For Each sheetCase As Integer() In {New Integer() {60, 12, 54, 0}, New Integer() {60, 12, 144, 0}, New Integer() {20, 60, 54, 1}, New Integer() {200, 40, 54, 0}, New Integer() {10, 12, 54, 1}}
+                Dim session As HostSession = StartExcel("RollPrinter24", sheetCase(0), sheetCase(1))
                 Try
                     Dim p As Excel.PageSetup = Sheet(session).PageSetup
-                    p.TopMargin = c(2)
-                    p.BottomMargin = c(2)
+                    p.TopMargin = sheetCase(2)
+                    p.BottomMargin = sheetCase(2)
                     OnLayoutPage(session,
                         Sub(w)
                             Dim sdk As SDKPrintSettings = CommonBase.Instance.SDKSetting
                             Dim landscape As Boolean = (p.Orientation = Excel.XlPageOrientation.xlLandscape)
-                            Assert.Equal(c(3) = 1, landscape)
+                            Assert.Equal(sheetCase(3) = 1, landscape)
                             ' Across and down the page, in tenths of a millimetre; cells are 48 x 15 pt.
                             Dim across As Integer = If(landscape, sdk.PS_InPaperHeight, sdk.PS_InPaperWidth)
                             Dim down As Integer = If(landscape, sdk.PS_InPaperWidth, sdk.PS_InPaperHeight)
                             Dim zoom As Double = CInt(p.Zoom) / 100.0
                             Dim toMm10 As Double = 254 / 72.0
-                            Assert.InRange(c(1) * 48 * zoom * toMm10, 0, across - (p.LeftMargin + p.RightMargin) * toMm10)
-                            Assert.InRange(c(0) * 15 * zoom * toMm10, 0, down - (p.TopMargin + p.BottomMargin) * toMm10)
+                            Assert.InRange(sheetCase(1) * 48 * zoom * toMm10, 0, across - (p.LeftMargin + p.RightMargin) * toMm10)
+                            Assert.InRange(sheetCase(0) * 15 * zoom * toMm10, 0, down - (p.TopMargin + p.BottomMargin) * toMm10)
                             ' Past the widest paper (609.6 mm) the sheet is zoomed out onto it.
                             Assert.Equal(across = 6096, zoom < 1)
-                            If c(0) = 10 Then
+                            If sheetCase(0) = 10 Then
                                 ' Small data, four pages across at 400 %: four printable widths of the
                                 ' smallest paper (254 mm) and the sheet's margins.
                                 Dim marginAcross As Double = (p.LeftMargin + p.RightMargin) * toMm10
@@ -457,7 +456,7 @@ Public Class ExcelPrintWizardTests
         Dim session As HostSession = StartExcel("RollPrinter44", 20, 60)
         Try
             Dim before As String = PageSetupText(Sheet(session))
-            Dim log As List(Of String) = Run(session, New ModalDriver().OnForm(Of RCD_PrintingWizard)(
+            Dim log As List(Of String) = RunPrintWizard(session, New ModalDriver().OnForm(Of RCD_PrintingWizard)(
                 Sub(w)
                     Choose(w, True)
                     w.RCRB_Rotate0.Checked = True
@@ -518,13 +517,13 @@ Public Class ExcelPrintWizardTests
     <Fact>
     Public Sub APrinterWhoseDriverAsksForThisVeryAddInVersionIsSupported()
         Dim session As HostSession = StartExcel("RollPrinter24")
-        Dim key As String = "SOFTWARE\Selnevel\GARO1\Roll Printer 24 Driver\iPF PrintPlug-In"
+        Dim key As String = DriverKey & "\Roll Printer 24 Driver\iPF PrintPlug-In"
         Try
             Dim version As Version = GetType(CommonBase).Assembly.GetName().Version
             Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key).SetValue("SupportVersion", version.Major * 100 + version.Minor, Microsoft.Win32.RegistryValueKind.DWord)
             Assert.True(CommonBase.Instance.IsSupportedPrinter("RollPrinter24"))
         Finally
-            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE\Selnevel\GARO1", False)
+            Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(DriverKey, False)
             session.Close()
         End Try
     End Sub
@@ -566,7 +565,7 @@ Public Class ExcelPrintWizardTests
                     stillOpen = w.RCBTN_Print.Visible AndAlso Not w.IsDisposed
                     w.RCBTN_Cancel.PerformClick()
                 End Sub).OnMessage("No")
-            Assert.DoesNotContain(Run(session, drv), Function(l) l.StartsWith("Excel"))
+            Assert.DoesNotContain(RunPrintWizard(session, drv), Function(l) l.StartsWith("Excel"))
             Assert.Equal(String.Format(Global.OfficeToolbar.My.Resources.Resource.ERR_TooLongRollLen, 18000, 708.66), drv.Messages.Single())
             Assert.True(stillOpen)
         Finally

@@ -144,20 +144,20 @@ Public Class PresetTests
         Dim session As HostSession = StartHost("word", 16)
         Try
             Dim menuShown As Boolean
-            Dim presetPage As Integer
+            Dim presetListCount As Integer
             Using drv As New ModalDriver()
                 drv.OnForm(Of RCD_PrintingWizard)(Sub(w) ClickLater(w, MenuButton(w, "RCBTN_PresetPrint"))) _
                    .OnMessage("OK") _
                    .OnForm(Of RCD_PrintingWizard)(Sub(w)
                                                       menuShown = MenuButton(w, "RCBTN_PresetPrint").Visible
-                                                      presetPage = w.Controls.Find("RCLB_PresetList", True).Length
+                                                      presetListCount = w.Controls.Find("RCLB_PresetList", True).Length
                                                       w.RCBTN_Cancel.PerformClick()
                                                   End Sub)
                 session.Click("btn_printWiz")
                 Assert.Equal(New String() {Res.ERR_NoRegisteredSettings}, drv.Messages.ToArray())
             End Using
             Assert.True(menuShown)
-            Assert.Equal(0, presetPage)
+            Assert.Equal(0, presetListCount)
         Finally
             session.Close()
         End Try
@@ -167,13 +167,13 @@ Public Class PresetTests
     Public Sub StoredPresetReadsBackWithEverySetting()
         Dim session As HostSession = StartHost("powerpoint", 16)
         Try
-            Dim c As CommonBase = CommonBase.Instance
+            Dim common As CommonBase = CommonBase.Instance
             Dim saved As New RegistSetting()
             saved.name = "Poster A1"
             saved.fileName = "slides.txt"
             saved.driver = "Roll Printer 24 Driver"
             saved.addDate = New Date(2020, 2, 29, 13, 45, 10, DateTimeKind.Local)
-            saved.prnSets = New SDKPrintSettings(c, False)
+            saved.prnSets = New SDKPrintSettings(common, False)
             With saved.prnSets
                 .PS_RollWidthMm10 = 6096
                 .PS_FullBleed = True
@@ -189,14 +189,14 @@ Public Class PresetTests
                 .PS_DraftPrint = False
                 .PS_Saturation = True
             End With
-            c.m_RegistSettings.rsList.Clear()
-            c.m_RegistSettings.rsList.Add(saved)
-            c.SaveRegistSetting()
-            c.m_RegistSettings.rsList.Clear()
-            c.LoadRegistSetting()
+            common.m_RegistSettings.rsList.Clear()
+            common.m_RegistSettings.rsList.Add(saved)
+            common.SaveRegistSetting()
+            common.m_RegistSettings.rsList.Clear()
+            common.LoadRegistSetting()
 
-            Assert.Equal(1, c.GetRegSetCount())
-            Assert.Equal(Fields(saved), Fields(c.GetRegistSetting(0)))
+            Assert.Equal(1, common.GetRegSetCount())
+            Assert.Equal(Fields(saved), Fields(common.GetRegistSetting(0)))
         Finally
             session.Close()
         End Try

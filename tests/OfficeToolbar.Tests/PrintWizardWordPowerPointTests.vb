@@ -209,14 +209,13 @@ Public Class PrintWizardWordPowerPointTests
                 For Each c In {(Range:=0, Copies:=2, Logged:="copies=2" & vbTab & "range=1-3"),
                                (Range:=1, Copies:=1, Logged:="copies=1" & vbTab & "range=1"),
                                (Range:=2, Copies:=3, Logged:="copies=3" & vbTab & "range=2-3")}
-                    Dim cs = c
                     Dim lines As List(Of String) = PrintWith(session, Sub(w)
                                                                           MenuButton(w, Function(m) m.RCBTN_LargePrint).PerformClick()
                                                                           w.RCBTN_Next.PerformClick()
                                                                           Dim ps As UC_PrintSettings = PrintPage(w)
-                                                                          ps.RCUD_Copies.Value = cs.Copies
-                                                                          If cs.Range = 1 Then ps.RCRB_CurrentPage.Checked = True
-                                                                          If cs.Range = 2 Then
+                                                                          ps.RCUD_Copies.Value = c.Copies
+                                                                          If c.Range = 1 Then ps.RCRB_CurrentPage.Checked = True
+                                                                          If c.Range = 2 Then
                                                                               ps.RCRB_PageRange.Checked = True
                                                                               ps.RCUD_ToPage.Value = 3
                                                                               ps.RCUD_FromPage.Value = 2
@@ -224,8 +223,8 @@ Public Class PrintWizardWordPowerPointTests
                                                                           w.RCBTN_Print.PerformClick()
                                                                       End Sub)
                     Assert.Equal(2, lines.Count)
-                    Assert.Contains(" copies=" & cs.Copies & " ", lines(0))
-                    Assert.EndsWith(cs.Logged, lines(1))
+                    Assert.Contains(" copies=" & c.Copies & " ", lines(0))
+                    Assert.EndsWith(c.Logged, lines(1))
                 Next
             Finally
                 session.Close()
@@ -347,25 +346,25 @@ Public Class PrintWizardWordPowerPointTests
     Public Sub RotationMapsToTheDriversFlagsAndBackInPortraitAndLandscape()
         Dim session As HostSession = StartHost("word", 16)
         Try
-            Dim com As CommonBase = CommonBase.Instance
+            Dim common As CommonBase = CommonBase.Instance
             Dim doc As Word.Document = CType(session.Application, Word.Application).ActiveDocument
             ' (rotate90, rotate180) for up, right, down, left; a landscape page on portrait paper
             ' turns each one a step.
             Dim flags As New Dictionary(Of Word.WdOrientation, Boolean(,)) From {
                 {Word.WdOrientation.wdOrientPortrait, {{False, False}, {True, True}, {False, True}, {True, False}}},
                 {Word.WdOrientation.wdOrientLandscape, {{True, False}, {False, False}, {True, True}, {False, True}}}}
-            com.SDKSetting.PS_InPaperWidth = 2100
-            com.SDKSetting.PS_InPaperHeight = 2970
+            common.SDKSetting.PS_InPaperWidth = 2100
+            common.SDKSetting.PS_InPaperHeight = 2970
             For Each kv In flags
                 doc.PageSetup.Orientation = kv.Key
                 For Each r As ROTATION In {ROTATION._UP, ROTATION._RIGHT, ROTATION._DOWN, ROTATION._LEFT}
-                    com.UISettings.RotationSetting = r
-                    com.UISettings.SetPrintSettingFromTransaction()
-                    Assert.Equal(kv.Value(r, 0), com.SDKSetting.PS_Rotate90)
-                    Assert.Equal(kv.Value(r, 1), com.SDKSetting.PS_Rotate180)
-                    com.UISettings.RotationSetting = ROTATION._NA
-                    com.UISettings.SetUISettingFrom(com.SDKSetting)
-                    Assert.Equal(r, com.UISettings.RotationSetting)
+                    common.UISettings.RotationSetting = r
+                    common.UISettings.SetPrintSettingFromTransaction()
+                    Assert.Equal(kv.Value(r, 0), common.SDKSetting.PS_Rotate90)
+                    Assert.Equal(kv.Value(r, 1), common.SDKSetting.PS_Rotate180)
+                    common.UISettings.RotationSetting = ROTATION._NA
+                    common.UISettings.SetUISettingFrom(common.SDKSetting)
+                    Assert.Equal(r, common.UISettings.RotationSetting)
                 Next
             Next
         Finally
