@@ -58,7 +58,7 @@ Partial Friend NotInheritable Class BootSplash
     Public Overloads Function ShowDialog() As System.Windows.Forms.DialogResult
         ' When the splash is switched off, the form is never shown and Load never runs. The caller
         ' still gets OK, the same as a normal close.
-        If Options.ShowBootSprash Then
+        If Options.ShowBootSplash Then
             Return MyBase.ShowDialog()
         Else
             Return System.Windows.Forms.DialogResult.OK
@@ -72,7 +72,7 @@ Partial Friend NotInheritable Class BootSplash
     ''' <remarks></remarks>
     Public Overloads Function ShowDialog(ByVal owner As System.Windows.Forms.IWin32Window) As System.Windows.Forms.DialogResult
         ' Same rule as the parameterless overload, with an owner window.
-        If Options.ShowBootSprash Then
+        If Options.ShowBootSplash Then
             Return MyBase.ShowDialog(owner)
         Else
             Return System.Windows.Forms.DialogResult.OK
@@ -176,7 +176,7 @@ Partial Friend NotInheritable Class BootSplash
 
         ' The choice is saved only through the close button. Escape also reaches here because the
         ' button is the form's CancelButton, but closing from the title bar saves nothing.
-        Options.ShowBootSprash = Not (CB_NeverShow.Checked)
+        Options.ShowBootSplash = Not (CB_NeverShow.Checked)
 
         'Close the window
         Me.Close()
@@ -275,31 +275,30 @@ Partial Friend NotInheritable Class BootSplash
     ''' <param name="sender">The area to be drawn</param>
     ''' <param name="e">Determines border thickness, color and rectangle size.</param>
     ''' <remarks></remarks>
-    Public Sub BorderLabels_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)  _
+    Public Sub BorderAreas_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)  _
         Handles m_RCBPrinterComboArea.Paint, m_RCBPrintWizArea.Paint, m_RCBBannerWizArea.Paint
 
-        Dim lbl As Control = CType(sender, Control)
+        Dim area As Control = CType(sender, Control)
 
-        Dim drawingColor As Color = Color.Red
         ' Tag carries the border thickness as a number: 0 at rest, 2 while the mouse is over the
         ' area.
-        Dim thickness As Single = CType(lbl.Tag, Single)
+        Dim thickness As Single = CType(area.Tag, Single)
 
-        Dim rectangle As Rectangle = lbl.ClientRectangle
+        Dim borderRect As Rectangle = area.ClientRectangle
 
-        Dim pen As Pen = New Pen(drawingColor, thickness)
+        Dim pen As Pen = New Pen(Color.Red, thickness)
 
-        Const [nothing] As Single = 0.0
+        Const NO_BORDER As Single = 0.0
 
         ' A thickness of zero means the area is not highlighted, so nothing is drawn and the
         ' repaint after Invalidate clears the old border.
-        If ([nothing] <> thickness) Then
+        If (NO_BORDER <> thickness) Then
             ' The pen is centred on the rectangle's edge, so the rectangle shrinks by half the
             ' thickness to keep the whole border inside the panel. With thickness 2 on a 100x40
             ' panel the rectangle becomes 98x38 at (1,1).
-            rectangle.Inflate(-CType(thickness / 2, Integer), _
+            borderRect.Inflate(-CType(thickness / 2, Integer), _
                               -CType(thickness / 2, Integer))
-            e.Graphics.DrawRectangle(pen, rectangle)
+            e.Graphics.DrawRectangle(pen, borderRect)
         End If
         pen.Dispose()
 

@@ -87,7 +87,7 @@ Partial Friend Class CommonExcel
 
 	' Print開始時点で印刷範囲を使用する指示になっていたか。
 	' Print終了時に、アプリをもとの状態に戻す必要がある。
-	Private m_bSelectPageRage As Boolean
+	Private m_bRestorePrintArea As Boolean
 
 	' 印刷時に用紙の向きを変更した場合はTrue
 	Private m_bChangeOrientation As Boolean
@@ -95,7 +95,7 @@ Partial Friend Class CommonExcel
 	''' Height from GetPrintAreaSize2_CalcBasePaperSize_B, used as the width when
 	''' GetPrintAreaSize2_2nd turns the orientation.
 	''' </summary>
-	Private m_pSwapHeight As Integer
+	Private m_swapHeight As Integer
 
 	'Excelのアプリケーション設定(Print開始時に取得)
 	Private m_curLeftHeader As String
@@ -136,12 +136,12 @@ Partial Friend Class CommonExcel
 	''' <summary>
 	''' Which name AddSetBasePaper uses next. It flips on every call.
 	''' </summary>
-	Private m_bSrc As Boolean
+	Private m_bNextPaperIsSrc As Boolean
 	''' <summary>
 	''' Set when the user accepted a zoom at or below LIMIT_SCALE during the current
 	''' calculation.
 	''' </summary>
-	Private m_bLimitMsgYes As Boolean
+	Private m_bSmallScaleAccepted As Boolean
 	Private m_orgPrintQuality As Object
 	''' <summary>
 	''' At or below this zoom the user is asked before printing on the maximum paper.
@@ -226,29 +226,29 @@ Partial Friend Class CommonExcel
 				End With
 				If bShapeExists = False Then
 					' The result is treated as the page count, and 0 means the sheet is blank.
-					Dim tmp As Integer = CInt(m_appliObj.ExecuteExcel4Macro("get.document(50)"))
-					If tmp < 0 Then
+					Dim pageCount As Integer = CInt(m_appliObj.ExecuteExcel4Macro("get.document(50)"))
+					If pageCount < 0 Then
 						' "get.document(50)"では負の値が返る場合がある
 						If AppVersion >= CType(12.0, Decimal) Then
-							tmp = CInt(CObj(curSheet.PageSetup).Pages.Count)
+							pageCount = CInt(CObj(curSheet.PageSetup).Pages.Count)
 						Else
 							'文字、罫線、書式などの設定がされた範囲の取得
 							Dim usedAddress As String = curSheet.UsedRange.Address
 							If usedAddress = "$A$1" Then
 								'A1だけの設定があったブックの判定
-								Dim getRange As Excel.Range = curSheet.Range(usedAddress)
+								Dim a1Cell As Excel.Range = curSheet.Range(usedAddress)
 								'データの有無（セル単位）
-								tmp = 0
-								If Not getRange.Value Is Nothing Then
-									tmp = 1
-								ElseIf CInt(getRange.Interior.ColorIndex) <> -4142 Then
-									tmp = 1
+								pageCount = 0
+								If Not a1Cell.Value Is Nothing Then
+									pageCount = 1
+								ElseIf CInt(a1Cell.Interior.ColorIndex) <> -4142 Then
+									pageCount = 1
 								Else
 									'罫線データの確認
 									Dim brd As Excel.Border
-									For Each brd In getRange.Borders
+									For Each brd In a1Cell.Borders
 										If CInt(brd.LineStyle) <> -4142 Then
-											tmp = 1
+											pageCount = 1
 											Exit For
 										End If
 									Next
@@ -256,7 +256,7 @@ Partial Friend Class CommonExcel
 							End If
 						End If
 					End If
-					If tmp = 0 Then
+					If pageCount = 0 Then
 						Return EXCEL_SHEET_TYPE.EXCEL_SHEET_BLANK
 					End If
 				End If
@@ -573,39 +573,39 @@ Partial Friend Class CommonExcel
 			'キーの取得
 			Dim subDeviceKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey( _
 				"Software\Microsoft\Windows NT\CurrentVersion\Devices")
-			Dim bindValue As String = ""
+			Dim matchedPrinter As String = ""
 
 			' レジストリからインストールされているプリンタ名一覧を取得
 			'  値数分ループ
-			For Each str As String In subDeviceKey.GetValueNames
+			For Each printerName As String In subDeviceKey.GetValueNames
 				' Excel's printer string also holds the port, so registry printer names are
 				' matched by containment. The longest match wins, so with printers "P" and "P
 				' 2" the string for "P 2" does not resolve to "P".
-				If targetPrinterName.Contains(str) AndAlso bindValue.Length < str.Length Then
-					bindValue = str
+				If targetPrinterName.Contains(printerName) AndAlso matchedPrinter.Length < printerName.Length Then
+					matchedPrinter = printerName
 				End If
 			Next
 
-			If String.IsNullOrEmpty(bindValue) Then
+			If String.IsNullOrEmpty(matchedPrinter) Then
 				' No installed printer name is contained in the active printer string.
 				Return ""
 			End If
-			Return bindValue
+			Return matchedPrinter
 		End Get
 		Set(ByVal value As String)
 			'キーの取得
 			Dim subDeviceKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey( _
 				"Software\Microsoft\Windows NT\CurrentVersion\Devices")
-			Dim baseValue As String
-			Dim bindValue As String
+			Dim deviceValue As String
+			Dim portName As String
 
 			' フォーマット文字列を準備する
 			If String.IsNullOrEmpty(Me.m_formatString) Then
 				Dim curPrinter As String = ActivePrinter
-				baseValue = CStr(subDeviceKey.GetValue(curPrinter))
+				deviceValue = CStr(subDeviceKey.GetValue(curPrinter))
 
 				' レジストリの値を，プリンタとポート名に分離
-				Dim port As String = Split(baseValue, ",")(1)
+				Dim port As String = Split(deviceValue, ",")(1)
 
 				' フォーマット文字列にする
 				Me.m_formatString = m_appliObj.ActivePrinter
@@ -615,11 +615,11 @@ Partial Friend Class CommonExcel
 
 			' value must name a printer listed under this registry key, and its port comes
 			' from the same field.
-			baseValue = CStr(subDeviceKey.GetValue(value))
+			deviceValue = CStr(subDeviceKey.GetValue(value))
 			' レジストリの値を，プリンタとポート名に分離
-			bindValue = Split(baseValue, ",")(1)
+			portName = Split(deviceValue, ",")(1)
 
-			Dim newPrinter As String = String.Format(Me.m_formatString, value, bindValue)
+			Dim newPrinter As String = String.Format(Me.m_formatString, value, portName)
 			m_appliObj.ActivePrinter = newPrinter
 
 		End Set
@@ -853,13 +853,12 @@ Partial Friend Class CommonExcel
 		' ページ設定の [印刷品質] の値が配列で設定されている可能性への対応
 		Dim ary As Array = TryCast(srcQuality, Array)	' [印刷品質] の値が配列かどうか
 		If Not (ary Is Nothing) Then
-			Dim ubnd As Integer = ary.Length
 			' Only a two-element array can be left untouched. A scalar or an array of any
 			' other length is always overwritten.
 			If 2 = ary.Length Then
-				Dim w As Double = CDbl(ary.GetValue(1))
-				Dim h As Double = CDbl(ary.GetValue(2))
-				If w = h And w = prnQuality Then
+				Dim horzQuality As Double = CDbl(ary.GetValue(1))
+				Dim vertQuality As Double = CDbl(ary.GetValue(2))
+				If horzQuality = vertQuality And horzQuality = prnQuality Then
 					Return False	' [印刷品質] 既に正しい値が設定されている場合
 				End If
 			End If
@@ -875,51 +874,51 @@ Partial Friend Class CommonExcel
 	''' </summary>
 	Private Function GetDummyPrinterName() As String
 
-		Dim Pbuf As IntPtr	'構造体から入手した情報格納先ポインタ
+		Dim sizeQueryBuffer As IntPtr	'構造体から入手した情報格納先ポインタ
 		Dim pcbNeeded As Integer = 0	'pPrinterEnumのバッファへ書込みに必要なサイズ
 		Dim pcReturned As Integer = 0	'返された構造体の数
-		Dim bl As Boolean = False		'エラーか否かのフラグ
-		Dim PinterBuff As IntPtr = IntPtr.Zero	'構造体格納先のポインタ
+		Dim bEnumOk As Boolean = False		'エラーか否かのフラグ
+		Dim printerBuffer As IntPtr = IntPtr.Zero	'構造体格納先のポインタ
 		Dim rtnDummyPrinter As String = Nothing
 
 		' The first call passes no buffer, only to learn the required size, and is expected to
 		' fail with error 122 (insufficient buffer).
-		bl = EnumPrinters(CInt(PRINTER_ENUM_LOCAL), IntPtr.Zero, 4, Pbuf, 0, pcbNeeded, pcReturned)
+		bEnumOk = EnumPrinters(PRINTER_ENUM_LOCAL, IntPtr.Zero, 4, sizeQueryBuffer, 0, pcbNeeded, pcReturned)
 
 		If Not Marshal.GetLastWin32Error = &H7A Or pcbNeeded = 0 Then 'must equal 122 and needed buffer size must not be 0
 			Return rtnDummyPrinter
 		End If
-		PinterBuff = Marshal.AllocHGlobal(pcbNeeded)
+		printerBuffer = Marshal.AllocHGlobal(pcbNeeded)
 		Try
 
-			bl = EnumPrinters(CInt(PRINTER_ENUM_LOCAL), IntPtr.Zero, 4, PinterBuff, pcbNeeded, pcbNeeded, pcReturned)
-			Dim nextPrinterBuff As Long
+			bEnumOk = EnumPrinters(PRINTER_ENUM_LOCAL, IntPtr.Zero, 4, printerBuffer, pcbNeeded, pcbNeeded, pcReturned)
+			Dim nextRecordAddress As Long
 			' With one local printer or none there is nothing to switch to.
-			If bl = False Or pcReturned <= 1 Then
+			If bEnumOk = False Or pcReturned <= 1 Then
 				Return rtnDummyPrinter
 			End If
-			nextPrinterBuff = PinterBuff.ToInt64
-			Dim printerInfo2 As PRINTER_INFO_4
+			nextRecordAddress = printerBuffer.ToInt64
+			Dim printerEntry As PRINTER_INFO_4
 			Dim printerInfo(pcReturned - 1) As PRINTER_INFO_4
 			Dim i As Integer
 			' 構造体の取得
 			For i = 0 To pcReturned - 1
 				printerInfo(i) = CType( _
-					Marshal.PtrToStructure(New IntPtr(nextPrinterBuff), GetType(PRINTER_INFO_4)), _
+					Marshal.PtrToStructure(New IntPtr(nextRecordAddress), GetType(PRINTER_INFO_4)), _
 					PRINTER_INFO_4)
 				' The records lie back to back, so each step advances by the marshalled
 				' structure size. All reading is done before the Finally frees the buffer.
-				nextPrinterBuff += Marshal.SizeOf(GetType(PRINTER_INFO_4))
+				nextRecordAddress += Marshal.SizeOf(GetType(PRINTER_INFO_4))
 			Next
 			' 発見次第ループを抜ける
-			For Each printerInfo2 In printerInfo
-				If printerInfo2.pPrinterName <> TargetPrinter Then
-					rtnDummyPrinter = printerInfo2.pPrinterName
+			For Each printerEntry In printerInfo
+				If printerEntry.pPrinterName <> TargetPrinter Then
+					rtnDummyPrinter = printerEntry.pPrinterName
 					Exit For
 				End If
 			Next
 		Finally
-			Marshal.FreeHGlobal(PinterBuff)
+			Marshal.FreeHGlobal(printerBuffer)
 		End Try
 		Return rtnDummyPrinter
 	End Function
@@ -936,19 +935,19 @@ Partial Friend Class CommonExcel
 		Try
 			m_appliObj.ScreenUpdating = False
 
-			Dim tmpChart As Excel.Chart
-			Dim tmpSheet As Excel.Worksheet
+			Dim targetChart As Excel.Chart
+			Dim targetSheet As Excel.Worksheet
 			Dim bChgPrintQuality As Boolean
-			Dim tmpPrintQuality As UInteger
+			Dim driverPrintQuality As UInteger
 			Dim dummyPrinterName As String = Nothing
-			tmpChart = CType(m_appliObj.ActiveWorkbook, Excel._Workbook).ActiveChart
-			tmpSheet = TryCast(CType(m_appliObj.ActiveWorkbook, Excel._Workbook).ActiveSheet, Excel.Worksheet)
+			targetChart = CType(m_appliObj.ActiveWorkbook, Excel._Workbook).ActiveChart
+			targetSheet = TryCast(CType(m_appliObj.ActiveWorkbook, Excel._Workbook).ActiveSheet, Excel.Worksheet)
 			If Me.m_ExcelSheetType = EXCEL_SHEET_TYPE.EXCEL_SHEET_CHART Then
-				If tmpChart Is Nothing Then
+				If targetChart Is Nothing Then
 					Throw New ExceptionCriticalError(Nothing)			'　クリティカルエラーにより処理を終了します。
 				End If
 			Else
-				If tmpSheet Is Nothing Then
+				If targetSheet Is Nothing Then
 					Throw New ExceptionCriticalError(Nothing)			'　クリティカルエラーにより処理を終了します。
 				End If
 			End If
@@ -956,9 +955,9 @@ Partial Friend Class CommonExcel
 			' ----------------------------------
 			' 共通前処理
 			' ----------------------------------
-			tmpPrintQuality = 0
+			driverPrintQuality = 0
 			bChgPrintQuality = False
-			If Not SDKSetting.SDKObj.GetdmPrintQuality(tmpPrintQuality) Then
+			If Not SDKSetting.SDKObj.GetdmPrintQuality(driverPrintQuality) Then
 				Throw New ExceptionCriticalError(Nothing)			'　クリティカルエラーにより処理を終了します。
 			End If
 
@@ -975,7 +974,7 @@ Partial Friend Class CommonExcel
 						ActivePrinter = TargetPrinter
 					End If
 
-					bChgPrintQuality = ChgPrintQuality(tmpChart.PageSetup.PrintQuality, tmpPrintQuality)
+					bChgPrintQuality = ChgPrintQuality(targetChart.PageSetup.PrintQuality, driverPrintQuality)
 
 					If Not m_IsChgPrintQuality And bChgPrintQuality Then
 						m_IsChgPrintQuality = True
@@ -998,9 +997,9 @@ Partial Friend Class CommonExcel
 					DoEvents()
 
 					If Me.m_ExcelSheetType = EXCEL_SHEET_TYPE.EXCEL_SHEET_CHART Then
-						bChgPrintQuality = ChgPrintQuality(tmpChart.PageSetup.PrintQuality, tmpPrintQuality)
+						bChgPrintQuality = ChgPrintQuality(targetChart.PageSetup.PrintQuality, driverPrintQuality)
 					Else
-						bChgPrintQuality = ChgPrintQuality(tmpSheet.PageSetup.PrintQuality, tmpPrintQuality)
+						bChgPrintQuality = ChgPrintQuality(targetSheet.PageSetup.PrintQuality, driverPrintQuality)
 					End If
 
 					If Not m_IsChgPrintQuality And bChgPrintQuality Then
@@ -1011,12 +1010,12 @@ Partial Friend Class CommonExcel
 				Try
 					If Me.m_ExcelSheetType = EXCEL_SHEET_TYPE.EXCEL_SHEET_CHART Then
 						If AppVersion >= 15D Then
-							tmpChart.PrintOut(, , SDKSetting.PS_Copies, , TargetPrinter, , False)
+							targetChart.PrintOut(, , SDKSetting.PS_Copies, , TargetPrinter, , False)
 						Else
-							tmpChart.PrintOut(, , SDKSetting.PS_Copies, , , , False)
+							targetChart.PrintOut(, , SDKSetting.PS_Copies, , , , False)
 						End If
 					Else
-						tmpSheet.PrintOut(, , SDKSetting.PS_Copies, , , , False)
+						targetSheet.PrintOut(, , SDKSetting.PS_Copies, , , , False)
 					End If
 					' ScreenUpdating is turned back on before the base preview step runs.
 					m_appliObj.ScreenUpdating = bScreenUpdating
@@ -1051,7 +1050,7 @@ Partial Friend Class CommonExcel
 			' The source paper ID is looked up by name, so it matches the paper last added as
 			' SrcPaperSizeName.
 			printSheet.PageSetup.PaperSize = CType(srcPaperSizeID, Excel.XlPaperSize)
-			bChgPrintQuality = ChgPrintQuality(printSheet.PageSetup.PrintQuality, tmpPrintQuality)
+			bChgPrintQuality = ChgPrintQuality(printSheet.PageSetup.PrintQuality, driverPrintQuality)
 			If Not m_IsChgPrintQuality And bChgPrintQuality Then
 				m_IsChgPrintQuality = True
 			End If
@@ -1068,10 +1067,10 @@ Partial Friend Class CommonExcel
 			Finally
 				'マージン等の値をもとに戻す（RestoreUserSettingsでは復元できないため）
 				If IsXLRapidAnalysis() Then
-					tmpSheet.PageSetup.LeftMargin = m_curLM
-					tmpSheet.PageSetup.RightMargin = m_curRM
-					tmpSheet.PageSetup.TopMargin = m_curTM
-					tmpSheet.PageSetup.BottomMargin = m_curBM
+					targetSheet.PageSetup.LeftMargin = m_curLM
+					targetSheet.PageSetup.RightMargin = m_curRM
+					targetSheet.PageSetup.TopMargin = m_curTM
+					targetSheet.PageSetup.BottomMargin = m_curBM
 					' The orientation flip made in GetPrintAreaSize2_2nd is undone and the
 					' input paper size restored.
 					If m_bChangeOrientation Then
@@ -1088,15 +1087,15 @@ Partial Friend Class CommonExcel
 					' Without rapid analysis, margins are put back only when the input paper
 					' size changed after GetPrintAreaSize2_2nd or SetRollFitSize saved it.
 					If (SDKSetting.PS_InPaperWidth <> m_curPaperWidth) Or (SDKSetting.PS_InPaperHeight <> m_curPaperHeight) Then
-						tmpSheet.PageSetup.LeftMargin = m_curLM
-						tmpSheet.PageSetup.RightMargin = m_curRM
-						tmpSheet.PageSetup.TopMargin = m_curTM
-						tmpSheet.PageSetup.BottomMargin = m_curBM
+						targetSheet.PageSetup.LeftMargin = m_curLM
+						targetSheet.PageSetup.RightMargin = m_curRM
+						targetSheet.PageSetup.TopMargin = m_curTM
+						targetSheet.PageSetup.BottomMargin = m_curBM
 						If UseHeader Then
-							tmpSheet.PageSetup.HeaderMargin = m_curHM
+							targetSheet.PageSetup.HeaderMargin = m_curHM
 						End If
 						If UseFooter Then
-							tmpSheet.PageSetup.FooterMargin = m_curFM
+							targetSheet.PageSetup.FooterMargin = m_curFM
 						End If
 
 						SDKSetting.PS_InPaperWidth = m_curPaperWidth
@@ -1173,7 +1172,7 @@ Partial Friend Class CommonExcel
 
 			Catch ex As Exception
 				'オブジェクト選択中などで印刷範囲を設定できない
-				m_bSelectPageRage = False
+				m_bRestorePrintArea = False
 				Return (-1)
 
 			End Try
@@ -1183,7 +1182,7 @@ Partial Friend Class CommonExcel
 		Finally
 			' The Catch above clears this flag, so a failed attempt does not write the saved
 			' print area back.
-			If m_bSelectPageRage Then
+			If m_bRestorePrintArea Then
 				Me.PrintArea = Me.m_orgPArea
 			End If
 			Me.m_appliObj.DisplayAlerts = bDlgAlert
@@ -1206,11 +1205,11 @@ Partial Friend Class CommonExcel
 	''' </returns>
 	''' <remarks></remarks>
 	Public Overrides Function PrintSettingStart() As Boolean
-		Dim bIsUserDefinedPaper As Boolean
-		Dim m_bContinuePrint As Boolean = True
-		Dim c As Integer = 0
-		bIsUserDefinedPaper = True
-		Dim PrinterQuality As UInteger = 0
+		Dim bIsPublicPaperSize As Boolean
+		Dim bContinuePrint As Boolean = True
+		Dim manualBreakCount As Integer = 0
+		bIsPublicPaperSize = True
+		Dim driverPrintQuality As UInteger = 0
 
 		Try
 
@@ -1220,7 +1219,7 @@ Partial Friend Class CommonExcel
 
 			' This must be True before ChkManualPageBreaks runs. That method clears it on
 			' failure, and both it and RestoreUserSettings then leave the print area alone.
-			m_bSelectPageRage = True
+			m_bRestorePrintArea = True
 
 			Me.m_ExcelSheetType = ChkExcelSheetType()
 
@@ -1241,9 +1240,9 @@ Partial Friend Class CommonExcel
 				Return False
 			End If
 
-			bIsUserDefinedPaper = ChkExcelPageSize()
+			bIsPublicPaperSize = ChkExcelPageSize()
 
-			If Not SDKSetting.SDKObj.GetdmPrintQuality(PrinterQuality) Then
+			If Not SDKSetting.SDKObj.GetdmPrintQuality(driverPrintQuality) Then
 				Throw New ExceptionCriticalError(Nothing)			'　クリティカルエラーにより処理を終了します。
 			End If
 
@@ -1258,7 +1257,7 @@ Partial Friend Class CommonExcel
 			' state is saved.
 			If Me.m_ExcelSheetType = EXCEL_SHEET_TYPE.EXCEL_SHEET_CHART Then
 				' Chart の場合
-				If Not bIsUserDefinedPaper Then
+				If Not bIsPublicPaperSize Then
 					If AppVersion >= CDec(12.0) Then
 						Throw New ExceptionNotPublicPageSizeXL2007
 					Else
@@ -1289,13 +1288,13 @@ Partial Friend Class CommonExcel
 					ActivePrinter = TargetPrinter
 				End If
 
-				m_IsChgPrintQuality = ChgPrintQuality(targetChart.PageSetup.PrintQuality, PrinterQuality)
+				m_IsChgPrintQuality = ChgPrintQuality(targetChart.PageSetup.PrintQuality, driverPrintQuality)
 				Return True
 
 			ElseIf Me.m_ExcelSheetType = EXCEL_SHEET_TYPE.EXCEL_SHEET_PROTECTION Then
 				Dim sMessage As String
 
-				If Not bIsUserDefinedPaper Then
+				If Not bIsPublicPaperSize Then
 					If AppVersion >= CDec(12.0) Then
 						Throw New ExceptionNotPublicPageSizeXL2007
 					Else
@@ -1328,7 +1327,7 @@ Partial Friend Class CommonExcel
 					ActivePrinter = TargetPrinter
 				End If
 
-				m_IsChgPrintQuality = ChgPrintQuality(targetSheet.PageSetup.PrintQuality, PrinterQuality)
+				m_IsChgPrintQuality = ChgPrintQuality(targetSheet.PageSetup.PrintQuality, driverPrintQuality)
 				Return True
 
 			End If
@@ -1409,9 +1408,9 @@ Partial Friend Class CommonExcel
 
 				If ActivePrinter = TargetPrinter Then
 					' ドライバの印刷品質が使用されるための対応
-					Dim pDummyPrinter As String = GetDummyPrinterName()
-					If pDummyPrinter <> Nothing Then
-						ActivePrinter = pDummyPrinter
+					Dim dummyPrinterName As String = GetDummyPrinterName()
+					If dummyPrinterName <> Nothing Then
+						ActivePrinter = dummyPrinterName
 					End If
 				End If
 				ActivePrinter = TargetPrinter
@@ -1419,18 +1418,18 @@ Partial Friend Class CommonExcel
 				ActivePrinter = TargetPrinter
 			End If
 
-			m_IsChgPrintQuality = ChgPrintQuality(curSheet.PageSetup.PrintQuality, PrinterQuality)
+			m_IsChgPrintQuality = ChgPrintQuality(curSheet.PageSetup.PrintQuality, driverPrintQuality)
 
 			' From here on RestoreUserSettings restores the full worksheet state, and
 			' everything it reads back has been saved above.
 			m_backupData = True
 
-			c = ChkManualPageBreaks()
+			manualBreakCount = ChkManualPageBreaks()
 
 			' Continuing with manual page breaks changes the sheet type to MANUALBREAKS, which
 			' IsExcelDirectPrint treats as a direct Excel print.
-			If c >= 1 Then
-				If Not bIsUserDefinedPaper Then
+			If manualBreakCount >= 1 Then
+				If Not bIsPublicPaperSize Then
 					If AppVersion >= CDec(12.0) Then
 						Throw New ExceptionNotPublicPageSizeXL2007
 					Else
@@ -1444,19 +1443,19 @@ Partial Friend Class CommonExcel
 				If MsgBox(My.Resources.Resource.RCSTR_UseManualPageBreaks, _
 					MsgBoxStyle.YesNo Or MsgBoxStyle.Information, My.Resources.Resource.RCSTR_Information) = MsgBoxResult.No Then
 					' ユーザーが印刷中止を選択した場合
-					m_bContinuePrint = False
+					bContinuePrint = False
 				Else
 					' ユーザーが印刷継続を選択した場合
 					Me.m_ExcelSheetType = EXCEL_SHEET_TYPE.EXCEL_SHEET_MANUALBREAKS
 				End If
-			ElseIf c = -1 Then
+			ElseIf manualBreakCount = -1 Then
 				'選択モードの場合、改ページが存在するかどうかの判定が出来ない
 				Throw New ExceptionInObjectSelectionModeXL
 			End If
 
 			' Without page breaks, an existing print area needs the user's answer. No cancels
 			' the print, and Yes keeps the print area and continues.
-			If c = 0 And m_bContinuePrint Then		' 改ページが存在しない場合のチェック
+			If manualBreakCount = 0 And bContinuePrint Then		' 改ページが存在しない場合のチェック
 				If PrintArea <> "" Then
 					'印刷範囲が設定されている状態
 					Me.WaitDlg.CloseDialog()
@@ -1475,7 +1474,7 @@ Partial Friend Class CommonExcel
 					Me.bUsePrintArea = False
 				End If
 			End If
-			Return m_bContinuePrint
+			Return bContinuePrint
 
 		Finally
 			' カーソルを元に戻す
@@ -1512,7 +1511,7 @@ Partial Friend Class CommonExcel
 	''' </returns>
 	''' <remarks></remarks>
 	Public Function RestoreUserSettings() As Boolean
-		Dim bMSG5 As Boolean = False
+		Dim bRestored As Boolean = False
 		'**************************************************
 		'* シート オブジェクトの参照
 		'**************************************************
@@ -1549,8 +1548,8 @@ Partial Friend Class CommonExcel
 						ActivePrinter = m_curPrinter
 					End If
 				Catch ex As Exception
-					Dim pPra As New ExceptionPrinterRecovery(ex)	'プリンタ復元処理における例外
-					pPra.ShowErrMsgBox()
+					Dim recoveryError As New ExceptionPrinterRecovery(ex)	'プリンタ復元処理における例外
+					recoveryError.ShowErrMsgBox()
 					m_curPrinter = ActivePrinter
 				End Try
 
@@ -1566,15 +1565,13 @@ Partial Friend Class CommonExcel
 				' 選択状態の復元
 				' Range / DrawingObjects / その他
 				If TypeOf Me.Selection Is Excel.Range Then
-					Dim tmpSel As Excel.Range = CType(Me.Selection, Excel.Range)
-					tmpSel.Select()
+					CType(Me.Selection, Excel.Range).Select()
 					' Selecting the saved range first and then activating the saved cell puts
 					' the active cell back inside the restored selection.
 					m_curSel.Activate()
 
 				ElseIf TypeOf Me.Selection Is Excel.DrawingObjects Then
-					Dim drawingOBJ As Excel.DrawingObjects = CType(Me.Selection, Excel.DrawingObjects)
-					drawingOBJ.ShapeRange.Select()
+					CType(Me.Selection, Excel.DrawingObjects).ShapeRange.Select()
 
 				ElseIf Me.Selection IsNot Nothing Then
 					' 上記以外の型
@@ -1590,7 +1587,7 @@ Partial Friend Class CommonExcel
 
 				' This is False when ChkManualPageBreaks could not set a print area, and the
 				' print area is then left as it is.
-				If m_bSelectPageRage Then
+				If m_bRestorePrintArea Then
 					sheet4SetPs.PageSetup.PrintArea = m_orgPArea
 				End If
 
@@ -1616,7 +1613,7 @@ Partial Friend Class CommonExcel
 					sheet4SetPs.PageSetup.CenterFooter = m_curCenterFooter
 				End If
 
-				bMSG5 = True
+				bRestored = True
 				' Jumping out of the Try still runs the Finally block below. It then skips the
 				' second printer and print quality restore and goes straight to the
 				' calculation mode. Only this path returns True.
@@ -1650,8 +1647,8 @@ Partial Friend Class CommonExcel
 				ActivePrinter = m_curPrinter
 			End If
 		Catch ex As Exception
-			Dim pPra As New ExceptionPrinterRecovery(ex)	'プリンタ復元処理における例外
-			pPra.ShowErrMsgBox()
+			Dim recoveryError As New ExceptionPrinterRecovery(ex)	'プリンタ復元処理における例外
+			recoveryError.ShowErrMsgBox()
 		End Try
 
 		Try
@@ -1679,7 +1676,7 @@ RestoreCalc:
 		Catch ex As Exception
 		End Try
 
-		Return bMSG5
+		Return bRestored
 	End Function
 
 	''' <summary>
@@ -1688,7 +1685,7 @@ RestoreCalc:
 	''' written late bound through CObj.
 	''' </summary>
 	Private Sub ChangeActiveWindowView2007()
-		Dim bIsEnablePanic As Boolean = CBool(CObj(m_appliObj).EnableLargeOperationAlert)
+		Dim bLargeOperationAlert As Boolean = CBool(CObj(m_appliObj).EnableLargeOperationAlert)
 		Try
 			CObj(m_appliObj).EnableLargeOperationAlert = False
 			m_appliObj.ActiveWindow.View = EXCEL_WINVIEW.xlPageBreakPreview
@@ -1708,7 +1705,7 @@ RestoreCalc:
 
 			End Try
 		Finally
-			CObj(m_appliObj).EnableLargeOperationAlert = bIsEnablePanic
+			CObj(m_appliObj).EnableLargeOperationAlert = bLargeOperationAlert
 		End Try
 	End Sub
 
@@ -1728,12 +1725,12 @@ RestoreCalc:
 	Private Function AddSetBasePaper(ByVal psize As System.Drawing.Size) As Boolean
 		Dim result As Boolean
 		Dim paperName As String
-		If m_bSrc Then
+		If m_bNextPaperIsSrc Then
 			paperName = SrcPaperSizeName
 		Else
 			paperName = DstPaperSizeName
 		End If
-		m_bSrc = Not m_bSrc
+		m_bNextPaperIsSrc = Not m_bNextPaperIsSrc
 		AddPaperSize(paperName, psize)
 		Dim paperID As UInteger
 		If Not SDKSetting.SDKObj.GetPaperSizeID(paperName, paperID) Then
@@ -1832,11 +1829,11 @@ RestoreCalc:
 		' is kept.
 		If bMax Then
 			If scale <= LIMIT_SCALE Then
-				If Not m_bLimitMsgYes Then
+				If Not m_bSmallScaleAccepted Then
 					If MsgBoxResult.Yes = MsgBox(My.Resources.Resource.ERR_VerySmallScale, MsgBoxStyle.YesNo Or MsgBoxStyle.Information, My.Resources.Resource.RCSTR_Information) Then
-						m_bLimitMsgYes = True
+						m_bSmallScaleAccepted = True
 					Else
-						m_bLimitMsgYes = False
+						m_bSmallScaleAccepted = False
 						Return emptySize
 					End If
 				End If
@@ -2129,11 +2126,9 @@ RestoreCalc:
 		If Not timeCounter.IsTimeOver Then
 			Return False
 		End If
-		Dim dlgResult As System.Windows.Forms.DialogResult
 		Dim dlg As New PaperCalcTimeOver(Me)
 		dlg.Owner = WizardDlgCur
-		dlgResult = dlg.ShowDialog()
-		If dlgResult = System.Windows.Forms.DialogResult.Cancel Then
+		If dlg.ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then
 			Return True
 		End If
 		Return False
@@ -2165,12 +2160,11 @@ RestoreCalc:
 
 			If vBreak.Extent = Excel.XlPageBreakExtent.xlPageBreakPartial Then
 				bBreakPartial = True
-				Dim i, breakCount As Integer
+				Dim i As Integer
 				Try
 					For i = 1 To vPageBreaksTmp
 						vBreak.DragOff(Excel.XlDirection.xlToRight, 1)
-						breakCount = VPageBreaksCount()
-						If breakCount = 0 Then
+						If VPageBreaksCount() = 0 Then
 							Exit For
 						End If
 						zoom = CInt(curSheet.PageSetup.Zoom)
@@ -2217,12 +2211,11 @@ RestoreCalc:
 
 			If hBreak.Extent = Excel.XlPageBreakExtent.xlPageBreakPartial Then
 				bBreakPartial = True
-				Dim i, breakCount As Integer
+				Dim i As Integer
 				Try
 					For i = 1 To hPageBreaksTmp
 						hBreak.DragOff(Excel.XlDirection.xlDown, 1)
-						breakCount = HPageBreaksCount()
-						If breakCount = 0 Then
+						If HPageBreaksCount() = 0 Then
 							Exit For
 						End If
 						zoom = CInt(curSheet.PageSetup.Zoom)
@@ -2345,14 +2338,14 @@ RestoreCalc:
 		curSheet = CType(m_appliObj.ActiveSheet, Excel.Worksheet)
 		orgView = m_appliObj.ActiveWindow.View
 		orgPrinter = ActivePrinter
-		m_bSrc = True
+		m_bNextPaperIsSrc = True
 		' Reset on each run, so the small-scale question is asked at most once per
 		' calculation.
-		m_bLimitMsgYes = False
+		m_bSmallScaleAccepted = False
 		bDlgAlert = m_appliObj.DisplayAlerts
 		Try
 			timeCnt = New CommonBase.TimeCounter()
-			timeCnt.StartTimeCount(25000)
+			timeCnt.StartTimeCount(CONTINUEMESSAGETIME)
 			m_appliObj.ScreenUpdating = False
 			m_appliObj.EnableEvents = False
 			Try
@@ -2537,11 +2530,11 @@ RestoreCalc:
 		curSheet = CType(m_appliObj.ActiveSheet, Excel.Worksheet)
 		orgView = m_appliObj.ActiveWindow.View
 		orgPrinter = ActivePrinter
-		m_bSrc = True
+		m_bNextPaperIsSrc = True
 		bDlgAlert = m_appliObj.DisplayAlerts
 		Try
 			timeCnt = New CommonBase.TimeCounter()
-			timeCnt.StartTimeCount(25000)
+			timeCnt.StartTimeCount(CONTINUEMESSAGETIME)
 			m_appliObj.ScreenUpdating = False
 			m_appliObj.EnableEvents = False
 			Try
@@ -2652,7 +2645,7 @@ RestoreCalc:
 		' when the orientation is turned. The ratio below is computed in Long so the product
 		' does not overflow Integer. With margins of 100 x 200 and a maximum of 10000 x 20000,
 		' a width of 3000 gives 2900 * 19800 / 9900 = 5800.
-		m_pSwapHeight = psize.Height
+		m_swapHeight = psize.Height
 
 		' 最大用紙と同じ縦横比にする
 		psize.Height = CInt(Int(CLng(psize.Width - SDKSetting.DrvMarginSize.Width) * (SDKSetting.DrvUDPMaxSize.Height - SDKSetting.DrvMarginSize.Height) / (SDKSetting.DrvUDPMaxSize.Width - SDKSetting.DrvMarginSize.Width)))
@@ -2746,7 +2739,7 @@ RestoreCalc:
 					' After a flip, the width is the height saved by
 					' GetPrintAreaSize2_CalcBasePaperSize_B, and the height again follows the
 					' maximum paper's ratio.
-					newSize.Width = m_pSwapHeight
+					newSize.Width = m_swapHeight
 					newSize.Width = Math.Min(newSize.Width, SDKSetting.DrvUDPMaxSize.Width)
 					newSize.Width = Math.Max(newSize.Width, SDKSetting.DrvUDPMinSize.Width)
 					newSize.Height = CInt(Int(CLng(newSize.Width - SDKSetting.DrvMarginSize.Width) * (SDKSetting.DrvUDPMaxSize.Height - SDKSetting.DrvMarginSize.Height) / (SDKSetting.DrvUDPMaxSize.Width - SDKSetting.DrvMarginSize.Width)))
@@ -2925,7 +2918,7 @@ RestoreCalc:
 			m_curPaperWidth = SDKSetting.PS_InPaperWidth
 			m_curPaperHeight = SDKSetting.PS_InPaperHeight
 
-			If Options.bDataCentering AndAlso m_ExcelSheetType <> EXCEL_SHEET_TYPE.EXCEL_SHEET_CHART Then
+			If Options.DataCentering AndAlso m_ExcelSheetType <> EXCEL_SHEET_TYPE.EXCEL_SHEET_CHART Then
 				curSheet = CType(CType(m_appliObj.ActiveWorkbook, Excel._Workbook).ActiveSheet, Excel.Worksheet)
 				curSheet.PageSetup.CenterHorizontally = True
 				DoEvents()
@@ -2991,18 +2984,18 @@ RestoreCalc:
 			bRet = False
 		End If
 		If curSheet IsNot Nothing Then
-			Dim str As String
+			Dim headerFooterText As String
 			With curSheet.PageSetup
-				str = .CenterHeader & .LeftHeader & .RightHeader
+				headerFooterText = .CenterHeader & .LeftHeader & .RightHeader
 			End With
-			If str.Length <> 0 Then
+			If headerFooterText.Length <> 0 Then
 				UseHeader = True
 				bRet = False
 			End If
 			With curSheet.PageSetup
-				str = .CenterFooter & .LeftFooter & .RightFooter
+				headerFooterText = .CenterFooter & .LeftFooter & .RightFooter
 			End With
-			If str.Length <> 0 Then
+			If headerFooterText.Length <> 0 Then
 				UseFooter = True
 				bRet = False
 			End If
@@ -3235,12 +3228,11 @@ RestoreCalc:
 	''' <returns>True : アクティブブックがなく、保護ビューのウィンドウが存在する場合</returns>
 	''' <remarks></remarks>
 	Protected Overrides Function CheckSandBoxProc() As Boolean
-		If Not CType(m_appliObj, Excel.Application).ActiveWorkbook Is Nothing Then
+		If Not m_appliObj.ActiveWorkbook Is Nothing Then
 			Return False
 		End If
 		' ProtectedViewWindows is reached late bound through CObj.
-		Dim viewCount As Integer = CInt(CObj(Me.m_appliObj).ProtectedViewWindows.Count)
-		If 0 < viewCount Then
+		If 0 < CInt(CObj(Me.m_appliObj).ProtectedViewWindows.Count) Then
 			Return True
 		End If
 
@@ -3254,13 +3246,13 @@ RestoreCalc:
 		' DoEvents の間に ScreenUpdating が書き換えられた状態になるのを回避するため、
 		' ScreenUpdating = False の状態で DoEvents を実施し、元の状態に戻す
 
-		Dim bSrc As Boolean = Me.AppScreenUpdating
+		Dim bScreenUpdating As Boolean = Me.AppScreenUpdating
 		Try
 			Me.AppScreenUpdating = False
 			MyBase.DoEvents()
 
 		Finally
-			Me.AppScreenUpdating = bSrc
+			Me.AppScreenUpdating = bScreenUpdating
 		End Try
 	End Sub
 #End Region

@@ -23,8 +23,8 @@ Partial Public Class ConnectMain
     End Sub
 
     Public Sub OnConnection(ByVal application As Object, ByVal connectMode As Extensibility.ext_ConnectMode, ByVal addInInst As Object, ByRef custom As System.Array) Implements Extensibility.IDTExtensibility2.OnConnection
-        Dim appLocale As String
-        Dim defaultInchUnit As Boolean
+        Dim langName As String
+        Dim useInch As Boolean
         Try
             ' On Windows versions with a major number below 5 nothing is initialized, so every
             ' later callback sees no common object and returns early.
@@ -32,16 +32,16 @@ Partial Public Class ConnectMain
             If custom.Length > 0 Then
                 ' When the host passes custom data, connection continues only if the element
                 ' at index 1 is 1; any other value stops here before the common object exists.
-                Dim iCustomCount As Integer = CType(custom.GetValue(1), Integer)
+                Dim customFlag As Integer = CType(custom.GetValue(1), Integer)
                 '呼び出し元がTaskpaneからの場合、処理終了(flag=1の時にTaskpaneから呼出し）
-                If iCustomCount <> 1 Then
+                If customFlag <> 1 Then
                     Return
                 End If
             End If
             'ローカライズ設定	
-            appLocale = MultiLanguageInit(defaultInchUnit)
+            langName = MultiLanguageInit(useInch)
 
-            m_commonObj = CommonBase.CreateCommon(application, appLocale, defaultInchUnit)
+            m_commonObj = CommonBase.CreateCommon(application, langName, useInch)
             ' Without a common object the add-in stays inert: OnStartupComplete,
             ' OnBeginShutdown and GetCustomUI all return early.
             If m_commonObj Is Nothing Then Return
@@ -78,8 +78,8 @@ Partial Public Class ConnectMain
             Throw expBase
 
         Catch exp As Exception
-            Dim expBase As New ExceptionCriticalError
-            expBase.ShowErrMsgBox()
+            Dim expCritical As New ExceptionCriticalError
+            expCritical.ShowErrMsgBox()
             ' A critical-error message is shown, but the original exception is the one
             ' rethrown.
             Throw exp
@@ -119,8 +119,8 @@ Partial Public Class ConnectMain
             expBase.ShowErrMsgBox()
 
         Catch exp As Exception
-            Dim expBase As New ExceptionCriticalError
-            expBase.ShowErrMsgBox()
+            Dim expCritical As New ExceptionCriticalError
+            expCritical.ShowErrMsgBox()
         Finally
 
         End Try

@@ -170,7 +170,7 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
                 If Not m_ribbonCtrl Is Nothing Then
                     ' With the group hidden, the previously stored selection is written back
                     ' unchanged.
-                    If (m_ribbonCtrl.GetVisible("PrintPlugInGroup")) Then
+                    If (m_ribbonCtrl.GetVisible(iPFRbnController.RBNGRP_PRINTPLUGIN)) Then
                         If Not GaroPrinterList Is Nothing Then
                             ' The selected index is checked against Count before the list is
                             ' read.
@@ -272,8 +272,8 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Shared Function InitLocaleFromDriver() As String
-        Const REG_KEY As String = "SOFTWARE\Selnevel\GARO1"
-        Const REG_VALUE As String = "LocaleInfo"
+        Const REG_KEY As String = Constants.Reg.DRV_LOCALE_SUBKEYNAME
+        Const REG_VALUE As String = Constants.Reg.DRV_LOCALE_VALNAME
 
         Dim localeInfo As String = Nothing
         Dim langCode As String
@@ -287,26 +287,26 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
         ' Uppercased so hex letters match regardless of case. For example, "040c" is treated
         ' as "040C".
         Select Case localeInfo.ToUpper()
-            Case "0411"
-                langCode = "ja"
-            Case "0409"
-                langCode = "en"
-            Case "040C"
-                langCode = "fr"
-            Case "0410"
-                langCode = "it"
-            Case "0407"
-                langCode = "de"
-            Case "040A"
-                langCode = "es"
-            Case "0804"
-                langCode = "zh-CN"
-            Case "0412"
-                langCode = "ko"
-            Case "0419"
-                langCode = "ru"
-            Case "0416"
-                langCode = "pt-BR"
+            Case Constants.DRVLOCALE.JA
+                langCode = Constants.LANG.JA
+            Case Constants.DRVLOCALE.EN
+                langCode = Constants.LANG.EN
+            Case Constants.DRVLOCALE.FR
+                langCode = Constants.LANG.FR
+            Case Constants.DRVLOCALE.IT
+                langCode = Constants.LANG.IT
+            Case Constants.DRVLOCALE.DE
+                langCode = Constants.LANG.DE
+            Case Constants.DRVLOCALE.ES
+                langCode = Constants.LANG.ES
+            Case Constants.DRVLOCALE.ZH_CN
+                langCode = Constants.LANG.ZH_CN
+            Case Constants.DRVLOCALE.KO
+                langCode = Constants.LANG.KO
+            Case Constants.DRVLOCALE.RU
+                langCode = Constants.LANG.RU
+            Case Constants.DRVLOCALE.PT_BR
+                langCode = Constants.LANG.PT_BR
             Case Else
                 ' Unmapped values throw, so the caller uses the system language instead.
                 Throw New Exception
@@ -320,20 +320,20 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Shared Function InitLocaleFromSystem() As String
-        Dim langCode As String = "en"
+        Dim langCode As String = Constants.LANG.EN
         Dim uiLangCode As String = Threading.Thread.CurrentThread.CurrentUICulture.TwoLetterISOLanguageName
 
         ' Only the base language is compared, so every regional variant maps to one culture.
         ' Any "zh" UI becomes zh-CN, any "pt" becomes pt-BR, and anything unlisted gives
         ' English.
         Select Case uiLangCode
-            Case "ja", "en", "fr", "it", "de", "es", "ko", "ru"
+            Case Constants.LANG.JA, Constants.LANG.EN, Constants.LANG.FR, Constants.LANG.IT, Constants.LANG.DE, Constants.LANG.ES, Constants.LANG.KO, Constants.LANG.RU
                 '---Supported this language, use it.
                 langCode = uiLangCode
-            Case "zh"
-                langCode = "zh-CN"
-            Case "pt"
-                langCode = "pt-BR"
+            Case Constants.LANG.ZH
+                langCode = Constants.LANG.ZH_CN
+            Case Constants.LANG.PT
+                langCode = Constants.LANG.PT_BR
             Case Else
                 '---Don't support this language, use English.
         End Select
@@ -349,9 +349,7 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
             ' just that printer and no full enumeration runs.
             Dim lastSelectedPrinter As String = m_commonObj.GetRegLastSelection()
             If Not String.IsNullOrEmpty(lastSelectedPrinter) Then
-                Dim ret As Boolean = ListingPrinter_Reg(lastSelectedPrinter)
-
-                If ret Then
+                If ListingPrinter_Reg(lastSelectedPrinter) Then
                     Return True
                 End If
             End If
@@ -382,14 +380,14 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
             If m_appVersion < 12 Then
                 m_commonObj.ToolBarController.ToolbarPrinterCombo_SetItems(m_garoPrinterList, m_garoPrinterListSelected)
             Else
-                m_ribbonCtrl.InvalidateCtrl("ComboPrinters")
+                m_ribbonCtrl.InvalidateCtrl(iPFRbnController.RBNCMB_PRINTERS)
             End If
 
             m_commonObj.TargetPrinter = friendlyName
 
         Catch ex As Exception
 
-            CommonBase.TraceOut("Connect.ListingPringer_Reg - Exception")
+            CommonBase.TraceOut("Connect.ListingPrinter_Reg - Exception")
             CommonBase.TraceOut("    " & ex.[GetType]().ToString())
             CommonBase.TraceOut("    " & ex.Message)
             ' The error is only traced. Returning False lets the caller fall back to full
@@ -405,7 +403,7 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
 
             'NOTE: On Excel2003, My call would call to the Excel obj via PIA and that might hurt RCE.!
             If (m_appVersion < 12) Then
-                Return PrinterSelect_SetItems_Regacy()
+                Return PrinterSelect_SetItems_Legacy()
             Else
                 Return PrinterSelect_SetItems_2007Later()
             End If
@@ -413,7 +411,7 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
         End Try
     End Function
 
-    Public Function PrinterSelect_SetItems_Regacy() As Boolean
+    Public Function PrinterSelect_SetItems_Legacy() As Boolean
         'NOTE; ToolbarPrinters_Change
         m_commonObj.ToolBarController.ToolBarPrintersCombo_Clear()
 
@@ -446,16 +444,16 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
         ' Rebuilds the list from scratch. Names recognised by IsPluginAddPrinterName are
         ' skipped, and only supported printers are kept.
         m_garoPrinterList.Clear()
-        For Each s As String In System.Drawing.Printing.PrinterSettings.InstalledPrinters
-            If Not CommonBase.IsPluginAddPrinterName(s) Then
-                IsSupportedPrinter(s)
+        For Each printerName As String In System.Drawing.Printing.PrinterSettings.InstalledPrinters
+            If Not CommonBase.IsPluginAddPrinterName(printerName) Then
+                AddIfSupportedPrinter(printerName)
             End If
         Next
         ' -1 when the active printer is not in the list.
         Return printerList.IndexOf(m_commonObj.ActivePrinter)
     End Function
 
-    Private Sub IsSupportedPrinter(ByVal friendlyName As String)
+    Private Sub AddIfSupportedPrinter(ByVal friendlyName As String)
         If m_commonObj.IsSupportedPrinter(friendlyName) = True Then
             'Add to result list.
             m_garoPrinterList.Add(friendlyName)
@@ -517,7 +515,7 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
 
             m_commonObj.TargetPrinter = m_garoPrinterList(m_garoPrinterListSelected)
             ' The selection is pushed to the ribbon after TargetPrinter is set.
-            m_ribbonCtrl.SetItemSelectedIdx("ComboPrinters", m_garoPrinterListSelected)
+            m_ribbonCtrl.SetItemSelectedIdx(iPFRbnController.RBNCMB_PRINTERS, m_garoPrinterListSelected)
         End If
     End Sub
 
@@ -530,11 +528,9 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
     Public Sub OnRibbonLoaded(ByVal ribbon As Object) Implements IRbn.OnRibbonLoaded
 
         Try
-            Dim ribbonObj As IRibbonUI = CType(ribbon, IRibbonUI)
-
             ' The controller is created before anything else that can fail, so the handlers
             ' below can tell a failed construction (Nothing) from a later failure.
-            m_ribbonCtrl = New iPFRbnController(Me, m_commonObj, ribbonObj)
+            m_ribbonCtrl = New iPFRbnController(Me, m_commonObj, CType(ribbon, IRibbonUI))
             m_ribbonCtrl.OpenPlugInRibbon()
 
             CommonBase.SetFocusToApp()
@@ -569,7 +565,7 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
             ' Runs on success and after a handled failure, making the group visible and
             ' forcing Office to re-query every callback.
             If Not m_ribbonCtrl Is Nothing Then
-                m_ribbonCtrl.SetVisible("PrintPlugInGroup", True)
+                m_ribbonCtrl.SetVisible(iPFRbnController.RBNGRP_PRINTPLUGIN, True)
                 m_ribbonCtrl.Invalidate()
                 Call New BootSplash(m_commonObj).ShowDialog()
             End If
@@ -579,24 +575,24 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
     End Sub
 
     Public Function OnRbn_GetVisible(ByVal control As Object) As Boolean Implements IRbn.OnRbn_GetVisible
-        Dim con As IRibbonControl = CType(control, IRibbonControl)
+        Dim officeControl As IRibbonControl = CType(control, IRibbonControl)
 
         ' This and the callbacks below assume OnRibbonLoaded has already set m_ribbonCtrl.
-        Return m_ribbonCtrl.GetVisible(con.Id)
+        Return m_ribbonCtrl.GetVisible(officeControl.Id)
     End Function
 
     Public Function OnRbn_GetEnabled(ByVal control As Object) As Boolean Implements IRbn.OnRbn_GetEnabled
-        Dim con As IRibbonControl = CType(control, IRibbonControl)
+        Dim officeControl As IRibbonControl = CType(control, IRibbonControl)
 
-        Return m_ribbonCtrl.GetEnabled(con.Id)
+        Return m_ribbonCtrl.GetEnabled(officeControl.Id)
     End Function
 
     Public Function OnRbn_GetLabel(ByVal control As Object) As String Implements IRbn.OnRbn_GetLabel
         Try
-            Dim con As IRibbonControl = CType(control, IRibbonControl)
+            Dim officeControl As IRibbonControl = CType(control, IRibbonControl)
 
             ' Any error yields an empty label instead of propagating into the ribbon callback.
-            Return m_ribbonCtrl.GetLabel(con.Id)
+            Return m_ribbonCtrl.GetLabel(officeControl.Id)
 
         Catch ex As Exception
             Return ""
@@ -604,47 +600,47 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
     End Function
 
     Public Function OnRbn_GetSuperTip(ByVal control As Object) As String Implements IRbn.OnRbn_GetSuperTip
-        Dim con As IRibbonControl = CType(control, IRibbonControl)
+        Dim officeControl As IRibbonControl = CType(control, IRibbonControl)
 
-        Return m_ribbonCtrl.GetSuperTip(con.Id)
+        Return m_ribbonCtrl.GetSuperTip(officeControl.Id)
     End Function
 
     Public Function OnRbn_GetImage(ByVal control As Object) As Object Implements IRbn.OnRbn_GetImage
-        Dim con As IRibbonControl = CType(control, IRibbonControl)
+        Dim officeControl As IRibbonControl = CType(control, IRibbonControl)
 
-        Return m_ribbonCtrl.GetImage(con.Id)
+        Return m_ribbonCtrl.GetImage(officeControl.Id)
     End Function
 
     Public Function OnRbn_GetItemCount(ByVal control As Object) As Integer Implements IRbn.OnRbn_GetItemCount
-        Dim con As IRibbonControl = CType(control, IRibbonControl)
+        Dim officeControl As IRibbonControl = CType(control, IRibbonControl)
 
-        Return m_ribbonCtrl.GetItemCount(con.Id)
+        Return m_ribbonCtrl.GetItemCount(officeControl.Id)
     End Function
 
     Public Function OnRbn_GetItemLabel(ByVal control As Object, ByVal index As Integer) As String Implements IRbn.OnRbn_GetItemLabel
-        Dim con As IRibbonControl = CType(control, IRibbonControl)
+        Dim officeControl As IRibbonControl = CType(control, IRibbonControl)
 
-        Return m_ribbonCtrl.GetItemLabel(con.Id, index)
+        Return m_ribbonCtrl.GetItemLabel(officeControl.Id, index)
     End Function
 
     Public Function OnRbn_GetSelectedIdx(ByVal control As Object) As Integer Implements IRbn.OnRbn_GetSelectedIdx
-        Dim con As IRibbonControl = CType(control, IRibbonControl)
+        Dim officeControl As IRibbonControl = CType(control, IRibbonControl)
 
-        Return m_ribbonCtrl.GetItemSelectedIdx(con.Id)
+        Return m_ribbonCtrl.GetItemSelectedIdx(officeControl.Id)
     End Function
 
     Public Sub OnRbn_ActionBtn(ByVal control As Object) Implements IRbn.OnRbn_ActionBtn
-        Dim con As IRibbonControl = CType(control, IRibbonControl)
+        Dim officeControl As IRibbonControl = CType(control, IRibbonControl)
 
-        m_ribbonCtrl.OnAction(con.Id)
+        m_ribbonCtrl.OnAction(officeControl.Id)
 
     End Sub
 
     Public Sub OnRbn_ActionCombo(ByVal control As Object, ByVal selectedItemID As String, ByVal selectedItemIndex As Integer) Implements IRbn.OnRbn_ActionCombo
-        Dim con As IRibbonControl = CType(control, IRibbonControl)
+        Dim officeControl As IRibbonControl = CType(control, IRibbonControl)
 
         ' Dispatch is by control id and the selected index.
-        m_ribbonCtrl.OnAction(con.Id, selectedItemIndex)
+        m_ribbonCtrl.OnAction(officeControl.Id, selectedItemIndex)
 
     End Sub
 
@@ -852,10 +848,10 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
             Dim oCmdBar As Office.CommandBar = oCommandBars.Item(m_commonObj.MenuBarName)
             ' If the first item of the first menu-bar popup is disabled, the start is declined
             ' with False and no message.
-            Dim oPopupBut As Office.CommandBarPopup = CType(oCmdBar.Controls.Item(1), Office.CommandBarPopup)
-            Dim oCtl As Office.CommandBarControl = oPopupBut.Controls.Item(1)
+            Dim firstMenuPopup As Office.CommandBarPopup = CType(oCmdBar.Controls.Item(1), Office.CommandBarPopup)
+            Dim firstMenuItem As Office.CommandBarControl = firstMenuPopup.Controls.Item(1)
 
-            If False = oCtl.Enabled Then
+            If False = firstMenuItem.Enabled Then
                 Return False
             End If
 
@@ -924,9 +920,9 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
     Public Sub ShowHelp()
         ' Help is looked up in a folder per language. For example, a LangName of "ja" gives
         ' <install dir>\ja\<HelpFileName>.
-        Dim helpFileName As String = My.Application.Info.DirectoryPath & "\" & m_commonObj.LangName & "\" & m_commonObj.HelpFileName
+        Dim helpFilePath As String = My.Application.Info.DirectoryPath & "\" & m_commonObj.LangName & "\" & m_commonObj.HelpFileName
 
-        System.Windows.Forms.Help.ShowHelp(Nothing, helpFileName)
+        System.Windows.Forms.Help.ShowHelp(Nothing, helpFilePath)
     End Sub
 
 #End Region
@@ -1025,7 +1021,7 @@ Friend Class DlgParent : Inherits NativeWindow : Implements IDisposable
 
         ' Only visible windows that carry a system menu qualify, which excludes hidden or
         ' menu-less windows of this process.
-        lStyle = WIN32API.GetWindowLongPtr(hWnd, WIN32API.GWL._STYLE)
+        lStyle = WIN32API.GetWindowLongPtr(hWnd, WIN32API.GWL.STYLE)
         ' WS_VISIBLE
         If (0 = (lStyle.ToInt64 And &H10000000L)) Then
             Return False
@@ -1069,12 +1065,8 @@ Friend Class PictureCreator : Inherits System.Windows.Forms.AxHost
     ''' <returns>Class of IPictureDisp</returns>
     ''' <remarks></remarks>
     Public Shared Function IPictureDisp(ByVal image As System.Drawing.Image) As stdole.IPictureDisp
-        Dim resImage As stdole.IPictureDisp = Nothing
-
         '==private========================================================
-        resImage = CType(GetIPictureDispFromPicture(image), stdole.IPictureDisp)
-
-        Return resImage
+        Return CType(GetIPictureDispFromPicture(image), stdole.IPictureDisp)
         '==private========================================================
 
     End Function

@@ -15,14 +15,13 @@ Friend Class Options
     '   プロパティ
     '----------------------------------------------------------------------
     ' 初期化画面を表示するか   
-    Public Shared Property ShowBootSprash() As Boolean
+    Public Shared Property ShowBootSplash() As Boolean
         Get
-            ' The value name "ShowBootSplash" is spelled differently from the property; keep
-            ' both as they are.
-            Return GetRegBoolValue("ShowBootSplash")
+            ' The registry value name "ShowBootSplash" is stored data; keep it as it is.
+            Return GetRegBoolValue(Constants.Reg.SPLASH_VALUE)
         End Get
         Set(ByVal value As Boolean)
-            SetRegBoolValue("ShowBootSplash", value)
+            SetRegBoolValue(Constants.Reg.SPLASH_VALUE, value)
         End Set
     End Property
 
@@ -30,42 +29,42 @@ Friend Class Options
     ' 情報を表示するかどうか
     Public Shared Property ShowNMInfo() As Boolean
         Get
-            Return GetRegBoolValue("ShowNMInfo")
+            Return GetRegBoolValue(Constants.Reg.NMINFO_VALUE)
         End Get
         Set(ByVal value As Boolean)
-            SetRegBoolValue("ShowNMInfo", value)
+            SetRegBoolValue(Constants.Reg.NMINFO_VALUE, value)
         End Set
     End Property
 
     ' 「利用規約」「プライバシー保護基本方針」に関する情報を表示するか   
     Public Shared Property ShowBannerInfo() As Boolean
         Get
-            Return GetRegBoolValue("ShowBannerInfo")
+            Return GetRegBoolValue(Constants.Reg.BANNERINFO_VALUE)
         End Get
         Set(ByVal value As Boolean)
-            SetRegBoolValue("ShowBannerInfo", value)
+            SetRegBoolValue(Constants.Reg.BANNERINFO_VALUE, value)
         End Set
     End Property
 
     ' 期限切れの警告メッセージを表示するか   
     Public Shared Property ShowPaperCalcTimeOver() As Boolean
         Get
-            Return GetRegBoolValue("ShowPaperCalcTimeOver")
+            Return GetRegBoolValue(Constants.Reg.PAPERCALCTIMEOVER_VALUE)
         End Get
         Set(ByVal value As Boolean)
-            SetRegBoolValue("ShowPaperCalcTimeOver", value)
+            SetRegBoolValue(Constants.Reg.PAPERCALCTIMEOVER_VALUE, value)
         End Set
     End Property
 
     ' 印刷中央割り付けを行うかどうか   
-    Public Shared Property bDataCentering() As Boolean
+    Public Shared Property DataCentering() As Boolean
         Get
             ' Stored under "CenteringPrint", not the property name; saved settings depend on
             ' this value name staying fixed.
-            Return GetRegBoolValue("CenteringPrint")
+            Return GetRegBoolValue(Constants.Reg.CENTERINGPRINT_VALUE)
         End Get
         Set(ByVal value As Boolean)
-            SetRegBoolValue("CenteringPrint", value)
+            SetRegBoolValue(Constants.Reg.CENTERINGPRINT_VALUE, value)
         End Set
     End Property
 
@@ -73,30 +72,30 @@ Friend Class Options
     Public Shared Property PPTIsHighResoMode() As Boolean
         Get
             ' Stored under "HiResoMode", which differs from the property name.
-            Return GetRegBoolValue("HiResoMode")
+            Return GetRegBoolValue(Constants.Reg.HIRESOMODE_VALUENAME)
         End Get
         Set(ByVal value As Boolean)
-            SetRegBoolValue("HiResoMode", value)
+            SetRegBoolValue(Constants.Reg.HIRESOMODE_VALUENAME, value)
         End Set
     End Property
 
     ' GPタブ実行中の待機画面を表示するかどうか
     Public Shared Property IsShowWaitingDlg() As Boolean
         Get
-            Return GetRegBoolValue("IsShowWaitingDlg")
+            Return GetRegBoolValue(Constants.Reg.ISSHOWWAITINGDLG_VALUENAME)
         End Get
         Set(ByVal value As Boolean)
-            SetRegBoolValue("IsShowWaitingDlg", value)
+            SetRegBoolValue(Constants.Reg.ISSHOWWAITINGDLG_VALUENAME, value)
         End Set
     End Property
 
     ' Excel用 ラスタ化を行うかどうか
     Public Shared Property UseXLRapidAnalysis() As Boolean
         Get
-            Return GetRegBoolValue("UseXLRapidAnalysis")
+            Return GetRegBoolValue(Constants.Reg.USE_XL_RAPIDANALYSIS_VALUENAME)
         End Get
         Set(ByVal value As Boolean)
-            SetRegBoolValue("UseXLRapidAnalysis", value)
+            SetRegBoolValue(Constants.Reg.USE_XL_RAPIDANALYSIS_VALUENAME, value)
         End Set
     End Property
 
@@ -105,22 +104,22 @@ Friend Class Options
     '----------------------------------------------------------------------
     ' bool型の指定名称の値を取得
     Private Shared Function GetRegBoolValue(ByVal valueName As String) As Boolean
-        Dim ov As Object
+        Dim storedValue As Object
 
         ' GetValue returns the default True when the key exists but the value is missing, and
         ' Nothing when the key itself is absent, so both cases read as switched on.
-        ov = My.Computer.Registry.GetValue( _
+        storedValue = My.Computer.Registry.GetValue( _
                         "HKEY_CURRENT_USER\Software\Canon\iPF PrintPlug-In", _
                         valueName, True)
 
         ' 指定値が無い場合、True を返す   
-        If ov Is Nothing Then
+        If storedValue Is Nothing Then
             Return True
         End If
 
         ' A stored DWORD of 0 reads as False and any other number as True; a string value goes
         ' through CBool parsing and throws if it is not numeric or "True"/"False".
-        Return CBool(ov)
+        Return CBool(storedValue)
     End Function
     ' bool型の指定名称の値にセット
     Private Shared Sub SetRegBoolValue(ByVal valueName As String, ByVal value As Boolean)

@@ -9,12 +9,12 @@ Friend NotInheritable Class PFCheck2
     Private m_startMsg As String
 
     ' マルチスレッド対応に向けたstatic変数Dictionary化
-    Private Shared m_Dict As Dictionary(Of String, PFCheck2)
+    Private Shared m_running As Dictionary(Of String, PFCheck2)
     Private Shared m_instance As PFCheck2
 
 
     ''' <summary>
-    ''' Calls compile away unless PFCHK is defined. When it is, this must run first, because m_Dict
+    ''' Calls compile away unless PFCHK is defined. When it is, this must run first, because m_running
     ''' is created only by the private constructor. Until then Start and End throw, and the error is
     ''' only traced.
     ''' </summary>
@@ -34,7 +34,7 @@ Friend NotInheritable Class PFCheck2
     ''' </summary>
     Private Sub New()
         'インスタンス生成用 
-        m_Dict = New Dictionary(Of String, PFCheck2)
+        m_running = New Dictionary(Of String, PFCheck2)
     End Sub
 
     Private Sub New(ByVal startMsg As String)
@@ -48,10 +48,10 @@ Friend NotInheritable Class PFCheck2
         ' keeps its start time.
         Try
             '既に登録されているか確認
-            If m_Dict.ContainsKey(msg) = True Then
+            If m_running.ContainsKey(msg) = True Then
             End If
             ' 計測中のデータを保存する
-            m_Dict.Add(msg, New PFCheck2(msg))
+            m_running.Add(msg, New PFCheck2(msg))
         Catch ex As Exception
             Trace.Write(String.Format("(ERR)StartPFCHK key={0} is Err", msg))
         End Try
@@ -63,20 +63,20 @@ Friend NotInheritable Class PFCheck2
         ' key can be used again.
         Try
             '開始済みのデータを取得
-            Dim stackData As PFCheck2 = m_Dict(keyString)
+            Dim entry As PFCheck2 = m_running(keyString)
 
             '停止
-            stackData.Stop()
+            entry.Stop()
 
             ' An empty msg gives a line with only the start label.
             If msg = "" Then
-                Trace.Write(String.Format("PFCHK {0} , {1},ms", stackData.m_startMsg, stackData.ElapsedMilliseconds))
+                Trace.Write(String.Format("PFCHK {0} , {1},ms", entry.m_startMsg, entry.ElapsedMilliseconds))
             Else
-                Trace.Write(String.Format("PFCHK from {0}, to {1} , {2},ms", stackData.m_startMsg, msg, stackData.ElapsedMilliseconds))
+                Trace.Write(String.Format("PFCHK from {0}, to {1} , {2},ms", entry.m_startMsg, msg, entry.ElapsedMilliseconds))
             End If
 
             '完了したら削除
-            m_Dict.Remove(keyString)
+            m_running.Remove(keyString)
         Catch ex As Exception
             Trace.Write(String.Format("(ERR)EndPFCHK key={0} is not Found", keyString))
             Trace.Write("    " + ex.GetType().ToString())            ' 例外オブジェクトのクラス名を表示

@@ -8,7 +8,7 @@ Friend Class PlugInOptions
 
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
 
-        Me.CHKB_CENTERING.Checked = Options.bDataCentering
+        Me.CHKB_CENTERING.Checked = Options.DataCentering
         Me.CB_PPT_HIRESOMODE.Checked = Options.PPTIsHighResoMode
         Me.CB_IsShowWaitingDlg.Checked = Options.IsShowWaitingDlg
         Me.CB_XL_UseRapidAnalysisMethod.Checked = Options.UseXLRapidAnalysis
@@ -20,13 +20,12 @@ Friend Class PlugInOptions
 
     Private Sub OK_Button_Click(sender As System.Object, e As System.EventArgs) Handles OK_Button.Click
         Try
-            Options.bDataCentering = Me.CHKB_CENTERING.Checked
+            Options.DataCentering = Me.CHKB_CENTERING.Checked
             Options.PPTIsHighResoMode = Me.CB_PPT_HIRESOMODE.Checked
             Options.IsShowWaitingDlg = Me.CB_IsShowWaitingDlg.Checked
             Options.UseXLRapidAnalysis = Me.CB_XL_UseRapidAnalysisMethod.Checked
         Catch ex As Exception
-            Dim ece As New ExceptionCriticalError(ex)
-            ece.ShowErrMsgBox()
+            Call New ExceptionCriticalError(ex).ShowErrMsgBox()
         Finally
             ' Runs even when saving failed, so the dialog still closes with OK after the error
             ' box.

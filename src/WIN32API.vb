@@ -12,7 +12,7 @@ Friend Class WIN32API
     End Enum
 
     Public Enum GWL As Integer
-        _STYLE = -16
+        STYLE = -16
     End Enum
 
     Public Delegate Function EnumWindowsProc(ByVal hWnd As IntPtr, ByVal lParam As IntPtr) As Boolean

@@ -4,7 +4,8 @@ Imports System.Runtime.InteropServices
 
 ''' <summary>
 ''' Serves the Office ribbon callbacks for the plug-in tab. Each callback looks a control up by
-''' its id, so every name constant above must match an id in officeRbn.xml.
+''' its id, so every name constant below must match an id in the RibbonCustomUI entry of
+''' My/Resources/Resource.resx.
 ''' </summary>
 <ComVisible(False)> _
 Friend Class iPFRbnController
@@ -12,8 +13,8 @@ Friend Class iPFRbnController
 #Region "コントロール名定数"
 
     '========================================================================================
-    ' 下記項目はすべて officeRbn.xmlで定義した値と同じもの。
-    ' officeRbn.xmlで定義した値を変更した場合は、ここも同様に変更する必要がある。
+    ' 下記項目はすべて My/Resources/Resource.resx の RibbonCustomUI で定義した値と同じもの。
+    ' RibbonCustomUI で定義した値を変更した場合は、ここも同様に変更する必要がある。
     '========================================================================================
     '-- リボンタブ
     Public Const RBNTAB_PRINTPLUGIN As String = "PrintPlugInTab"
@@ -148,8 +149,6 @@ Friend Class iPFRbnController
     '========================================================================================
     Public Sub OpenPlugInRibbon()
 
-        Dim myException As ExceptionBase
-
         Try
             m_commonInst.SetCursorBusy()
 
@@ -159,8 +158,7 @@ Friend Class iPFRbnController
                 ' 内部プログラムのレジストリや、DLLが消されている場合を考慮
                 DoCtrlDisable()
 
-                myException = New ExceptionDmyPrinterNotFound
-                Throw myException
+                Throw New ExceptionDmyPrinterNotFound
             End If
 
             '-- プリンタ列挙(初回実行時のみ処理実行)
@@ -190,9 +188,6 @@ Friend Class iPFRbnController
     End Sub
 
     Private Sub printerComboSelectionChanged(ByVal newIndex As Integer)
-        Dim myException As ExceptionBase
-        Dim myExceptionCritical As ExceptionCriticalError
-
         Try
             ' The index is stored before the list is read, because the lookup below goes
             ' through GaroPrinterSelectedIndex.
@@ -200,10 +195,10 @@ Friend Class iPFRbnController
 
             '-- "プリンタを探す..."が選択された場合はプリンタを再列挙
             '-- それ以外のケースでプリンタ変更
-            Dim strItem As String = m_connectInst.GaroPrinterList(m_connectInst.GaroPrinterSelectedIndex)
+            Dim selectedItem As String = m_connectInst.GaroPrinterList(m_connectInst.GaroPrinterSelectedIndex)
             ' Picking the search entry lists the printers again. Any other entry becomes the
             ' target printer.
-            If strItem = My.Resources.Resource.RCSTR_TB_CmbItem_SearchPrinter Then
+            If selectedItem = My.Resources.Resource.RCSTR_TB_CmbItem_SearchPrinter Then
                 m_commonInst.SetCursorBusy()
                 Try
                     m_connectInst.ListingPrinter()
@@ -211,15 +206,14 @@ Friend Class iPFRbnController
                     m_commonInst.SetCursorIdle()
                 End Try
             Else
-                m_commonInst.TargetPrinter = strItem
+                m_commonInst.TargetPrinter = selectedItem
             End If
 
         Catch ex As ExceptionBase
-            myException = ex
-            myException.ShowErrMsgBox()
+            ex.ShowErrMsgBox()
         Catch ex As Exception
-            myExceptionCritical = New ExceptionCriticalError(ex)
-            myExceptionCritical.ShowErrMsgBox()
+            Dim exNew As ExceptionCriticalError = New ExceptionCriticalError(ex)
+            exNew.ShowErrMsgBox()
         End Try
 
 
@@ -327,8 +321,7 @@ Friend Class iPFRbnController
             Return ""
         Else
             ' For the drop-down, an index at or past the item count yields "".
-            Dim ret As String = ctrlInst.ItemLabel(itemIndex)
-            Return ret
+            Return ctrlInst.ItemLabel(itemIndex)
         End If
     End Function
 
@@ -437,7 +430,7 @@ Friend Class RibbonDropDown
     Private m_itemCollection As System.Collections.Specialized.StringCollection
     Private m_selectedIdx As Integer
 
-    Public SelectionChanged As SelectionChandedEventHandler
+    Public SelectionChanged As SelectionChangedEventHandler
 
     Public Sub New(ByVal name As String)
         MyBase.New(name)
@@ -487,7 +480,7 @@ Friend Class RibbonDropDown
         End If
     End Sub
 
-    Public Delegate Sub SelectionChandedEventHandler(ByVal newIndex As Integer)
+    Public Delegate Sub SelectionChangedEventHandler(ByVal newIndex As Integer)
 End Class
 
 <ComVisible(False)> _
@@ -607,8 +600,8 @@ Friend MustInherit Class RibbonControl
         End Set
     End Property
 
-    Public Sub SetImage(ByVal _bmpImage As Bitmap)
-        Me.BMPImage = _bmpImage
+    Public Sub SetImage(ByVal image As Bitmap)
+        Me.BMPImage = image
     End Sub
 
     ''' <summary>
@@ -644,8 +637,8 @@ Friend MustInherit Class RibbonControl
         ' changes are only stored and Office is not told.
         If Me.Parent Is Nothing = True Then Return
 
-        ' Office calls the getters for this id again. The name must match the id in
-        ' officeRbn.xml.
+        ' Office calls the getters for this id again. The name must match the id in the
+        ' RibbonCustomUI entry of My/Resources/Resource.resx.
         Me.Parent.OfficeRibbonUI.InvalidateControl(Me.Name)
     End Sub
     Public Overridable Sub OnAction()

@@ -46,7 +46,7 @@ Friend Class iPFToolbarController
 	Private WithEvents m_commandBar As Office.CommandBar
 
 	Private WithEvents m_menuIPFMenu As Office.CommandBarPopup
-	Private WithEvents m_btmMenuEnvironmentalSetting As Office.CommandBarButton
+	Private WithEvents m_btnMenuEnvironmentalSetting As Office.CommandBarButton
 	Private WithEvents m_btnMenuVersion As Office.CommandBarButton
 	Private WithEvents m_btnMenuHelp As Office.CommandBarButton
 	Private WithEvents m_cmbPrinters As Office.CommandBarComboBox
@@ -109,7 +109,7 @@ Friend Class iPFToolbarController
             m_commandBar = CreateCommandBar(cmdBars, m_toolBarName, m_toolBarPos.tbPos)
 			With m_commandBar
 				' Protection is lifted first so the bar's controls can be changed.
-				' UpdateSettingToRegisterd sets it again a few lines later.
+				' UpdateSettingToRegistered sets it again a few lines later.
 				.Protection = Office.MsoBarProtection.msoBarNoProtection
 
 				' When the bar holds exactly one control, it is hidden, disabled and kept so that
@@ -121,7 +121,7 @@ Friend Class iPFToolbarController
                 End If
 			End With
 
-			UpdateSettingToRegisterd()
+			UpdateSettingToRegistered()
 
             m_toolBarConstructedCorrectly = True
 		Catch exb As ExceptionBase
@@ -148,8 +148,8 @@ Friend Class iPFToolbarController
             m_btnMenuVersion.Caption = My.Resources.Resource.RCSTR_HM_Version
             m_btnMenuHelp = CreateButton(btns, iPFToolbarController.INFOMENU_HELP)
             m_btnMenuHelp.Caption = My.Resources.Resource.RCSTR_HM_Help
-			m_btmMenuEnvironmentalSetting = CreateButton(btns, iPFToolbarController.INFOMENU_ENVSET)
-			m_btmMenuEnvironmentalSetting.Caption = My.Resources.Resource.RCSTR_HM_EnvSet
+			m_btnMenuEnvironmentalSetting = CreateButton(btns, iPFToolbarController.INFOMENU_ENVSET)
+			m_btnMenuEnvironmentalSetting.Caption = My.Resources.Resource.RCSTR_HM_EnvSet
 			If Marshal.IsComObject(btns) Then Marshal.ReleaseComObject(btns)
 
             m_cmbPrinters = CreateComboBox(ctrls, iPFToolbarController.ID_PRINTERCOMBOBOX)
@@ -242,10 +242,10 @@ Friend Class iPFToolbarController
         End If
 
         Dim ctrlsPopup As Office.CommandBarControls = If(Nothing Is m_menuIPFMenu, Nothing, m_menuIPFMenu.Controls)
-		If (Not (Nothing Is m_btmMenuEnvironmentalSetting)) Then
+		If (Not (Nothing Is m_btnMenuEnvironmentalSetting)) Then
 			Dim cmdBarCtrl As Office.CommandBarControl = FindCmdBarControl(ctrlsPopup, iPFToolbarController.INFOMENU_ENVSET)
 			If (Not (Nothing Is cmdBarCtrl)) Then
-				m_btmMenuEnvironmentalSetting = CType(cmdBarCtrl, Office.CommandBarButton)
+				m_btnMenuEnvironmentalSetting = CType(cmdBarCtrl, Office.CommandBarButton)
 			End If
 		End If
 
@@ -286,7 +286,7 @@ Friend Class iPFToolbarController
 	''' Blocks customizing, resizing and vertical docking, then applies the visibility read back
 	''' when this object was constructed.
 	''' </summary>
-	Public Sub UpdateSettingToRegisterd()
+	Public Sub UpdateSettingToRegistered()
 		m_commandBar.Protection = (Office.MsoBarProtection.msoBarNoCustomize Or _
 			Office.MsoBarProtection.msoBarNoResize Or _
 			Office.MsoBarProtection.msoBarNoVerticalDock)
@@ -300,36 +300,36 @@ Friend Class iPFToolbarController
         ' image, text.
         Try
             ' set clipboard backup
-            Dim scAudio As Boolean = My.Computer.Clipboard.ContainsAudio
-            Dim scFileDrop As Boolean = My.Computer.Clipboard.ContainsFileDropList
-            Dim scImage As Boolean = My.Computer.Clipboard.ContainsImage
-            Dim scText As Boolean = My.Computer.Clipboard.ContainsText
+            Dim hasAudio As Boolean = My.Computer.Clipboard.ContainsAudio
+            Dim hasFileDropList As Boolean = My.Computer.Clipboard.ContainsFileDropList
+            Dim hasImage As Boolean = My.Computer.Clipboard.ContainsImage
+            Dim hasText As Boolean = My.Computer.Clipboard.ContainsText
 
-            Dim stAudio As System.IO.Stream = Nothing
-            Dim scFileDropList As StringCollection = Nothing
-            Dim imgSource As Image = Nothing
-            Dim strImg As String = Nothing
+            Dim savedAudio As System.IO.Stream = Nothing
+            Dim savedFileDropList As StringCollection = Nothing
+            Dim savedImage As Image = Nothing
+            Dim savedText As String = Nothing
 
-            If (scAudio) Then
-                stAudio = My.Computer.Clipboard.GetAudioStream
-            ElseIf (scFileDrop) Then
-                scFileDropList = My.Computer.Clipboard.GetFileDropList
-            ElseIf (scImage) Then
-                imgSource = My.Computer.Clipboard.GetImage()
-            ElseIf (scText) Then
-                strImg = My.Computer.Clipboard.GetText()
+            If (hasAudio) Then
+                savedAudio = My.Computer.Clipboard.GetAudioStream
+            ElseIf (hasFileDropList) Then
+                savedFileDropList = My.Computer.Clipboard.GetFileDropList
+            ElseIf (hasImage) Then
+                savedImage = My.Computer.Clipboard.GetImage()
+            ElseIf (hasText) Then
+                savedText = My.Computer.Clipboard.GetText()
             End If
 
             ' One 16x16 bitmap is reused for every icon: it is cleared to ButtonFace before each
             ' draw, so magenta pixels made transparent show the button colour rather than the
             ' previous icon.
             Dim bmp As New Bitmap(16, 16) 'Icon size!!!!
-            Dim ig As Graphics = Graphics.FromImage(bmp)
+            Dim iconGraphics As Graphics = Graphics.FromImage(bmp)
             If Not IsNothing(m_btnPrintWiz) Then
                 Dim bmpPrint As New Bitmap(My.Resources.Resource.Tb_Btn_Print_e)
                 bmpPrint.MakeTransparent(System.Drawing.Color.Magenta)
-                ig.Clear(FromKnownColor(KnownColor.ButtonFace))
-                ig.DrawImage(bmpPrint, 0, 0)
+                iconGraphics.Clear(FromKnownColor(KnownColor.ButtonFace))
+                iconGraphics.DrawImage(bmpPrint, 0, 0)
                 ' PasteFace takes the face from the clipboard, so each icon must be put there just
                 ' before its own PasteFace call.
                 My.Computer.Clipboard.SetImage(bmp)
@@ -339,23 +339,23 @@ Friend Class iPFToolbarController
             If Not IsNothing(m_btnBannerWiz) Then
                 Dim bmpWizard As New Bitmap(My.Resources.Resource.tb_btn_wizard_e)
                 bmpWizard.MakeTransparent(System.Drawing.Color.Magenta)
-                ig.Clear(FromKnownColor(KnownColor.ButtonFace))
-                ig.DrawImage(bmpWizard, 0, 0)
+                iconGraphics.Clear(FromKnownColor(KnownColor.ButtonFace))
+                iconGraphics.DrawImage(bmpWizard, 0, 0)
                 My.Computer.Clipboard.SetImage(bmp)
                 m_btnBannerWiz.PasteFace()
                 bmpWizard.Dispose()
             End If
-            ig.Dispose()
+            iconGraphics.Dispose()
             bmp.Dispose()
 
-            If ((scAudio) And (Not IsNothing(stAudio))) Then
-                My.Computer.Clipboard.SetAudio(stAudio)
-            ElseIf ((scFileDrop) And (Not IsNothing(scFileDropList))) Then
-                My.Computer.Clipboard.SetFileDropList(scFileDropList)
-            ElseIf ((scImage) And (Not IsNothing(imgSource))) Then
-                My.Computer.Clipboard.SetImage(imgSource)
-            ElseIf ((scText) And (Not IsNothing(strImg))) Then
-                My.Computer.Clipboard.SetText(strImg)
+            If ((hasAudio) And (Not IsNothing(savedAudio))) Then
+                My.Computer.Clipboard.SetAudio(savedAudio)
+            ElseIf ((hasFileDropList) And (Not IsNothing(savedFileDropList))) Then
+                My.Computer.Clipboard.SetFileDropList(savedFileDropList)
+            ElseIf ((hasImage) And (Not IsNothing(savedImage))) Then
+                My.Computer.Clipboard.SetImage(savedImage)
+            ElseIf ((hasText) And (Not IsNothing(savedText))) Then
+                My.Computer.Clipboard.SetText(savedText)
             Else
                 ' None of the saved formats was present, so the clipboard is emptied rather than
                 ' left holding the last icon.
@@ -401,9 +401,9 @@ Friend Class iPFToolbarController
                 m_btnMenuVersion.Delete()
                 m_btnMenuVersion = Nothing
             End If
-            If (Not (Nothing Is m_btmMenuEnvironmentalSetting)) Then
-                m_btmMenuEnvironmentalSetting.Delete()
-                m_btmMenuEnvironmentalSetting = Nothing
+            If (Not (Nothing Is m_btnMenuEnvironmentalSetting)) Then
+                m_btnMenuEnvironmentalSetting.Delete()
+                m_btnMenuEnvironmentalSetting = Nothing
             End If
             If (Not (Nothing Is m_menuIPFMenu)) Then
                 m_menuIPFMenu.Delete()
@@ -559,7 +559,7 @@ Friend Class iPFToolbarController
         End Try
     End Sub
 
-    Private Sub OnIFPMenuEnvironmentalSettingClicked(ByVal Ctrl As Office.CommandBarButton, ByRef CancelDefault As Boolean) Handles m_btmMenuEnvironmentalSetting.Click
+    Private Sub OnIPFMenuEnvironmentalSettingClicked(ByVal Ctrl As Office.CommandBarButton, ByRef CancelDefault As Boolean) Handles m_btnMenuEnvironmentalSetting.Click
 		ConnectMain.ShowEnvironmentalSetting(New DlgParent)
 	End Sub
 
@@ -631,9 +631,7 @@ Friend Class iPFToolbarController
             Return cmdBar
         End If
 
-        cmdBar = cmdBars.Add(cmdBarName, pos, Nothing, True)
-
-        Return cmdBar
+        Return cmdBars.Add(cmdBarName, pos, Nothing, True)
     End Function
 
     Private Shared Function FindCmdBarControl(ByVal cmdBarCtrls As Office.CommandBarControls, _

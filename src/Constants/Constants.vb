@@ -36,38 +36,38 @@ Namespace Constants
     <System.Runtime.InteropServices.ComVisible(False)> _
     Friend Class Reg
         ''' <summary>
-        ''' The *_PASS constants spell out this hive name themselves rather than using ROOT, so
+        ''' The *_PATH constants spell out this hive name themselves rather than using ROOT, so
         ''' changing ROOT does not change them.
         ''' </summary>
         Public Const ROOT As String = _
                 "HKEY_CURRENT_USER"
 
         ''' <summary>
-        ''' The *_SUBPASS names are paths under the hive. The *_PASS names put the hive name in
+        ''' The *_SUBPATH names are paths under the hive. The *_PATH names put the hive name in
         ''' front of them to make full key names.
         ''' </summary>
-        Public Const IPFPLUGIN_SUBPASS As String = _
+        Public Const IPFPLUGIN_SUBPATH As String = _
                 "Software\Selnevel\iPF PrintPlug-In"
         '2018/4/23 MOD L-R(819) start
-        Public Const TEMPUSERSIZE_SUBPASS As String = "TempUserSize"
+        Public Const TEMPUSERSIZE_SUBPATH As String = "TempUserSize"
         '2018/4/23 MOD L-R(819) end
 
-        Public Const TEMPUSERSIZE_PASS As String = _
+        Public Const TEMPUSERSIZE_PATH As String = _
        "Software\Selnevel\iPF PrintPlug-In\TempUserSize"
-        Public Const IPFPLUGIN_PASS As String = _
-        "HKEY_CURRENT_USER" + "\" + IPFPLUGIN_SUBPASS
+        Public Const IPFPLUGIN_PATH As String = _
+        "HKEY_CURRENT_USER" + "\" + IPFPLUGIN_SUBPATH
         ''' <summary>
-        ''' This path repeats the plug-in path as text, so changing IPFPLUGIN_SUBPASS does not move
+        ''' This path repeats the plug-in path as text, so changing IPFPLUGIN_SUBPATH does not move
         ''' this key.
         ''' </summary>
-        Public Const TBPOS_SUBPASS As String = _
+        Public Const TBPOS_SUBPATH As String = _
                       "Software\Selnevel\iPF PrintPlug-In\TbPosition"
-        Public Const TBPOS_PASS As String = _
-                         "HKEY_CURRENT_USER" + "\" + TBPOS_SUBPASS
-        Public Const REGSET_SUBPASS As String = _
+        Public Const TBPOS_PATH As String = _
+                         "HKEY_CURRENT_USER" + "\" + TBPOS_SUBPATH
+        Public Const REGSET_SUBPATH As String = _
                          "Software\Selnevel\iPF PrintPlug-In\Profile"
-        Public Const REGSET_PASS As String = _
-                      "HKEY_CURRENT_USER" + "\" + REGSET_SUBPASS
+        Public Const REGSET_PATH As String = _
+                      "HKEY_CURRENT_USER" + "\" + REGSET_SUBPATH
         ''' <summary>
         ''' The names from here on are value names inside a key, not key paths.
         ''' </summary>
@@ -98,7 +98,7 @@ Namespace Constants
         ''' <summary>
         ''' No hive is given here, so the caller has to pick the hive when it opens this key.
         ''' </summary>
-        Public Const DRV_SPOOLERPORT_PASS As String = "Software\Microsoft\Windows NT\CurrentVersion\Devices"
+        Public Const DRV_SPOOLERPORT_PATH As String = "Software\Microsoft\Windows NT\CurrentVersion\Devices"
 
         '2020/04/06 ADD S (iPFStandard)
         Public Const REGINIT_ROLLWIDTH As String = "InitRollWidth"

@@ -18,7 +18,7 @@ Public Class HelpMenuTests
                 ClickInNewSession("help_envset")
                 Assert.Equal(New String() {R.RCSTR_INFO_NoHeaderFoolter}, drv.Messages.ToArray())
             End Using
-            Assert.False(Options.bDataCentering)
+            Assert.False(Options.DataCentering)
             Assert.True(Options.UseXLRapidAnalysis)
             Assert.True(Options.PPTIsHighResoMode)
             Assert.False(Options.IsShowWaitingDlg)
@@ -33,10 +33,10 @@ Public Class HelpMenuTests
                 ClickInNewSession("help_envset")
             End Using
             Assert.Equal(New Boolean() {False, True}, shown)
-            Assert.False(Options.bDataCentering)
+            Assert.False(Options.DataCentering)
         Finally
             ' Back to the defaults.
-            Options.bDataCentering = True
+            Options.DataCentering = True
             Options.UseXLRapidAnalysis = True
         End Try
     End Sub
@@ -73,7 +73,7 @@ Public Class HelpMenuTests
     <Fact>
     Public Sub BootSplashShowsOnceAtEachStartUntilItsNeverShowBoxIsTicked()
         ResetStore()
-        Options.ShowBootSprash = True
+        Options.ShowBootSplash = True
         Try
             ' Shown after the ribbon is up, then after the toolbar is up, where the box is ticked.
             For Each version As Integer In {16, 11}
@@ -83,10 +83,10 @@ Public Class HelpMenuTests
                                                              s.BTN_Close.PerformClick()
                                                          End Sub))
             Next
-            Assert.False(Options.ShowBootSprash)
+            Assert.False(Options.ShowBootSplash)
             Assert.Equal(0, SplashesAtStart(16, Sub(s) s.BTN_Close.PerformClick()))
         Finally
-            Options.ShowBootSprash = False
+            Options.ShowBootSplash = False
         End Try
     End Sub
 

@@ -34,7 +34,7 @@ Friend Module TestHost
     ''' </summary>
     Public Sub ResetStore()
         Registry.CurrentUser.DeleteSubKeyTree(PlugInKey, False)
-        Options.ShowBootSprash = False
+        Options.ShowBootSplash = False
         ' The waiting dialog runs on a second UI thread, which Mono's X11 layer does not always survive.
         Options.IsShowWaitingDlg = False
     End Sub
