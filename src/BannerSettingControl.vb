@@ -47,7 +47,7 @@ Friend Class BannerSettingControl
 
         Dim lengthMm10 As Integer = commonObj.UISettings.BannerPaperLength
         If lengthMm10 <= 0 Then lengthMm10 = 3 * PaperSizeMm10.Width
-        RCNUD_PageLength.Value = Math.Round(CDec(commonObj.Mm2Regional(CDec(lengthMm10) / 10)), RCNUD_PageLength.DecimalPlaces)
+        RCNUD_PageLength.Value = Math.Round(commonObj.Mm2Regional(CDec(lengthMm10) / 10), RCNUD_PageLength.DecimalPlaces)
     End Sub
 
     Public Property SettingMode() As RCD_BannerPrintingWizard.SettingMode

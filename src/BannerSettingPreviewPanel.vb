@@ -163,10 +163,10 @@ Imports System.ComponentModel
 
             ' The 10 mm margin is brought into the same units as value by multiplying by
             ' RegionalTruncPos, then scaled by mag like the sheet.
-            Dim WaitSpace As Double = m_common.Mm2Regional(10) * m_common.RegionalTruncPos
+            Dim marginSpace As Double = m_common.Mm2Regional(10) * m_common.RegionalTruncPos
             ' Rounding up and adding one pixel keeps the margin at least one pixel even when mag
-            ' is very small. For example, a WaitSpace of 100 at mag 0.5 gives a padding of 51.
-            PV_Paper.Padding = New Padding(CInt(Math.Ceiling(WaitSpace * mag)) + 1)
+            ' is very small. For example, a marginSpace of 100 at mag 0.5 gives a padding of 51.
+            PV_Paper.Padding = New Padding(CInt(Math.Ceiling(marginSpace * mag)) + 1)
         End Set
     End Property
 
@@ -242,18 +242,18 @@ Imports System.ComponentModel
 
 
     Private Sub PV_Paper_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PV_Paper.Paint
-        Dim ActCtl As Panel = DirectCast(sender, Panel)
-        Dim CurrentFrame As New Pen(Color.FromArgb(255, 144, 144, 144)) '描画する枠
-        Dim DrRec As Rectangle = ActCtl.ClientRectangle
+        Dim paper As Panel = DirectCast(sender, Panel)
+        Dim framePen As New Pen(Color.FromArgb(255, 144, 144, 144)) '描画する枠
+        Dim frameRect As Rectangle = paper.ClientRectangle
         ' One pixel is taken off so the right and bottom edges of the frame fall inside the client
         ' area.
-        DrRec.Width -= 1
-        DrRec.Height -= 1
+        frameRect.Width -= 1
+        frameRect.Height -= 1
         ' The previous frame is overdrawn in white before the current one is drawn.
         e.Graphics.DrawRectangle(Pens.White, prevRect)
-        e.Graphics.DrawRectangle(CurrentFrame, DrRec)
-        CurrentFrame.Dispose()
-        prevRect = DrRec
+        e.Graphics.DrawRectangle(framePen, frameRect)
+        framePen.Dispose()
+        prevRect = frameRect
     End Sub
 
 
@@ -262,8 +262,7 @@ Imports System.ComponentModel
         Get
             ' The roll starts one pixel above the sheet's bottom edge so the two images overlap
             ' with no gap.
-            Dim loc As New Point(PV_Paper.Left, PV_Paper.Top + PV_Paper.Height - 1)
-            Return loc
+            Return New Point(PV_Paper.Left, PV_Paper.Top + PV_Paper.Height - 1)
         End Get
     End Property
     Public ReadOnly Property PRollWidth() As Integer
@@ -280,8 +279,7 @@ Imports System.ComponentModel
     End Property
     Public ReadOnly Property LRollLocation() As System.Drawing.Point
         Get
-            Dim loc As New Point(PV_Paper.Left + PV_Paper.Width - 1, PV_Paper.Top)
-            Return loc
+            Return New Point(PV_Paper.Left + PV_Paper.Width - 1, PV_Paper.Top)
         End Get
     End Property
     Public ReadOnly Property LRollHeight() As Integer
@@ -311,15 +309,13 @@ Imports System.ComponentModel
 #Region " PV_R "
     Public ReadOnly Property PV_R_Location() As System.Drawing.Point
         Get
-            Dim r_Loc As New Point(PV_Paper.Padding.Left, PV_Paper.Padding.Top)
-            Return r_Loc
+            Return New Point(PV_Paper.Padding.Left, PV_Paper.Padding.Top)
         End Get
     End Property
 
     Public ReadOnly Property PV_R_Size() As System.Drawing.Size
         Get
-            Dim r_Size As New Size(PV_Paper.Width - (PV_Paper.Padding.Left + PV_Paper.Padding.Right), PV_Paper.Height - (PV_Paper.Padding.Top + PV_Paper.Padding.Bottom))
-            Return r_Size
+            Return New Size(PV_Paper.Width - (PV_Paper.Padding.Left + PV_Paper.Padding.Right), PV_Paper.Height - (PV_Paper.Padding.Top + PV_Paper.Padding.Bottom))
         End Get
     End Property
 

@@ -7,10 +7,10 @@ Option Explicit On
 ''' <remarks></remarks>
 Friend Enum ILINDEX
     ''' <summary>
-    ''' Values follow declaration order from 0, so ENABELD is 0 and DISABLED is 3. Inserting or
+    ''' Values follow declaration order from 0, so ENABLED is 0 and DISABLED is 3. Inserting or
     ''' reordering members shifts every later value.
     ''' </summary>
-    ENABELD
+    ENABLED
     MOUSEOVER
     BUTTONDOWN
     DISABLED

@@ -162,14 +162,14 @@ Friend MustInherit Class CommonBase
 
     Protected Const REGSTR_PATH As String = "Software\Selnevel\iPF PrintPlug-In"
     Public Function GetRegLastSelection() As String
-        Dim strFriendName As Object = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" + REGSTR_PATH, _
+        Dim lastSelection As Object = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" + REGSTR_PATH, _
                                                                     RegPrinterLastSelValueName, _
                                                                     "")
         ' A missing key yields Nothing, which is returned as "".
-        If (strFriendName Is Nothing) Then
+        If (lastSelection Is Nothing) Then
             Return ""
         Else
-            Return CStr(strFriendName)
+            Return CStr(lastSelection)
         End If
     End Function
 
@@ -239,10 +239,7 @@ Friend MustInherit Class CommonBase
     ''' </summary>
     Public ReadOnly Property ExcelMinSize() As Size
         Get
-            Dim tmpSize As Size
-
-            tmpSize = SDKSetting.DrvUDPMinSize
-            If (tmpSize.Width < SDKSetting.DrvUDPMinSize.Height) Then
+            If (SDKSetting.DrvUDPMinSize.Width < SDKSetting.DrvUDPMinSize.Height) Then
                 m_ExcelMinSize.Width = SDKSetting.DrvUDPMinSize.Height
             Else
                 m_ExcelMinSize.Width = SDKSetting.DrvUDPMinSize.Width
@@ -261,8 +258,7 @@ Friend MustInherit Class CommonBase
             Dim width, height As Integer
             width = IIf((SDKSetting.DrvUDPMinSize.Width > AppPaperMinSize.Width), SDKSetting.DrvUDPMinSize.Width, AppPaperMinSize.Width)
             height = IIf((SDKSetting.DrvUDPMinSize.Height > AppPaperMinSize.Height), SDKSetting.DrvUDPMinSize.Height, AppPaperMinSize.Height)
-            Dim ret As Size = New Size(width, height)
-            Return (ret)
+            Return New Size(width, height)
         End Get
     End Property
 
@@ -274,8 +270,7 @@ Friend MustInherit Class CommonBase
             Dim width, height As Integer
             width = IIf((SDKSetting.DrvUDPMaxSize.Width < AppPaperMaxSize.Width), SDKSetting.DrvUDPMaxSize.Width, AppPaperMaxSize.Width)
             height = IIf((SDKSetting.DrvUDPMaxSize.Height < AppPaperMaxSize.Height), SDKSetting.DrvUDPMaxSize.Height, AppPaperMaxSize.Height)
-            Dim ret As Size = New Size(width, height)
-            Return (ret)
+            Return New Size(width, height)
         End Get
     End Property
 
@@ -284,8 +279,7 @@ Friend MustInherit Class CommonBase
     ''' </summary>
     Public Overridable ReadOnly Property GetSrcPaperMaxAspectRatio() As Decimal
         Get
-            Dim targetSize As Size = CurDrvAppInputPaperMaxSize
-            Return (targetSize.Height / CurDrvAppInputPaperMinSize.Width)
+            Return (CurDrvAppInputPaperMaxSize.Height / CurDrvAppInputPaperMinSize.Width)
         End Get
     End Property
 
@@ -367,11 +361,10 @@ Friend MustInherit Class CommonBase
             ByVal height As Integer, _
             ByVal rowIndex As Integer, _
             ByVal visible As Boolean)
-        Dim regStr = "{0},{1},{2},{3},{4}"
         ' Width and height are not stored. The field order pos,top,left,rowIndex,visible must
         ' match the parsing in GetBarPos, and visible is written as "True"/"False" for
         ' Boolean.Parse.
-        Dim value As String = String.Format(regStr, CInt(pos), top, left, rowIndex, visible)
+        Dim value As String = String.Format("{0},{1},{2},{3},{4}", CInt(pos), top, left, rowIndex, visible)
         My.Computer.Registry.CurrentUser.CreateSubKey("Software\Selnevel\iPF PrintPlug-In\TbPosition")
 
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Selnevel\iPF PrintPlug-In\TbPosition", REGGI_POS, value)
@@ -465,8 +458,7 @@ Friend MustInherit Class CommonBase
             strs(31) = CInt(m_RegistSettings.rsList.Item(idx).prnSets.PS_DraftPrint).ToString()
             strs(32) = CInt(RSITEM.bSaturation).ToString()
             strs(33) = CInt(m_RegistSettings.rsList.Item(idx).prnSets.PS_Saturation).ToString()
-            Dim strVal As String = String.Join("\", strs)
-            My.Computer.Registry.SetValue(REGGI_KEY, REGGI_REGSET + CStr(idx), strVal)
+            My.Computer.Registry.SetValue(REGGI_KEY, REGGI_REGSET + CStr(idx), String.Join("\", strs))
         Next
     End Sub
 
@@ -544,27 +536,27 @@ Friend MustInherit Class CommonBase
     Public Function SetRegistSetting(ByVal idx As Integer) As RegistSetting
         If (Me.m_RegistSettings.rsList.Count <= idx) Then Return Nothing
 
-        Dim regSet As SDKPrintSettings = m_RegistSettings.rsList(idx).prnSets
+        Dim presetSettings As SDKPrintSettings = m_RegistSettings.rsList(idx).prnSets
         ' This is called first so that SDKSetting holds the current document's input size before
         ' it is compared.
-        PPTSetupInPaperSize(regSet.PS_FullBleed)
+        PPTSetupInPaperSize(presetSettings.PS_FullBleed)
         ' If the stored input size differs from the current document's, the stored output size is
         ' cleared to 0x0 so it is not applied to a different page. The input size is always taken
         ' from the current document.
-        If ((regSet.PS_InPaperWidth <> SDKSetting.PS_InPaperWidth) Or _
-            (regSet.PS_InPaperHeight <> SDKSetting.PS_InPaperHeight)) Then
-            regSet.PS_OutPaperWidth = 0
-            regSet.PS_OutPaperHeight = 0
+        If ((presetSettings.PS_InPaperWidth <> SDKSetting.PS_InPaperWidth) Or _
+            (presetSettings.PS_InPaperHeight <> SDKSetting.PS_InPaperHeight)) Then
+            presetSettings.PS_OutPaperWidth = 0
+            presetSettings.PS_OutPaperHeight = 0
         End If
-        regSet.PS_InPaperHeight = SDKSetting.PS_InPaperHeight
-        regSet.PS_InPaperWidth = SDKSetting.PS_InPaperWidth
+        presetSettings.PS_InPaperHeight = SDKSetting.PS_InPaperHeight
+        presetSettings.PS_InPaperWidth = SDKSetting.PS_InPaperWidth
 
         ' A landscape or square input page never keeps Rotate90.
-        If (regSet.PS_InPaperWidth >= regSet.PS_InPaperHeight) Then
-            regSet.PS_Rotate90 = False
+        If (presetSettings.PS_InPaperWidth >= presetSettings.PS_InPaperHeight) Then
+            presetSettings.PS_Rotate90 = False
         End If
 
-        regSet.CopyTo(SDKSetting)
+        presetSettings.CopyTo(SDKSetting)
 
         UISettings.SetUISettingFrom(SDKSetting)
 
@@ -667,10 +659,10 @@ Friend MustInherit Class CommonBase
             If (Not (prs Is Nothing)) Then
                 If (prs.MainModule.FileVersionInfo.ProductName = "Selnevel imagePROGRAF Preview") Then
                     If (WIN32API.IsWindowVisible(hWnd)) Then
-                        Dim dmy As UInteger = 0
+                        Dim ignoredResult As UInteger = 0
                         ' The send blocks until that window's thread handles the message or three
                         ' minutes pass.
-                        WIN32API.SendMessageTimeoutW(hWnd, 14, 0, 0, 0, 3 * 60 * 1000, dmy)
+                        WIN32API.SendMessageTimeoutW(hWnd, 14, 0, 0, 0, Constants.App.MAX_WAITTIME, ignoredResult)
                         Return (False)
                     End If
                 End If
@@ -683,22 +675,22 @@ Friend MustInherit Class CommonBase
 
     ' abstract function of the print execution after PRN/UDP creation
     Public Overridable Sub RunPrint()
-        Dim plist As Process() = Process.GetProcessesByName("CNWVPREV")
-        Dim limnit As New TimeCounter()
+        Dim plist As Process() = Process.GetProcessesByName(Constants.App.PREVIEW_PROCESSNAME)
+        Dim timeLimit As New TimeCounter()
         Dim waitInterval As New TimeCounter()
 
-        limnit.StartTimeCount(3 * 60 * 1000)
-        waitInterval.StartTimeCount(2 * 1000)
-        Dim priosw As Boolean = False
-        SDKSetting.SDKObj.IsPriorityPcomPrev(priosw)
+        timeLimit.StartTimeCount(Constants.App.MAX_WAITTIME)
+        waitInterval.StartTimeCount(Constants.App.MSG_RESPONSE_INTERVAL)
+        Dim isPreviewPriority As Boolean = False
+        SDKSetting.SDKObj.IsPriorityPcomPrev(isPreviewPriority)
 
-        ' The loop runs only while the SDK reports no priority for the preview, and priosw is not
-        ' changed inside it. Exit While is the only way out: a preview process has exited or
-        ' become input-idle, or three minutes have passed.
-        While (True = Not (priosw))
+        ' The loop runs only while the SDK reports no priority for the preview, and
+        ' isPreviewPriority is not changed inside it. Exit While is the only way out: a preview
+        ' process has exited or become input-idle, or three minutes have passed.
+        While (True = Not (isPreviewPriority))
             ' The preview process may start after this method begins, so an empty list is queried
             ' again on every pass.
-            If (plist.Length = 0) Then plist = Process.GetProcessesByName("CNWVPREV")
+            If (plist.Length = 0) Then plist = Process.GetProcessesByName(Constants.App.PREVIEW_PROCESSNAME)
             For Each prs In plist
                 Try
                     ' Errors from a process that exits or cannot be accessed are caught and the
@@ -711,14 +703,14 @@ Friend MustInherit Class CommonBase
                 Catch ex2 As InvalidOperationException
                 End Try
             Next
-            If (limnit.IsTimeOver()) Then Exit While
+            If (timeLimit.IsTimeOver()) Then Exit While
             ' Messages are pumped about every two seconds so the host stays responsive during the
             ' 100 ms sleeps.
             If (waitInterval.IsTimeOver()) Then
                 DoEvents()
-                waitInterval.StartTimeCount(2 * 1000)
+                waitInterval.StartTimeCount(Constants.App.MSG_RESPONSE_INTERVAL)
             End If
-            Threading.Thread.Sleep(100)
+            Threading.Thread.Sleep(Constants.App.ONCE_WAITTIME)
         End While
         WaitDlg.Message = My.Resources.Resource.RCSTR_Wait_PrintWiz
         WaitDlg.KeepValue = True
@@ -741,9 +733,9 @@ Friend MustInherit Class CommonBase
                 If (prs.Id = tgt.Id) Then
                     Continue For
                 End If
-                If ((tgt.ProcessName = "WINWORD") Or _
-                    (tgt.ProcessName = "EXCEL") Or _
-                     (tgt.ProcessName = "POWERPNT")) Then
+                If ((tgt.ProcessName = CommonWord.PROCNAME) Or _
+                    (tgt.ProcessName = CommonExcel.PROCNAME) Or _
+                     (tgt.ProcessName = CommonPowerPoint.PROCNAME)) Then
                     If (isMine <> OSEnv.IsWow64Proc(tgt.Handle)) Then
                         Continue For
                     End If
@@ -778,7 +770,7 @@ Friend MustInherit Class CommonBase
         '      InitRollWidth
 
         m_regRollWidth = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Selnevel\iPF PrintPlug-In\Printers\" + target, _
-                                                       "InitRollWidth", Nothing)
+                                                       Constants.Reg.REGINIT_ROLLWIDTH, Nothing)
         If (Not (m_regRollWidth Is Nothing)) Then
             SDKSetting.PS_RollWidthMm10 = CType(m_regRollWidth, UInteger)
         End If
@@ -790,7 +782,7 @@ Friend MustInherit Class CommonBase
         '      InitRollWidth
 
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Selnevel\iPF PrintPlug-In\Printers\" + TargetPrinter, _
-                                      "InitRollWidth", _
+                                      Constants.Reg.REGINIT_ROLLWIDTH, _
                                       SDKSetting.PS_RollWidthMm10, _
                                       Microsoft.Win32.RegistryValueKind.DWord)
         Return (False)
@@ -827,7 +819,7 @@ Friend MustInherit Class CommonBase
         '      InitMediaType
 
         m_regMediaType = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Selnevel\iPF PrintPlug-In\Printers\" + target, _
-                                                       "InitMediaType", Nothing)
+                                                       Constants.Reg.REGINIT_MEDIATYPE, Nothing)
         If (Not (m_regMediaType Is Nothing)) Then
             SDKSetting.PS_MediaType = CType(m_regMediaType, UInteger)
         End If
@@ -839,7 +831,7 @@ Friend MustInherit Class CommonBase
         '      InitMediaType
 
         My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Selnevel\iPF PrintPlug-In\Printers\" + TargetPrinter, _
-                                      "InitMediaType", _
+                                      Constants.Reg.REGINIT_MEDIATYPE, _
                                       SDKSetting.PS_MediaType, _
                                       Microsoft.Win32.RegistryValueKind.DWord)
         Return (False)
@@ -857,12 +849,12 @@ Friend MustInherit Class CommonBase
         End If
 
         If (noItem) Then
-            Dim PS_MediaType As MEDIATYPEEXINFO_COM
-            PS_MediaType.strName = ""
-            If (Not SDKSetting.SDKObj.GetMediaTypeDetailInfoCur(PS_MediaType)) Then
+            Dim mediaInfo As MEDIATYPEEXINFO_COM
+            mediaInfo.strName = ""
+            If (Not SDKSetting.SDKObj.GetMediaTypeDetailInfoCur(mediaInfo)) Then
                 Return (False)
             End If
-            SDKSetting.PS_MediaType = PS_MediaType.dwMediaID
+            SDKSetting.PS_MediaType = mediaInfo.dwMediaID
             m_regMediaType = SDKSetting.PS_MediaType
             m_PrintSettingsSrc.PS_MediaType = SDKSetting.PS_MediaType
         End If
@@ -891,28 +883,28 @@ Friend MustInherit Class CommonBase
     End Sub
 
     ''' <summary>
-    ''' The SDK rewrites both sides of paperSizeTBL. The result is kept for
-    ''' IsLastCalcInPapeSizeMinCheck. A failed calculation throws.
+    ''' The SDK rewrites both sides of fitSize. The result is kept for
+    ''' IsLastCalcInPaperSizeBelowMin. A failed calculation throws.
     ''' </summary>
     Public Function CalcRollFitSize _
                                 (ByVal bNoMargin As Boolean, _
                                  Optional ByRef isTooLong As Boolean = False) As Size
 
-        Dim paperSizeTBL As Size = New Size()
+        Dim fitSize As Size = New Size()
         Dim isTooLn As Boolean = False
 
-        paperSizeTBL.Width = SDKSetting.PS_InPaperWidth
-        paperSizeTBL.Height = SDKSetting.PS_InPaperHeight
+        fitSize.Width = SDKSetting.PS_InPaperWidth
+        fitSize.Height = SDKSetting.PS_InPaperHeight
 
         ' Output Paper Size Adjust for Manual Settings
         If (Not (SDKSetting.SDKObj.CalcRollFitSize _
-            (paperSizeTBL.Width, paperSizeTBL.Height, _
+            (fitSize.Width, fitSize.Height, _
                 SDKSetting.PS_RollWidthMm10, bNoMargin, UISettings.IsRollOver, isTooLn))) Then
             Throw (New ExceptionCriticalError)
         End If
-        m_lastCalcInPaperSize = paperSizeTBL
+        m_lastCalcInPaperSize = fitSize
         isTooLong = isTooLn
-        Return (paperSizeTBL)
+        Return (fitSize)
     End Function
 
     Public Shared Function CheckNumericUpDown _
@@ -1060,8 +1052,8 @@ Friend MustInherit Class CommonBase
 
     End Property
 
-    ' register the print settins before opening the wizard
-    Public Sub BackupPrintSettins _
+    ' register the print settings before opening the wizard
+    Public Sub BackupPrintSettings _
                         (ByVal isRecoverMode As Boolean)
 
         If Not isRecoverMode Then
@@ -1235,7 +1227,7 @@ Friend MustInherit Class CommonBase
     End Sub
 
     Protected Overridable Sub OnPrintWizLayoutPhasePreset(ByVal isRecoverMode As Boolean)
-        BackupPrintSettins(isRecoverMode)
+        BackupPrintSettings(isRecoverMode)
     End Sub
 
     Protected Overridable Sub OnPrintWizLayoutPhaseCommonPost(ByVal isRecoverMode As Boolean)
@@ -1272,7 +1264,7 @@ Friend MustInherit Class CommonBase
     ''' True when either side of the last calculated size is below the smaller side of the driver
     ''' minimum. Before any calculation the stored size is 0x0.
     ''' </summary>
-    Public Function IsLastCalcInPapeSizeMinCheck() As Boolean
+    Public Function IsLastCalcInPaperSizeBelowMin() As Boolean
         Dim paperSizeMin As Integer = 0
         If (SDKSetting.DrvUDPMinSize.Width < SDKSetting.DrvUDPMinSize.Height) Then
             paperSizeMin = SDKSetting.DrvUDPMinSize.Width
@@ -1381,8 +1373,7 @@ Friend MustInherit Class CommonBase
         End Sub
         Public ReadOnly Property ElapsedTime() As Integer
             Get
-                Dim elapsed = My.Computer.Clock.TickCount - Me.m_baseTime
-                Return elapsed
+                Return My.Computer.Clock.TickCount - Me.m_baseTime
             End Get
         End Property
         ''' <summary>

@@ -196,17 +196,17 @@ Friend Class CommonPowerPoint
 
         If (Options.PPTIsHighResoMode = False) Then
             ' PPT2003以降、ハイレゾモード時以外はDrvの最大サイズを一律縮小する
-            Dim SrcMaxSize As Size = AppPaperFirstMaxSize
-            Dim CurDestMinSize As Size = CurDrvAppInputPaperMinSize
+            Dim firstMaxSize As Size = AppPaperFirstMaxSize
+            Dim inputMinSize As Size = CurDrvAppInputPaperMinSize
 
             ' Outside high-resolution mode, the maximum source size shrinks by destHWRatio /
             ' maxHWRatio. destHWRatio is the current height/width ratio clamped between 5500 /
             ' driver minimum width and maxHWRatio, so the factor never exceeds 1. Example:
-            ' tempWidth 1.5, current 2, maxHWRatio 4 gives ratio 0.5, so 14222 becomes 7111.
-            Dim tempWidth As Double = CDbl(SrcMaxSize.Height) / CDbl(CurDestMinSize.Width)
+            ' minHWRatio 1.5, current 2, maxHWRatio 4 gives ratio 0.5, so 14222 becomes 7111.
+            Dim minHWRatio As Double = CDbl(firstMaxSize.Height) / CDbl(inputMinSize.Width)
             Dim maxHWRatio As Double = Convert.ToDouble(GetSrcPaperMaxAspectRatio)
             Dim currentHWRatio As Double = CDbl(dstSize.Height) / CDbl(dstSize.Width)
-            Dim destHWRatio As Double = Math.Min(Math.Max(tempWidth, currentHWRatio), maxHWRatio)
+            Dim destHWRatio As Double = Math.Min(Math.Max(minHWRatio, currentHWRatio), maxHWRatio)
             Dim ratio As Double = destHWRatio / maxHWRatio
             srcSize.Width = Math.Truncate(srcSize.Width * ratio)
             srcSize.Height = Math.Truncate(srcSize.Height * ratio)
@@ -232,8 +232,7 @@ Friend Class CommonPowerPoint
 
         ' Truncation can lose up to one unit per side, so the result never exceeds the source
         ' limit.
-        Dim returnSize As System.Drawing.Size = New Size(Math.Truncate(afterWidth), Math.Truncate(afterHeight))
-        Return returnSize
+        Return New Size(Math.Truncate(afterWidth), Math.Truncate(afterHeight))
     End Function
 
     Public Overrides Property SrcPaperSize(Optional ByVal _orientation As ORIENTATION = ORIENTATION.PORTRAIT) As System.Drawing.Size
@@ -313,9 +312,9 @@ Friend Class CommonPowerPoint
             End If
             Dim drvJobSize As New System.Drawing.Size(drvPageSize.Width + marginSize.Width, drvPageSize.Height + marginSize.Height)
             'ドライバー/SDKのUDP範囲に収める
-            Dim moniWidthMinRatio As Double = CDbl(SDKSetting.DrvUDPMinSize.Width - marginSize.Width) / CDbl(drvPageSize.Width)
-            Dim moniWidthMaxRatio As Double = CDbl(SDKSetting.DrvUDPMaxSize.Width - marginSize.Width) / CDbl(drvPageSize.Width)
-            Dim moniHeightMinRatio As Double = CDbl(SDKSetting.DrvUDPMinSize.Height - marginSize.Height) / CDbl(drvPageSize.Height)
+            Dim widthMinRatio As Double = CDbl(SDKSetting.DrvUDPMinSize.Width - marginSize.Width) / CDbl(drvPageSize.Width)
+            Dim widthMaxRatio As Double = CDbl(SDKSetting.DrvUDPMaxSize.Width - marginSize.Width) / CDbl(drvPageSize.Width)
+            Dim heightMinRatio As Double = CDbl(SDKSetting.DrvUDPMinSize.Height - marginSize.Height) / CDbl(drvPageSize.Height)
             Dim ratio As Double = 1
             Dim drvDestPageSize As New System.Drawing.Size
 
@@ -323,18 +322,18 @@ Friend Class CommonPowerPoint
                 ' The larger of the two minimum ratios lifts both sides to at least the minimum.
                 ' Example: page 2000x1000, minimum 3000x1500, no margin gives ratio 1.5 and a
                 ' 3000x1500 result.
-                ratio = Math.Max(moniWidthMinRatio, moniHeightMinRatio)
+                ratio = Math.Max(widthMinRatio, heightMinRatio)
                 drvDestPageSize.Width = Math.Max(SDKSetting.DrvUDPMinSize.Width - marginSize.Width, Math.Truncate(drvPageSize.Width * ratio))
                 drvDestPageSize.Height = Math.Truncate(drvPageSize.Height * ratio)
             ElseIf (drvJobSize.Height < SDKSetting.DrvUDPMinSize.Height) Then
-                ratio = Math.Max(moniWidthMinRatio, moniHeightMinRatio)
+                ratio = Math.Max(widthMinRatio, heightMinRatio)
                 drvDestPageSize.Width = Math.Truncate(drvPageSize.Width * ratio)
                 drvDestPageSize.Height = SDKSetting.DrvUDPMinSize.Height - marginSize.Height
             ElseIf (drvJobSize.Width > SDKSetting.DrvUDPMaxSize.Width) Then
                 ' Width is capped at the maximum less the margin and height follows the same
                 ' ratio. Example: maximum 10000, margin 100, page 20000x5000 gives ratio 0.495,
                 ' page 9900x2475 and result 10000x2575.
-                ratio = moniWidthMaxRatio
+                ratio = widthMaxRatio
                 drvDestPageSize.Width = SDKSetting.DrvUDPMaxSize.Width - marginSize.Width
                 drvDestPageSize.Height = Math.Truncate(drvPageSize.Height * ratio)
             Else
@@ -351,21 +350,21 @@ Friend Class CommonPowerPoint
     Public Overrides ReadOnly Property SrcPaperSizeName() As String
 
         Get
-            Return "iPFPlugInSrcPaper4PPT"
+            Return Constants.UDP.SrcPaperSizeName4PowerPoint
         End Get
     End Property
 
     Public Overrides ReadOnly Property DstPaperSizeName() As String
 
         Get
-            Return "iPFPlugInDstPaper4PPT"
+            Return Constants.UDP.DstPaperSizeName4PowerPoint
         End Get
     End Property
 
     Public Overrides ReadOnly Property DmyPaperSizeName() As String
 
         Get
-            Return "iPFPlugInDmyPaper4All"
+            Return Constants.UDP.DmyPaperSizeName4All
         End Get
     End Property
 
@@ -462,8 +461,6 @@ Friend Class CommonPowerPoint
 
     Public Overrides Function PrintSettingStart() As Boolean
 
-        Dim ret As Boolean
-
         'スライドのない時はダイアログを出さない
         If (m_appliObj.Presentations.Count = 0) Then Return False
         If (m_appliObj.ActivePresentation.Slides.Count = 0) Then Return False
@@ -471,9 +468,9 @@ Friend Class CommonPowerPoint
         Try
             ' Writing back the value just read tests whether print options can be changed. Any
             ' failure becomes ExceptionAppRestrictionPPT before a backup exists.
-            Dim iTemp As Office.MsoTriState
-            iTemp = m_appliObj.ActivePresentation.PrintOptions.FitToPage
-            m_appliObj.ActivePresentation.PrintOptions.FitToPage = iTemp
+            Dim currentFitToPage As Office.MsoTriState
+            currentFitToPage = m_appliObj.ActivePresentation.PrintOptions.FitToPage
+            m_appliObj.ActivePresentation.PrintOptions.FitToPage = currentFitToPage
         Catch ex As Exception
             TraceOut("CommonPowerPoint.PrintSettingStart - Exception")
             TraceOut("    " & ex.GetType().ToString())
@@ -486,9 +483,7 @@ Friend Class CommonPowerPoint
         m_settingBackup = New SettingBackupPPT(Me)
         m_settingBackup.ExecBackUp()
 
-        ret = MyBase.PrintSettingStart()
-
-        Return ret
+        Return MyBase.PrintSettingStart()
     End Function
 
     Public Overrides Sub PrintSettingEnd(ByVal bCancel As Boolean)
@@ -592,9 +587,9 @@ Friend Class CommonPowerPoint
     Protected Overrides Function CheckSandBoxProc() As Boolean
         ' If ActivePresentation cannot be read, the call counts as sandboxed only while a
         ' Protected View window is open. The count is read through late binding.
-        Dim activeWindow As PowerPoint.Presentation
+        Dim activePresentation As PowerPoint.Presentation
         Try
-            activeWindow = m_appliObj.ActivePresentation
+            activePresentation = m_appliObj.ActivePresentation
             Return False
         Catch ex As Exception
             If CInt(CObj(m_appliObj).ProtectedViewWindows.Count) > 0 Then

@@ -6,8 +6,8 @@ Friend Class CommonWord
 
     Public Const PROCNAME As String = "WINWORD"
     Private WithEvents m_appliObj As Word.Application
-    Private m_FirstTrayBackupDic As List(Of Word.WdPaperTray)
-    Private m_OthersTrayBackupDic As List(Of Word.WdPaperTray)
+    Private m_FirstPageTrayBackups As List(Of Word.WdPaperTray)
+    Private m_OtherPagesTrayBackups As List(Of Word.WdPaperTray)
 
     Private m_ActivePrinter As String
 
@@ -211,19 +211,19 @@ Friend Class CommonWord
 
     Public Overrides ReadOnly Property SrcPaperSizeName() As String
         Get
-            Return "iPFPlugInDmyPaper4All"
+            Return Constants.UDP.DmyPaperSizeName4All
         End Get
     End Property
 
     Public Overrides ReadOnly Property DstPaperSizeName() As String
         Get
-            Return "iPFPlugInDstPaper4Word"
+            Return Constants.UDP.DstPaperSizeName4Word
         End Get
     End Property
 
     Public Overrides ReadOnly Property DmyPaperSizeName() As String
         Get
-            Return "iPFPlugInDmyPaper4All"
+            Return Constants.UDP.DmyPaperSizeName4All
         End Get
     End Property
     '//2011/08/31 7.10.0000 Offset Size - Net対応 <<<
@@ -235,26 +235,26 @@ Friend Class CommonWord
                 ''文書単位
                 Return False
             Else
-                Dim fir_WdPaper_Size As Drawing.Size
-                Dim fir_WdPaper_Orientation As Word.WdOrientation
+                Dim firstPageSize As Drawing.Size
+                Dim firstOrientation As Word.WdOrientation
                 With .Sections.First
                     ' Sizes are compared as points*10, rounded, so differences under 0.05 pt count
                     ' as equal; for example, 612.04 pt gives 6120.
-                    fir_WdPaper_Size = New Drawing.Size(Math.Round(.PageSetup.PageWidth * 10), Math.Round(.PageSetup.PageHeight * 10))
-                    fir_WdPaper_Orientation = .PageSetup.Orientation
+                    firstPageSize = New Drawing.Size(Math.Round(.PageSetup.PageWidth * 10), Math.Round(.PageSetup.PageHeight * 10))
+                    firstOrientation = .PageSetup.Orientation
                 End With
                 For Each s As Word.Section In .Sections
                     With s.PageSetup
-                        Dim cur_WdPaper_Size As Drawing.Size
-                        Dim cur_WdPaper_Orientation As Word.WdOrientation
+                        Dim sectionPageSize As Drawing.Size
+                        Dim sectionOrientation As Word.WdOrientation
 
-                        cur_WdPaper_Size = New Drawing.Size(Math.Round(.PageWidth * 10), Math.Round(.PageHeight * 10))
-                        cur_WdPaper_Orientation = .Orientation
+                        sectionPageSize = New Drawing.Size(Math.Round(.PageWidth * 10), Math.Round(.PageHeight * 10))
+                        sectionOrientation = .Orientation
 
-                        If fir_WdPaper_Size <> cur_WdPaper_Size Then
+                        If firstPageSize <> sectionPageSize Then
                             Return True
                         End If
-                        If fir_WdPaper_Orientation <> cur_WdPaper_Orientation Then
+                        If firstOrientation <> sectionOrientation Then
                             Return True
                         End If
                     End With
@@ -290,17 +290,17 @@ Friend Class CommonWord
         With ActiveDocument       'バグ修正No.930 2011/11/18 upd
 
             '以前に定義された値がなければDefault
-            If m_FirstTrayBackupDic Is Nothing Then
-                m_FirstTrayBackupDic = New List(Of Word.WdPaperTray)
-                m_OthersTrayBackupDic = New List(Of Word.WdPaperTray)
+            If m_FirstPageTrayBackups Is Nothing Then
+                m_FirstPageTrayBackups = New List(Of Word.WdPaperTray)
+                m_OtherPagesTrayBackups = New List(Of Word.WdPaperTray)
                 For Each s As Word.Section In .Sections
                     ' The lists are indexed in section order; ResetSettings restores them by the
                     ' same index.
-                    m_FirstTrayBackupDic.Add(s.PageSetup.FirstPageTray)
+                    m_FirstPageTrayBackups.Add(s.PageSetup.FirstPageTray)
                     If s.PageSetup.FirstPageTray <> Word.WdPaperTray.wdPrinterDefaultBin Then
                         s.PageSetup.FirstPageTray = Word.WdPaperTray.wdPrinterDefaultBin
                     End If
-                    m_OthersTrayBackupDic.Add(s.PageSetup.OtherPagesTray)
+                    m_OtherPagesTrayBackups.Add(s.PageSetup.OtherPagesTray)
                     If s.PageSetup.OtherPagesTray <> Word.WdPaperTray.wdPrinterDefaultBin Then
                         s.PageSetup.OtherPagesTray = Word.WdPaperTray.wdPrinterDefaultBin
                     End If
@@ -359,8 +359,8 @@ Friend Class CommonWord
                     m_appliObj.DisplayAlerts = False
                     ActivePrinter = oldprinter
                 Catch err As Exception
-                    Dim e As New ExceptionPrinterRecovery(err)
-                    e.ShowErrMsgBox()
+                    Dim exRecovery As New ExceptionPrinterRecovery(err)
+                    exRecovery.ShowErrMsgBox()
                 End Try
             End If
             m_appliObj.DisplayAlerts = oldAlerts
@@ -375,11 +375,11 @@ Friend Class CommonWord
                 For Each s As Word.Section In .Sections
                     ' If SetAppli never ran, the lists are Nothing; the exception is swallowed and
                     ' the base reset still runs.
-                    If s.PageSetup.FirstPageTray <> m_FirstTrayBackupDic(trayIdx) Then
-                        s.PageSetup.FirstPageTray = m_FirstTrayBackupDic(trayIdx)
+                    If s.PageSetup.FirstPageTray <> m_FirstPageTrayBackups(trayIdx) Then
+                        s.PageSetup.FirstPageTray = m_FirstPageTrayBackups(trayIdx)
                     End If
-                    If s.PageSetup.OtherPagesTray <> m_OthersTrayBackupDic(trayIdx) Then
-                        s.PageSetup.OtherPagesTray = m_OthersTrayBackupDic(trayIdx)
+                    If s.PageSetup.OtherPagesTray <> m_OtherPagesTrayBackups(trayIdx) Then
+                        s.PageSetup.OtherPagesTray = m_OtherPagesTrayBackups(trayIdx)
                     End If
                     trayIdx += 1
                 Next
@@ -388,8 +388,8 @@ Friend Class CommonWord
         Finally
             ' Clearing the lists lets the next SetAppli take a fresh backup, also after a failed
             ' restore.
-            m_FirstTrayBackupDic = Nothing
-            m_OthersTrayBackupDic = Nothing
+            m_FirstPageTrayBackups = Nothing
+            m_OtherPagesTrayBackups = Nothing
         End Try
         Return MyBase.ResetSettings()
     End Function
@@ -404,9 +404,8 @@ Friend Class CommonWord
             Return False
         End If
         '1.1 ドキュメント保護機能
-        Dim doc As Word.Document = m_appliObj.ActiveDocument
         ' Protected documents are rejected because the job changes page setup and trays.
-        If Word.WdProtectionType.wdNoProtection <> doc.ProtectionType Then
+        If Word.WdProtectionType.wdNoProtection <> m_appliObj.ActiveDocument.ProtectionType Then
             Throw New ExceptionAppRestriction
         End If
 

@@ -10,7 +10,7 @@ Friend Enum PRINTMETHOD As Short
     ''' カット印刷
     ''' </summary>
     ''' <remarks></remarks>
-    CUSTOM_PRINT
+    CUT_PRINT
     ''' <summary>
     ''' ロール印刷
     ''' </summary>

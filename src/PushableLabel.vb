@@ -2,7 +2,8 @@ Imports System.Drawing
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Label that changes colour and image index with the mouse: index 0 normal, 1 over, 2 pressed.
+''' Label that changes colour and image index with the mouse: ILINDEX ENABLED normal, MOUSEOVER
+''' over, BUTTONDOWN pressed.
 ''' </summary>
 <System.Runtime.InteropServices.ComVisible(False)> _
 Public Class PushableLabel
@@ -65,20 +66,20 @@ Public Class PushableLabel
         'MouseDown
         Me.BackColor = MouseDownColor
         ' MyBase is not called, so the MouseDown event is not raised for this label.
-        Me.ImageIndex = 2
+        Me.ImageIndex = ILINDEX.BUTTONDOWN
     End Sub
 
     'マウスオーバー処理
     Protected Overrides Sub OnMouseEnter(ByVal e As System.EventArgs)
         'MouseOver
         Me.BackColor = MouseOverColor
-        Me.ImageIndex = 1
+        Me.ImageIndex = ILINDEX.MOUSEOVER
     End Sub
 
     'マウス外処理
     Protected Overrides Sub OnMouseLeave(ByVal e As System.EventArgs)
         Me.BackColor = NormalColor
-        Me.ImageIndex = 0
+        Me.ImageIndex = ILINDEX.ENABLED
     End Sub
 
     'マウスアップ処理
@@ -88,11 +89,11 @@ Public Class PushableLabel
         If 0 > e.X Or 0 > e.Y Or Me.Width <= e.X Or Me.Height <= e.Y Then
             '領域外に外れたら NormalColor
             Me.BackColor = NormalColor
-            Me.ImageIndex = 0
+            Me.ImageIndex = ILINDEX.ENABLED
         Else
             '領域内であれば MouseOverColor
             Me.BackColor = MouseOverColor
-            Me.ImageIndex = 1
+            Me.ImageIndex = ILINDEX.MOUSEOVER
         End If
     End Sub
 
@@ -104,10 +105,10 @@ Public Class PushableLabel
         If Me.Capture Then
             If 0 > e.X Or 0 > e.Y Or Me.Width <= e.X Or Me.Height <= e.Y Then
                 Me.BackColor = MouseOverColor
-                Me.ImageIndex = 1
+                Me.ImageIndex = ILINDEX.MOUSEOVER
             Else
                 Me.BackColor = MouseDownColor
-                Me.ImageIndex = 2
+                Me.ImageIndex = ILINDEX.BUTTONDOWN
             End If
         End If
 

@@ -24,20 +24,20 @@ Friend Class RCControlPainter
         Dim r As Integer = rcControl.CornerRound
         Dim rect As Rectangle
         rect = New Rectangle(0, 0, ctrlSize.Width, ctrlSize.Height)
-        Dim addyp1, addyp2, addyp3, addyp4, addyp5, addyp6, addyp7, addyp8 As Point
-        addyp1 = New Point(rect.Left + r, rect.Top)
-        addyp2 = New Point(rect.Right - r, rect.Top)
-        addyp3 = New Point(rect.Right, rect.Top + r)
+        Dim p1, p2, p3, p4, p5, p6, p7, p8 As Point
+        p1 = New Point(rect.Left + r, rect.Top)
+        p2 = New Point(rect.Right - r, rect.Top)
+        p3 = New Point(rect.Right, rect.Top + r)
         ' Bottom-side points sit one pixel further in than the top ones. For 80 by 24 with r = 2
         ' they are (80,21), (77,24), (3,24) and (0,21).
-        addyp4 = New Point(rect.Right, rect.Bottom - r - 1)
-        addyp5 = New Point(rect.Right - r - 1, rect.Bottom)
-        addyp6 = New Point(rect.Left + r + 1, rect.Bottom)
-        addyp7 = New Point(rect.Left, rect.Bottom - r - 1)
-        addyp8 = New Point(rect.Left, rect.Top + r)
-        Dim addPoints As Point() = {addyp1, addyp2, addyp3, addyp4, addyp5, addyp6, addyp7, addyp8}
+        p4 = New Point(rect.Right, rect.Bottom - r - 1)
+        p5 = New Point(rect.Right - r - 1, rect.Bottom)
+        p6 = New Point(rect.Left + r + 1, rect.Bottom)
+        p7 = New Point(rect.Left, rect.Bottom - r - 1)
+        p8 = New Point(rect.Left, rect.Top + r)
+        Dim points As Point() = {p1, p2, p3, p4, p5, p6, p7, p8}
         Dim path As New GraphicsPath()
-        path.AddPolygon(addPoints)
+        path.AddPolygon(points)
         ' The region clips both painting and mouse hits to the octagon.
         Dim oldRegion As Region = rcControl.Region
         rcControl.Region = New Region(path)

@@ -56,21 +56,21 @@ Friend Class RCD_PRINTBINDING
 
         ' --- FUG2577 Binding Margin Settingアイテムの追加 2008.9.11------------------
         '「API_BINDERWIDTH_SUPERWIDE」に対応不能の出力機のために、コンボボックスの選択できる候補を減らすこと
-        Dim item1, item2, item3 As BinderWidthComboBoxItem
+        Dim normalItem, wideItem, superWideItem As BinderWidthComboBoxItem
 
         ' The designer's three strings are replaced by items with the same resource keys, so the
         ' text stays the same. Each item also carries its BINDERWIDTH value, and OK_Button_Click
         ' reads that value instead of the index.
         Dim res As New System.ComponentModel.ComponentResourceManager(GetType(RCD_PRINTBINDING))
-        item1 = New BinderWidthComboBoxItem(res.GetString("CMBBOX_BIND_LENGTH.Items"), BINDERWIDTH.NORMAL)
-        item2 = New BinderWidthComboBoxItem(res.GetString("CMBBOX_BIND_LENGTH.Items1"), BINDERWIDTH.WIDE)
-        item3 = New BinderWidthComboBoxItem(res.GetString("CMBBOX_BIND_LENGTH.Items2"), BINDERWIDTH.SUPERWIDE)
+        normalItem = New BinderWidthComboBoxItem(res.GetString("CMBBOX_BIND_LENGTH.Items"), BINDERWIDTH.NORMAL)
+        wideItem = New BinderWidthComboBoxItem(res.GetString("CMBBOX_BIND_LENGTH.Items1"), BINDERWIDTH.WIDE)
+        superWideItem = New BinderWidthComboBoxItem(res.GetString("CMBBOX_BIND_LENGTH.Items2"), BINDERWIDTH.SUPERWIDE)
 
         ' Clear first, or the designer's plain strings would stay in front of these items.
         CMBBOX_BIND_LENGTH.Items.Clear()
-        CMBBOX_BIND_LENGTH.Items.Add(item1)
-        CMBBOX_BIND_LENGTH.Items.Add(item2)
-        CMBBOX_BIND_LENGTH.Items.Add(item3)
+        CMBBOX_BIND_LENGTH.Items.Add(normalItem)
+        CMBBOX_BIND_LENGTH.Items.Add(wideItem)
+        CMBBOX_BIND_LENGTH.Items.Add(superWideItem)
 
         Select Case m_comObj.UISettings.BinderWidthSetting
             Case BINDERWIDTH.NORMAL

@@ -175,11 +175,11 @@ Partial Friend Class RCD_PrintingWizard
 
     End Sub
 
-    Public Sub Print_Preview_Click(Optional ByVal isPreview As Boolean = False)
+    Public Sub PrintOrPreview(Optional ByVal isPreview As Boolean = False)
 
         ' And does not short-circuit, so both calls always run. This check throws before any other
         ' validation.
-        If Not m_comObj.IsXLRapidAnalysis() And m_comObj.IsLastCalcInPapeSizeMinCheck() Then
+        If Not m_comObj.IsXLRapidAnalysis() And m_comObj.IsLastCalcInPaperSizeBelowMin() Then
             Throw New ExceptionInPaperTooSmall(Math.Min(m_comObj.SDKSetting.DrvUDPMinSize.Width, m_comObj.SDKSetting.DrvUDPMinSize.Height))
         End If
 
@@ -203,19 +203,17 @@ Partial Friend Class RCD_PrintingWizard
         End If
 
         If IsShowMaxSizeWarning Then
-            Dim iCmHeight As Integer
-            Dim dInchHeight As Double
+            Dim maxLengthMm As Integer
+            Dim maxLengthInch As Double
 
-            Dim msgIdTooLongRollLen As String
             Dim msgTooLongRollLen As String
 
-            ' Example: DrvUDPMaxSize.Height 180000 gives iCmHeight 18000 and dInchHeight 708.66.
+            ' Example: DrvUDPMaxSize.Height 180000 gives maxLengthMm 18000 and maxLengthInch 708.66.
             ' The inch value is truncated to two decimals, not rounded.
-            iCmHeight = CInt(Math.Truncate(m_comObj.SDKSetting.DrvUDPMaxSize.Height / 10))
-            dInchHeight = Math.Truncate(m_comObj.SDKSetting.DrvUDPMaxSize.Height / 2.54) / 100
+            maxLengthMm = CInt(Math.Truncate(m_comObj.SDKSetting.DrvUDPMaxSize.Height / 10))
+            maxLengthInch = Math.Truncate(m_comObj.SDKSetting.DrvUDPMaxSize.Height / 2.54) / 100
 
-            msgIdTooLongRollLen = My.Resources.Resource.ERR_TooLongRollLen
-            msgTooLongRollLen = String.Format(msgIdTooLongRollLen, iCmHeight, dInchHeight)
+            msgTooLongRollLen = String.Format(My.Resources.Resource.ERR_TooLongRollLen, maxLengthMm, maxLengthInch)
 
             If MsgBoxResult.No = MsgBox(msgTooLongRollLen, MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo, My.Resources.Resource.RCSTR_Warning) Then
                 Return
@@ -263,7 +261,7 @@ Partial Friend Class RCD_PrintingWizard
         Else
             ' Starts False. Only when it is True is a failed area calculation closed quietly with
             ' Cancel; otherwise ExceptionDataTooLargeXL is thrown.
-            Dim bIsDataCuttedOff As Boolean = Nothing
+            Dim isUserCanceled As Boolean = Nothing
 
             m_psControls.Enabled = False
             Me.Enabled = False
@@ -275,16 +273,16 @@ Partial Friend Class RCD_PrintingWizard
                 m_comObj.WaitDlg.ShowDialog(My.Resources.Resource.RCSTR_Wait_Finalize, m_comObj.DlgParent)
             End If
 
-            If Not m_comObj.GetPrintAreaSize2_2nd(bIsDataCuttedOff) Then
+            If Not m_comObj.GetPrintAreaSize2_2nd(isUserCanceled) Then
                 ' The wait dialog must be closed and the controls re-enabled before returning or
-                ' throwing. In this branch the wizard stays open unless the data was cut off.
+                ' throwing. In this branch the wizard stays open unless the user canceled.
                 m_comObj.WaitDlg.CloseDialog()
                 m_comObj.WaitDlg.KeepValue = False
 
                 m_psControls.Enabled = True
                 Me.Enabled = True
 
-                If bIsDataCuttedOff Then
+                If isUserCanceled Then
                     Me.DialogResult = Windows.Forms.DialogResult.Cancel
                     Return
                 Else
@@ -335,7 +333,7 @@ Partial Friend Class RCD_PrintingWizard
     ''' </summary>
     Private Sub RCBTN_Print_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RCBTN_Print.Click
         Try
-            Print_Preview_Click(False)
+            PrintOrPreview(False)
 
         Catch ex As ExceptionAlreadyError
             ex.ShowErrMsgBox()
@@ -371,7 +369,7 @@ Partial Friend Class RCD_PrintingWizard
     ''' </summary>
     Public Function PreparePrintOut(Optional ByVal isPreview As Boolean = False) As Boolean
 
-        Dim isSucceeeded As Boolean = False
+        Dim isSucceeded As Boolean = False
 
         Me.RCBTN_Prev.Enabled = False
         Me.RCBTN_Print.Enabled = False
@@ -391,7 +389,7 @@ Partial Friend Class RCD_PrintingWizard
         m_comObj.SDKSetting.PS_Preview = isPreview
 
         Try
-            isSucceeeded = m_comObj.PreparePrintOut(PRINTMETHOD.ROLL_PRINT, m_comObj.SDKSetting.PS_FullBleed)
+            isSucceeded = m_comObj.PreparePrintOut(PRINTMETHOD.ROLL_PRINT, m_comObj.SDKSetting.PS_FullBleed)
 
         Catch ex As ExceptionAlreadyError
             Me.RCBTN_Prev.Enabled = True
@@ -405,7 +403,7 @@ Partial Friend Class RCD_PrintingWizard
             Throw New ExceptionAlreadyError
         End Try
 
-        Return isSucceeeded
+        Return isSucceeded
     End Function
 
     Private Sub RCBTN_Cancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RCBTN_Cancel.Click
@@ -731,7 +729,7 @@ Partial Friend Class RCD_PrintingWizard
         ' The regional unit text becomes part of a String.Format pattern, so it must not contain
         ' braces.
         Dim dataFormat As String = m_comObj.RegionalUnitFmt & " " & m_comObj.RegionalUnit
-        Dim miniMargin As Integer = m_comObj.SDKSetting.DrvMarginSize.Height
+        Dim topBottomMargin As Integer = m_comObj.SDKSetting.DrvMarginSize.Height
         Dim sideMargin As Integer = m_comObj.SDKSetting.DrvMarginSize.Width
         Dim outputSize As Double
 
@@ -745,11 +743,11 @@ Partial Friend Class RCD_PrintingWizard
             ' stays full size. paperSize is in tenths of a mm and outputSize comes out in mm.
             ' Example: width 4000, sideMargin 50, scale 50 gives (3950*50 + 50*100) / 1000 =
             ' 202.5.
-            outputSize = CInt(((paperSize.Width - sideMargin) * scale + sideMargin * 100)) / (10 * 100)
+            outputSize = ((paperSize.Width - sideMargin) * scale + sideMargin * 100) / (10 * 100)
 
 
             ' DrvUDPMinSize is in tenths of a mm, so /10 compares it in mm. A result below the
-            ' driver minimum is raised to it, and the flag makes Print_Preview_Click ask before
+            ' driver minimum is raised to it, and the flag makes PrintOrPreview ask before
             ' printing.
             If m_comObj.SDKSetting.DrvUDPMinSize.Height / 10 > outputSize Then
                 outputSize = m_comObj.SDKSetting.DrvUDPMinSize.Height / 10
@@ -772,8 +770,8 @@ Partial Friend Class RCD_PrintingWizard
             End If
         Else
             ' Same formula along the height, using the top/bottom margin. Example: height 6000,
-            ' miniMargin 50, scale 100 gives (5950*100 + 5000) / 1000 = 600.0 mm.
-            outputSize = CInt((paperSize.Height - miniMargin) * scale + miniMargin * 100) / (10 * 100)
+            ' topBottomMargin 50, scale 100 gives (5950*100 + 5000) / 1000 = 600.0 mm.
+            outputSize = ((paperSize.Height - topBottomMargin) * scale + topBottomMargin * 100) / (10 * 100)
 
             If m_comObj.SDKSetting.DrvUDPMinSize.Height / 10 > outputSize Then
                 outputSize = m_comObj.SDKSetting.DrvUDPMinSize.Height / 10
@@ -793,7 +791,7 @@ Partial Friend Class RCD_PrintingWizard
         End If
 
         ' The over-size flag comes from CalcRollFitSize and is only acted on in
-        ' Print_Preview_Click.
+        ' PrintOrPreview.
         IsShowMaxSizeWarning = isOverSize
     End Sub
 
@@ -803,9 +801,9 @@ Partial Friend Class RCD_PrintingWizard
         Dim isLandscape As Boolean = (m_comObj.Orientation = ORIENTATION.LANDSCAPE)
         Dim isWideRoll As Boolean = (m_comObj.SDKSetting.PS_InPaperWidth > m_comObj.SDKSetting.PS_InPaperHeight)
 
-        Dim roop As Integer
+        Dim imageSizeIndex As Integer
         ' Bounds (3, 2) give 4 rotations x 3 sizes. Row order 0, 270, 180, 90 must match
-        ' pvTypeIndex: UP 0, LEFT 1, DOWN 2, RIGHT 3.
+        ' rotationIndex: UP 0, LEFT 1, DOWN 2, RIGHT 3.
         Dim prevImgs(,) As Image = New Image(3, 2) {}
 
         prevImgs(0, 0) = My.Resources.Resource.Prt_Pv_R_0_s
@@ -821,16 +819,16 @@ Partial Friend Class RCD_PrintingWizard
         prevImgs(3, 1) = My.Resources.Resource.Prt_Pv_R_90_m
         prevImgs(3, 2) = My.Resources.Resource.Prt_Pv_R_90
 
-        Dim pvTypeIndex As Integer
+        Dim rotationIndex As Integer
         Dim scaledSize As Size
-        Dim roopCenter As Integer
+        Dim centerOffsetX As Integer
 
-        ' Any rotation other than the four below leaves pvTypeIndex at 0 and the full height.
+        ' Any rotation other than the four below leaves rotationIndex at 0 and the full height.
         scaledSize.Height = Me.RCPV_Paper.Height - MARGINSIZE * 2 - 1
 
         If m_comObj.UISettings.RotationSetting = _
                 PlugInUISettings.UISettingDataSet.ROTATION._UP Then
-            pvTypeIndex = 0
+            rotationIndex = 0
             If isLandscape Xor isWideRoll Then
                 ' A 2/3 height marks output whose orientation differs from the roll's shape. The
                 ' division is floating and the result is rounded into the Integer, so 150 becomes
@@ -841,7 +839,7 @@ Partial Friend Class RCD_PrintingWizard
         End If
         If m_comObj.UISettings.RotationSetting = _
                 PlugInUISettings.UISettingDataSet.ROTATION._LEFT Then
-            pvTypeIndex = 1
+            rotationIndex = 1
 
             If isPortrait Xor isWideRoll Then
                 scaledSize.Height = scaledSize.Height * 2 / 3
@@ -850,7 +848,7 @@ Partial Friend Class RCD_PrintingWizard
         End If
         If m_comObj.UISettings.RotationSetting = _
                 PlugInUISettings.UISettingDataSet.ROTATION._DOWN Then
-            pvTypeIndex = 2
+            rotationIndex = 2
 
             If isLandscape Xor isWideRoll Then
                 scaledSize.Height = scaledSize.Height * 2 / 3
@@ -859,7 +857,7 @@ Partial Friend Class RCD_PrintingWizard
         End If
         If m_comObj.UISettings.RotationSetting = _
                 PlugInUISettings.UISettingDataSet.ROTATION._RIGHT Then
-            pvTypeIndex = 3
+            rotationIndex = 3
 
             If isPortrait Xor isWideRoll Then
                 scaledSize.Height = scaledSize.Height * 2 / 3
@@ -880,11 +878,11 @@ Partial Friend Class RCD_PrintingWizard
         scaledSize.Height = scaledSize.Height + RCPV_Image.MinimumSize.Height
 
         ' Centers the image on the paper. With the example above, (200 - 90) / 2 = 55.
-        roopCenter = (Me.RCPV_Paper.Width - scaledSize.Width) / 2
+        centerOffsetX = (Me.RCPV_Paper.Width - scaledSize.Width) / 2
 
         ' SetBounds raises RCPV_Image_Resize, which also moves the labels and the cut line. The
         ' cut-line assignment below runs after it and decides the final position.
-        RCPV_Image.SetBounds(Me.RCPV_Paper.Left + roopCenter, _
+        RCPV_Image.SetBounds(Me.RCPV_Paper.Left + centerOffsetX, _
                                 Me.RCPV_Paper.Top + MARGINSIZE + 1, _
                                 scaledSize.Width, scaledSize.Height)
 
@@ -892,9 +890,9 @@ Partial Friend Class RCD_PrintingWizard
 
         ' Picks the preview bitmap size by integer division: scale 0 to 29 uses the _s image, 30
         ' to 59 the _m image, and 60 or more the full image.
-        roop = Math.Min(scale \ 30, 2)
+        imageSizeIndex = Math.Min(scale \ 30, 2)
 
-        RCPV_Image.BackgroundImage = prevImgs(pvTypeIndex, roop)
+        RCPV_Image.BackgroundImage = prevImgs(rotationIndex, imageSizeIndex)
         RCPV_Image.BackgroundImageLayout = ImageLayout.Center
 
         RCPV_CutLine.Top = RCPV_Image.Location.Y + RCPV_Image.Height + MARGINSIZE
@@ -902,19 +900,19 @@ Partial Friend Class RCD_PrintingWizard
 
     Private Sub ChangePreviewImageForNup()
 
-        Dim dBindingSize As Integer = 8
+        Dim frameSize As Integer = 8
         Dim objGraphics As Graphics = Graphics.FromHwnd(Me.Handle)
         If Not objGraphics Is Nothing Then
             ' The 8 px frame is scaled from 96 DPI and kept at least 1. Example: at 144 DPI it
             ' becomes 12.
-            dBindingSize = Math.Max(CInt(Math.Floor(dBindingSize * objGraphics.DpiX / 96)), 1)
+            frameSize = Math.Max(CInt(Math.Floor(frameSize * objGraphics.DpiX / 96)), 1)
             objGraphics.Dispose()
         End If
 
-        RCPV_Image.Left = Me.RCPV_Paper.Left + dBindingSize + 1
-        RCPV_Image.Top = Me.RCPV_Paper.Top + dBindingSize + 1
-        RCPV_Image.Width = Me.RCPV_Paper.Width - dBindingSize * 2 - 2
-        RCPV_Image.Height = Me.RCPV_Paper.Height - dBindingSize * 2 - 1
+        RCPV_Image.Left = Me.RCPV_Paper.Left + frameSize + 1
+        RCPV_Image.Top = Me.RCPV_Paper.Top + frameSize + 1
+        RCPV_Image.Width = Me.RCPV_Paper.Width - frameSize * 2 - 2
+        RCPV_Image.Height = Me.RCPV_Paper.Height - frameSize * 2 - 1
 
         RCPV_Image.BackColor = Color.White
         RCPV_Image.BackgroundImageLayout = ImageLayout.Stretch
@@ -1006,9 +1004,9 @@ Partial Friend Class RCD_PrintingWizard
 
         End Select
 
-        ' The cut line sits dBindingSize below the image. This assignment runs after the resize
+        ' The cut line sits frameSize below the image. This assignment runs after the resize
         ' handler, which used MARGINSIZE instead, so it must stay last.
-        RCPV_CutLine.Top = RCPV_Image.Location.Y + RCPV_Image.Height + dBindingSize
+        RCPV_CutLine.Top = RCPV_Image.Location.Y + RCPV_Image.Height + frameSize
 
     End Sub
 
@@ -1090,10 +1088,10 @@ Partial Friend Class RCD_PrintingWizard
         RCBTN_Print.Visible = False
     End Sub
 
-    Private Sub RCBTN_Next_Click_Proc(Optional ByVal surpressWarning As Boolean = False)
+    Private Sub RCBTN_Next_Click_Proc(Optional ByVal suppressWarning As Boolean = False)
 
         Dim outSize As Size
-        Dim miniMargin As Integer
+        Dim topBottomMargin As Integer
         Dim sideMargin As Integer
         Dim resizeRate As Integer
 
@@ -1114,7 +1112,7 @@ Partial Friend Class RCD_PrintingWizard
                 If Not (outSize.Width = 0 Or outSize.Height = 0) Then
                     resizeRate = m_lsControls.RCTB_ImageSize.Value
 
-                    miniMargin = m_comObj.SDKSetting.DrvMarginSize.Height
+                    topBottomMargin = m_comObj.SDKSetting.DrvMarginSize.Height
                     sideMargin = m_comObj.SDKSetting.DrvMarginSize.Width
                     ' Same margin-preserving scale as the preview, kept in tenths of a mm.
                     ' Example: outSize.Width 4000, sideMargin 50, rate 50 gives (3950*50 + 5000) /
@@ -1122,7 +1120,7 @@ Partial Friend Class RCD_PrintingWizard
                     m_comObj.SDKSetting.PS_OutPaperWidth = _
                             CInt(((outSize.Width - sideMargin) * resizeRate + sideMargin * 100) / 100)
                     m_comObj.SDKSetting.PS_OutPaperHeight = _
-                            CInt(((outSize.Height - miniMargin) * resizeRate + miniMargin * 100) / 100)
+                            CInt(((outSize.Height - topBottomMargin) * resizeRate + topBottomMargin * 100) / 100)
                 End If
             End If
 
@@ -1130,7 +1128,7 @@ Partial Friend Class RCD_PrintingWizard
             Me.PrtWizSetting.ImageSizeRate = m_lsControls.RCTB_ImageSize.Value
 
         ElseIf (m_WizardState = PW_STATE.PW_STATE_LAYOUT) Then
-            If Not surpressWarning AndAlso IsRequiredNUPWarning() Then
+            If Not suppressWarning AndAlso IsRequiredNUPWarning() Then
                 MsgBox(My.Resources.Resource.ERR_TooLongForNUP, MsgBoxStyle.Information, My.Resources.Resource.RCSTR_Information)
             End If
         End If
@@ -1248,27 +1246,27 @@ Partial Friend Class RCD_PrintingWizard
 
     ''' <summary>
     ''' CheckedChanged also fires on the button being unchecked, so only the newly checked button
-    ''' writes the rotation. Handler names do not match their controls: go by the Handles clause.
+    ''' writes the rotation.
     ''' </summary>
-    Private Sub Rot0CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RCRB_Rotate0.CheckedChanged
+    Private Sub RCRB_Rotate0_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RCRB_Rotate0.CheckedChanged
         If (Me.RCRB_Rotate0.Checked) Then
             m_comObj.UISettings.RotationSetting = PlugInUISettings.UISettingDataSet.ROTATION._UP
         End If
     End Sub
 
-    Private Sub Rot90CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RCRB_Rotate270.CheckedChanged
+    Private Sub RCRB_Rotate270_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RCRB_Rotate270.CheckedChanged
         If (Me.RCRB_Rotate270.Checked) Then
             m_comObj.UISettings.RotationSetting = PlugInUISettings.UISettingDataSet.ROTATION._RIGHT
         End If
     End Sub
 
-    Private Sub Rot180CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RCRB_Rotate180.CheckedChanged
+    Private Sub RCRB_Rotate180_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RCRB_Rotate180.CheckedChanged
         If (Me.RCRB_Rotate180.Checked) Then
             m_comObj.UISettings.RotationSetting = PlugInUISettings.UISettingDataSet.ROTATION._DOWN
         End If
     End Sub
 
-    Private Sub Rot270CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RCRB_Rotate90.CheckedChanged
+    Private Sub RCRB_Rotate90_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RCRB_Rotate90.CheckedChanged
         If (Me.RCRB_Rotate90.Checked) Then
             m_comObj.UISettings.RotationSetting = PlugInUISettings.UISettingDataSet.ROTATION._LEFT
         End If
@@ -1284,19 +1282,19 @@ Partial Friend Class RCD_PrintingWizard
         Try
             If m_lsControls IsNot Nothing Then
                 Dim outSize As Size
-                Dim miniMargin As Integer
+                Dim topBottomMargin As Integer
                 Dim sideMargin As Integer
-                Dim maxLimit_by_out As Integer
+                Dim minOutputLength As Integer
                 outSize = m_comObj.CalcRollFitSize(m_comObj.SDKSetting.PS_FullBleed, False)
-                maxLimit_by_out = m_comObj.SDKSetting.DrvUDPMinSize.Height
+                minOutputLength = m_comObj.SDKSetting.DrvUDPMinSize.Height
 
-                miniMargin = m_comObj.SDKSetting.DrvMarginSize.Height
+                topBottomMargin = m_comObj.SDKSetting.DrvMarginSize.Height
                 sideMargin = m_comObj.SDKSetting.DrvMarginSize.Width
 
                 ' Smallest scale that still reaches DrvUDPMinSize.Height on either axis, capped at
                 ' 100. Example: min 2000, margins 50, outSize 4000 x 6000 gives max(195000/3950 +
                 ' 0.5, 195000/5950 + 0.5) = max(49.87, 33.27), which CInt turns into 50.
-                m_lsControls.RCUD_ImageSize.Minimum = Math.Min(CInt(Math.Max(((maxLimit_by_out - sideMargin) * 100) / (outSize.Width - sideMargin) + 0.5, ((maxLimit_by_out - miniMargin) * 100) / (outSize.Height - miniMargin) + 0.5)), 100)
+                m_lsControls.RCUD_ImageSize.Minimum = Math.Min(CInt(Math.Max(((minOutputLength - sideMargin) * 100) / (outSize.Width - sideMargin) + 0.5, ((minOutputLength - topBottomMargin) * 100) / (outSize.Height - topBottomMargin) + 0.5)), 100)
                 ' The track bar minimum follows the up-down minimum. The up-down holds a Decimal,
                 ' so it is converted here.
                 m_lsControls.RCTB_ImageSize.Minimum = Convert.ToInt32(m_lsControls.RCUD_ImageSize.Minimum)
@@ -1308,7 +1306,7 @@ Partial Friend Class RCD_PrintingWizard
             ' Only the enlarge phase previews at the slider value. Every other phase previews at
             ' 100 percent.
             If m_WizardState = PW_STATE.PW_STATE_LARGE Then
-                Me.ChangePreviewImage(CInt(m_lsControls.RCTB_ImageSize.Value))
+                Me.ChangePreviewImage(m_lsControls.RCTB_ImageSize.Value)
             Else
                 Me.ChangePreviewImage(100)
             End If
@@ -1413,12 +1411,11 @@ Partial Friend Class RCD_PrintingWizard
     Private Sub RCPV_CutLine_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles RCPV_CutLine.Paint
         Try
             ' Dashed line, 5 px on and 2 px off, along the top edge of the cut-line panel.
-            Dim myPen As Pen = New Pen(Drawing.Color.SlateBlue, 1)
-            Dim dashValues As Single() = {5, 2}
+            Dim cutLinePen As Pen = New Pen(Drawing.Color.SlateBlue, 1)
 
-            myPen.DashPattern = dashValues
-            e.Graphics.DrawLine(myPen, 0, 0, Me.RCPV_CutLine.Width, 0)
-            myPen.Dispose()
+            cutLinePen.DashPattern = New Single() {5, 2}
+            e.Graphics.DrawLine(cutLinePen, 0, 0, Me.RCPV_CutLine.Width, 0)
+            cutLinePen.Dispose()
 
         Catch ex As ExceptionBase
             ex.ShowErrMsgBox()

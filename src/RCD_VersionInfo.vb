@@ -34,7 +34,7 @@ Friend Class RCD_VersionInfo
     ''' </summary>
     Private Sub RCD_VersionInfo_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim iMajor, iMinor, iBuild As Integer
-        Dim iRevision As Double
+        Dim stageRevision As Double
         Dim strBuild As String
         Try
             '各種バージョン情報の取得
@@ -43,7 +43,7 @@ Friend Class RCD_VersionInfo
             iBuild = My.Application.Info.Version.Build
             ' The last two digits of the revision, divided by 10, give one decimal. For
             ' example, revision 215 gives 15 and then 1.5.
-            iRevision = (My.Application.Info.Version.Revision Mod 100) / 10
+            stageRevision = (My.Application.Info.Version.Revision Mod 100) / 10
 
             'ビルドバージョン文字列の生成
             strBuild = "Build" & String.Format("{0:000}", iBuild)
@@ -51,15 +51,15 @@ Friend Class RCD_VersionInfo
             ' which is PreBeta, and "Build007 (PreBeta1.5)" for build 7.
             Select Case System.Math.Truncate(My.Application.Info.Version.Revision / 100)
                 Case 0
-                    strBuild &= String.Format(" (PreAlpha{0:0.0})", iRevision)
+                    strBuild &= String.Format(" (PreAlpha{0:0.0})", stageRevision)
                 Case 1
-                    strBuild &= String.Format(" (Alpha{0:0.0})", iRevision)
+                    strBuild &= String.Format(" (Alpha{0:0.0})", stageRevision)
                 Case 2
-                    strBuild &= String.Format(" (PreBeta{0:0.0})", iRevision)
+                    strBuild &= String.Format(" (PreBeta{0:0.0})", stageRevision)
                 Case 3
-                    strBuild &= String.Format(" (Beta{0:0.0})", iRevision)
+                    strBuild &= String.Format(" (Beta{0:0.0})", stageRevision)
                 Case 4
-                    strBuild &= String.Format(" (PreFC{0:0.0})", iRevision)
+                    strBuild &= String.Format(" (PreFC{0:0.0})", stageRevision)
                 Case 9
                     strBuild &= " (Test)"
                 ' Stages 5 to 8 and those above 9 clear the whole text, including the "Build"

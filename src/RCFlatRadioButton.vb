@@ -113,7 +113,7 @@ Public Class RCFlatRadioButton
     End Sub
 
 
-#Region "Overridasble Method"
+#Region "Overridable Method"
     ''' <summary>
     ''' ボタンの描画処理（コントロール自身を描画する）
     ''' </summary>

@@ -13,16 +13,16 @@ Friend Class RoundCornerButton
     'コンストラクタの定義
     '////////////////////////////////////////////////////////
     Public Sub New(ByVal parent As Control, ByVal baseButton As Button, Optional ByVal drawFocusRect As Boolean = True, Optional ByVal _cornerRound As Integer = 2)
-        ' m_function must exist before CornerRound is set, since the property stores its value
+        ' m_helper must exist before CornerRound is set, since the property stores its value
         ' there.
-        m_function = New functionBase(Me, parent, baseButton)
+        m_helper = New RoundCornerButtonHelper(Me, parent, baseButton)
         Me.m_drawFocusRect = drawFocusRect
         Me.CornerRound = _cornerRound
     End Sub
     '////////////////////////////////////////////////////////
     'メンバ変数の定義
     '////////////////////////////////////////////////////////
-    Private m_function As functionBase
+    Private m_helper As RoundCornerButtonHelper
     Private m_drawFocusRect As Boolean
 
 
@@ -32,10 +32,10 @@ Friend Class RoundCornerButton
 
     Public Property CornerRound() As Integer
         Get
-            Return m_function.CornerRound
+            Return m_helper.CornerRound
         End Get
         Set(ByVal value As Integer)
-            m_function.CornerRound = value
+            m_helper.CornerRound = value
         End Set
     End Property
 
@@ -43,10 +43,10 @@ Friend Class RoundCornerButton
     Protected Overrides Sub OnEnabledChanged(ByVal e As EventArgs)
 
         If Me.Enabled Then
-            ' Image list slots: 0 normal, 1 over, 2 pressed, 3 disabled.
-            Me.ImageIndex = 0
+            ' Image list slots follow ILINDEX: normal, over, pressed, disabled.
+            Me.ImageIndex = ILINDEX.ENABLED
         Else
-            Me.ImageIndex = 3
+            Me.ImageIndex = ILINDEX.DISABLED
         End If
 
         MyBase.OnEnabledChanged(e)
@@ -54,26 +54,26 @@ Friend Class RoundCornerButton
 
     'マウスオーバー時のイベント
     Protected Overrides Sub OnMouseEnter(ByVal e As EventArgs)
-        Me.ImageIndex = 1
+        Me.ImageIndex = ILINDEX.MOUSEOVER
         MyBase.OnMouseEnter(e)
     End Sub
 
     'マウス抜け時のイベント
     Protected Overrides Sub OnMouseLeave(ByVal e As EventArgs)
-        Me.ImageIndex = 0
+        Me.ImageIndex = ILINDEX.ENABLED
         MyBase.OnMouseLeave(e)
     End Sub
 
     'マウスダウン時のイベント
     Protected Overrides Sub OnMouseDown(ByVal mevent As MouseEventArgs)
         ' Only the left button shows the pressed image.
-        If mevent.Button = Windows.Forms.MouseButtons.Left Then Me.ImageIndex = 2
+        If mevent.Button = Windows.Forms.MouseButtons.Left Then Me.ImageIndex = ILINDEX.BUTTONDOWN
         MyBase.OnMouseDown(mevent)
     End Sub
 
     'キーダウン時のイベント
     Protected Overrides Sub OnKeyDown(ByVal kevent As KeyEventArgs)
-        If kevent.KeyCode = Keys.Space Then Me.ImageIndex = 2
+        If kevent.KeyCode = Keys.Space Then Me.ImageIndex = ILINDEX.BUTTONDOWN
         MyBase.OnKeyDown(kevent)
     End Sub
 
@@ -83,9 +83,9 @@ Friend Class RoundCornerButton
             ' While captured, leaving the bounds shows the over image, and moving back inside
             ' shows pressed.
             If 0 > mevent.X Or 0 > mevent.Y Or Me.Width < mevent.X Or Me.Height < mevent.Y Then
-                Me.ImageIndex = 1
+                Me.ImageIndex = ILINDEX.MOUSEOVER
             Else
-                Me.ImageIndex = 2
+                Me.ImageIndex = ILINDEX.BUTTONDOWN
             End If
         End If
         MyBase.OnMouseMove(mevent)
@@ -95,8 +95,8 @@ Friend Class RoundCornerButton
     Protected Overrides Sub OnClick(ByVal e As System.EventArgs)
         ' Click handlers of the original button run. MyBase.OnClick is not called, so this
         ' button's own Click event is not raised.
-        Me.InvokeOnClick(m_function.BaseButton, e)
-        Me.ImageIndex = 0
+        Me.InvokeOnClick(m_helper.BaseButton, e)
+        Me.ImageIndex = ILINDEX.ENABLED
     End Sub
 
 #Region "Overriding Method"
@@ -127,7 +127,7 @@ Friend Class RoundCornerButton
 
         ' Focus is drawn only if allowed at construction, keyboard cues are on, and the button has
         ' focus.
-        m_function.Paint(pevent, (m_drawFocusRect And ShowFocusCuesBase) And Me.Focused)
+        m_helper.Paint(pevent, (m_drawFocusRect And ShowFocusCuesBase) And Me.Focused)
     End Sub
 #End Region
 End Class

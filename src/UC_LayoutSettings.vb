@@ -11,7 +11,7 @@ Partial Friend Class UC_LayoutSettings
 
     Public Structure NupItem
         Public iNup As Integer
-        Public noOrder As NUPORDER
+        Public nupOrder As NUPORDER
     End Structure
 
     Public Sub New(ByRef mainDlg As RCD_PrintingWizard, ByRef comObj As OfficeToolbar.CommonBase, ByVal state As PW_STATE)
@@ -36,7 +36,7 @@ Partial Friend Class UC_LayoutSettings
             ' Eleven entries, one per list item and per image. Index 0 is 2-up; each later count
             ' takes a pair, order 4 then order 6. For example, 8-up is at indexes 5 and 6.
             Dim nupItems(10) As NupItem
-            Dim iNoOrderCounter As Integer
+            Dim itemIndex As Integer
 
             ' Two-way link: a track bar move updates the spinner at once, and a spinner change
             ' moves the track bar.
@@ -61,25 +61,25 @@ Partial Friend Class UC_LayoutSettings
             ShowHideControls(CInt(m_state))
 
             nupItems(0).iNup = 2
-            nupItems(0).noOrder = CType(0, LPSDKControllerLib.NUPORDER)
+            nupItems(0).nupOrder = LPSDKControllerLib.NUPORDER._NUPORDER_None
 
-            Dim iNups() As Integer = {4, 6, 8, 9, 16}
+            Dim nupCounts() As Integer = {4, 6, 8, 9, 16}
 
-            For iNup As Integer = 0 To (iNups.Length - 1)
-                nupItems(iNup * 2 + 1).iNup = iNups(iNup)
-                nupItems(iNup * 2 + 1).noOrder = CType(4, LPSDKControllerLib.NUPORDER) 'NO_ORDER_4_6
-                nupItems(iNup * 2 + 2).iNup = iNups(iNup)
-                nupItems(iNup * 2 + 2).noOrder = CType(6, LPSDKControllerLib.NUPORDER) 'NO_ORDER_6_4
-            Next iNup
+            For nupIndex As Integer = 0 To (nupCounts.Length - 1)
+                nupItems(nupIndex * 2 + 1).iNup = nupCounts(nupIndex)
+                nupItems(nupIndex * 2 + 1).nupOrder = LPSDKControllerLib.NUPORDER._NUPORDER_UpToDown_LeftToRight
+                nupItems(nupIndex * 2 + 2).iNup = nupCounts(nupIndex)
+                nupItems(nupIndex * 2 + 2).nupOrder = LPSDKControllerLib.NUPORDER._NUPORDER_LeftToRight_UpToDown
+            Next nupIndex
 
             'nUpリストビュー初期選択
             If m_state = PW_STATE.PW_STATE_LAYOUT Then
                 For Each Item As ListViewItem In RCLV_Layout.Items
-                    iNoOrderCounter = Item.Index
+                    itemIndex = Item.Index
                     ' Tags are set only in the layout state, the only state where the list is
                     ' shown.
-                    Item.Tag = nupItems(iNoOrderCounter)
-                    If m_comObj.UISettings.NUP = nupItems(iNoOrderCounter).iNup AndAlso m_comObj.UISettings.NupOrder = nupItems(iNoOrderCounter).noOrder Then
+                    Item.Tag = nupItems(itemIndex)
+                    If m_comObj.UISettings.NUP = nupItems(itemIndex).iNup AndAlso m_comObj.UISettings.NupOrder = nupItems(itemIndex).nupOrder Then
                         ' Raises ItemSelectionChanged, which writes the same values back and
                         ' redraws the preview.
                         Item.Selected = True
@@ -197,7 +197,7 @@ Partial Friend Class UC_LayoutSettings
         If e.IsSelected Then
             Dim selItem As NupItem = CType(e.Item.Tag, NupItem)
             m_comObj.UISettings.NUP = selItem.iNup
-            m_comObj.UISettings.NupOrder = selItem.noOrder
+            m_comObj.UISettings.NupOrder = selItem.nupOrder
             m_mainDlg.ChangePreviewImage(100)
         End If
     End Sub
@@ -319,7 +319,7 @@ Partial Friend Class UC_LayoutSettings
         End Try
     End Sub
 
-    Private Sub BindingButtonStateChange(ByVal value As Integer)
+    Private Sub BindingButtonStateChange(ByVal imageSizePercent As Integer)
         If m_comObj.UISettings.BindingIsForceDisabled Then
             m_mainDlg.RCBTN_BINDING.Enabled = False
         ElseIf m_comObj.IsXLRapidAnalysis() Then
@@ -329,7 +329,7 @@ Partial Friend Class UC_LayoutSettings
             m_mainDlg.ChangePreviewImageBinding()
         Else
             ' Binding is offered only at 100%. Any other size turns it off.
-            If value <> 100 Then
+            If imageSizePercent <> 100 Then
                 m_comObj.UISettings.IsBinding = False
 
                 m_mainDlg.RCBTN_BINDING.Enabled = False

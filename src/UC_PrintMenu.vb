@@ -8,7 +8,7 @@ Friend Class UC_PrintMenu
     Private m_largePrintBtn As RoundCornerButton
     Private m_fullBleedPrintBtn As RoundCornerButton
     Private m_layoutPrintBtn As RoundCornerButton
-    Private m_registerdPrintBtn As RoundCornerButton
+    Private m_presetPrintBtn As RoundCornerButton
 
     Public Sub New(ByRef mainDlg As RCD_PrintingWizard, ByRef comObj As CommonBase)
         MyBase.New(mainDlg, comObj)
@@ -34,7 +34,7 @@ Friend Class UC_PrintMenu
         m_largePrintBtn = New RoundCornerButton(Me, RCBTN_LargePrint, True, 2)
         m_fullBleedPrintBtn = New RoundCornerButton(Me, RCBTN_FullBleed, True, 2)
         m_layoutPrintBtn = New RoundCornerButton(Me, RCBTN_LayoutPrint, True, 2)
-        m_registerdPrintBtn = New RoundCornerButton(Me, RCBTN_PresetPrint, True, 2)
+        m_presetPrintBtn = New RoundCornerButton(Me, RCBTN_PresetPrint, True, 2)
 
         ' The wrappers raise their own enter and leave events, so the same handlers are bound here
         ' as well as through Handles. Both routes set the same text, so a second call changes
@@ -42,12 +42,12 @@ Friend Class UC_PrintMenu
         AddHandler m_largePrintBtn.MouseEnter, AddressOf RCBTN_LargePrint_MouseEnter
         AddHandler m_fullBleedPrintBtn.MouseEnter, AddressOf RCBTN_FullBleed_MouseEnter
         AddHandler m_layoutPrintBtn.MouseEnter, AddressOf RCBTN_LayoutPrint_MouseEnter
-        AddHandler m_registerdPrintBtn.MouseEnter, AddressOf RCBTN_PresetPrint_MouseEnter
+        AddHandler m_presetPrintBtn.MouseEnter, AddressOf RCBTN_PresetPrint_MouseEnter
 
         AddHandler m_largePrintBtn.MouseLeave, AddressOf RCBTN_MouseLeave
         AddHandler m_fullBleedPrintBtn.MouseLeave, AddressOf RCBTN_MouseLeave
         AddHandler m_layoutPrintBtn.MouseLeave, AddressOf RCBTN_MouseLeave
-        AddHandler m_registerdPrintBtn.MouseLeave, AddressOf RCBTN_MouseLeave
+        AddHandler m_presetPrintBtn.MouseLeave, AddressOf RCBTN_MouseLeave
 
         Me.RCST_PrintMenuButtonInfoLabel.Text = My.Resources.Resource.RCSTR_COM_MenuInfo
     End Sub
@@ -80,7 +80,7 @@ Friend Class UC_PrintMenu
         Menu_Button_Click_proc(sender, False)
     End Sub
 
-    Private Sub Menu_Button_Click_proc(ByVal sender As Object, ByVal surpressConfirm As Boolean)
+    Private Sub Menu_Button_Click_proc(ByVal sender As Object, ByVal suppressConfirm As Boolean)
         ' Buttons are told apart by reference. A sender that matches none of them does nothing.
         If sender.Equals(RCBTN_LargePrint) Then
             m_mainDlg.ChangingLayoutPhase(PW_STATE.PW_STATE_LARGE, My.Resources.Resource.RCST_LargePrint_Text)
@@ -89,7 +89,7 @@ Friend Class UC_PrintMenu
             ' The notice appears only on a real click. Cancel keeps the user on this menu and
             ' Abort closes the whole wizard. Retry, Ignore and any other result go on to the
             ' borderless phase.
-            If (False = surpressConfirm) Then
+            If (False = suppressConfirm) Then
                 Dim noMarginInfo As NoMarginInfo = New NoMarginInfo(m_comObj)
                 Dim infoResult As DialogResult = noMarginInfo.ShowDialog()
                 noMarginInfo.Dispose()

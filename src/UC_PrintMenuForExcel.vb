@@ -51,8 +51,6 @@ Partial Friend Class UC_PrintMenuForExcel
     ''' PrintArea, where empty means the whole sheet.
     ''' </summary>
     Public Sub ForceMenuBtnClick(ByVal mode As PrintWizSetting.PRTWIZ_MODE)
-        Dim e As System.EventArgs = Nothing
-
         If (mode = PrintWizSetting.PRTWIZ_MODE.MODE_FULLBLEED) Then
             Throw New ExceptionCriticalError(Nothing)
         End If
@@ -96,8 +94,8 @@ Partial Friend Class UC_PrintMenuForExcel
             ex.ShowErrMsgBox()
             m_mainDlg.DialogResult = DialogResult.Cancel
         Catch ex As Exception
-            Dim e2p As New ExceptionCriticalError(ex)
-            e2p.ShowErrMsgBox()
+            Dim criticalError As New ExceptionCriticalError(ex)
+            criticalError.ShowErrMsgBox()
             m_mainDlg.DialogResult = DialogResult.Cancel
             Exit Sub
         Finally
@@ -105,12 +103,12 @@ Partial Friend Class UC_PrintMenuForExcel
         End Try
     End Sub
 
-    Private Sub MenuButton_PrintAll_proc(ByVal surpressConfirm As Boolean)
+    Private Sub MenuButton_PrintAll_proc(ByVal suppressConfirm As Boolean)
         m_comExcel.PrintArea = ""
         MenuButton_Common_proc(RCST_AllPrint.Text)
     End Sub
 
-    Private Sub MenuButton_PrintSelected_proc(ByVal surpressConfirm As Boolean)
+    Private Sub MenuButton_PrintSelected_proc(ByVal suppressConfirm As Boolean)
 
         If (TypeOf m_comExcel.Selection Is Excel.Range) Then
             Dim rng As Excel.Range = m_comExcel.Selection
@@ -185,7 +183,7 @@ Partial Friend Class UC_PrintMenuForExcel
         RCST_PrintMenuButtonInfoLabel.Text = My.Resources.Resource.RCSTR_PW_SelectPrintInfo
     End Sub
 
-    Private Sub UC_PrintMenu_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+    Private Sub UC_PrintMenuForExcel_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
         Try
             ' Runs on every visibility change, so focus returns to the All button each time.
             m_allPrintBtn.Focus()
@@ -193,8 +191,8 @@ Partial Friend Class UC_PrintMenuForExcel
             ex.ShowErrMsgBox()
             m_mainDlg.DialogResult = DialogResult.Cancel
         Catch ex As Exception
-            Dim e2p As New ExceptionCriticalError(ex)
-            e2p.ShowErrMsgBox()
+            Dim criticalError As New ExceptionCriticalError(ex)
+            criticalError.ShowErrMsgBox()
             m_mainDlg.DialogResult = DialogResult.Cancel
             Exit Sub
         End Try
@@ -215,8 +213,8 @@ Partial Friend Class UC_PrintMenuForExcel
             ex.ShowErrMsgBox()
             m_mainDlg.DialogResult = DialogResult.Cancel
         Catch ex As Exception
-            Dim e2p As New ExceptionCriticalError(ex)
-            e2p.ShowErrMsgBox()
+            Dim criticalError As New ExceptionCriticalError(ex)
+            criticalError.ShowErrMsgBox()
             m_mainDlg.DialogResult = DialogResult.Cancel
             Exit Sub
         Finally

@@ -35,7 +35,7 @@ Friend Class UC_PrintSettings
 #End Region
 
 #Region "Normal"
-#Region "Contractor"
+#Region "Constructor"
     Public Sub New(ByRef mainDlg As RCD_PrintingWizard, ByRef comObj As CommonBase, state As Integer)
         ' コントロールの初期化
         m_mainDlg = mainDlg
@@ -241,13 +241,13 @@ Friend Class UC_PrintSettings
     Private Sub RCRB_PageRange_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles RCRB_PageRange.CheckedChanged
         Try
             'チェックボックスの状態に応じて、コントロールの活性状態を設定
-            Dim nValBool As Boolean = RCRB_PageRange.Checked
-            Me.RCUD_FromPage.Enabled = nValBool
-            Me.RCUD_ToPage.Enabled = nValBool
-            Me.RCST_FromPageLabel.Enabled = nValBool
-            Me.RCST_ToPageLabel.Enabled = nValBool
-            Me.RCST_FromPageLimitLabel.Enabled = nValBool
-            Me.RCST_ToPageLimitLabel.Enabled = nValBool
+            Dim pageRangeChecked As Boolean = RCRB_PageRange.Checked
+            Me.RCUD_FromPage.Enabled = pageRangeChecked
+            Me.RCUD_ToPage.Enabled = pageRangeChecked
+            Me.RCST_FromPageLabel.Enabled = pageRangeChecked
+            Me.RCST_ToPageLabel.Enabled = pageRangeChecked
+            Me.RCST_FromPageLimitLabel.Enabled = pageRangeChecked
+            Me.RCST_ToPageLimitLabel.Enabled = pageRangeChecked
 
             showPrintButton()
 
@@ -275,7 +275,7 @@ Friend Class UC_PrintSettings
     Private Sub RCBTN_PreviewButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles RCBTN_PreviewButton.Click
         'このイベントが発生するたびに印刷設定が保存される
         Try
-            m_mainDlg.Print_Preview_Click(True)
+            m_mainDlg.PrintOrPreview(True)
         Catch ex As ExceptionAlreadyError
             ex.ShowErrMsgBox()
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.None
@@ -295,8 +295,8 @@ Friend Class UC_PrintSettings
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         Catch ex As Exception
-            Dim LpsEx As ExceptionCriticalError = New ExceptionCriticalError(ex)
-            LpsEx.ShowErrMsgBox()
+            Dim criticalError As ExceptionCriticalError = New ExceptionCriticalError(ex)
+            criticalError.ShowErrMsgBox()
             m_mainDlg.DialogResult = System.Windows.Forms.DialogResult.Cancel
             m_mainDlg.Close()
         End Try
@@ -343,26 +343,26 @@ Friend Class UC_PrintSettings
         If m_radioBtnList Is Nothing Then
             Return
         End If
-        Dim runFlag As Boolean = True
+        Dim beforeChecked As Boolean = True
         Dim tabIndex As Integer = 0
         ' Rotate the tab order so the checked button gets index 0 and the rest follow in list
         ' order, wrapping around. With the list AllPages, CurrentPage, PageRange and CurrentPage
         ' checked, this gives CurrentPage=0, PageRange=1, AllPages=2.
-        For Each tmpItem As System.Windows.Forms.RadioButton In m_radioBtnList
-            If runFlag And (Not Object.ReferenceEquals(tmpItem, curChecked)) Then
+        For Each radioBtn As System.Windows.Forms.RadioButton In m_radioBtnList
+            If beforeChecked And (Not Object.ReferenceEquals(radioBtn, curChecked)) Then
                 Continue For
             End If
-            runFlag = False
-            tmpItem.TabIndex = tabIndex
+            beforeChecked = False
+            radioBtn.TabIndex = tabIndex
             tabIndex += 1
         Next
         ' This second pass numbers the buttons that come before the checked one, continuing from
         ' where the first pass stopped.
-        For Each tmpItem As System.Windows.Forms.RadioButton In m_radioBtnList
-            If Object.ReferenceEquals(tmpItem, curChecked) Then
+        For Each radioBtn As System.Windows.Forms.RadioButton In m_radioBtnList
+            If Object.ReferenceEquals(radioBtn, curChecked) Then
                 Exit For
             End If
-            tmpItem.TabIndex = tabIndex
+            radioBtn.TabIndex = tabIndex
             tabIndex += 1
         Next
     End Sub

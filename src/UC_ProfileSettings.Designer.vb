@@ -29,8 +29,8 @@ Partial Class UC_ProfileSettings
         Me.RCST_PresetValue = New System.Windows.Forms.Label
         Me.RCLB_PresetList = New System.Windows.Forms.ListBox
         Me.RCLV_PresetValue = New System.Windows.Forms.ListView
-        Me.ColumnHeader1 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
-        Me.ColumnHeader2 = CType(New System.Windows.Forms.ColumnHeader, System.Windows.Forms.ColumnHeader)
+        Me.ColumnHeader1 = New System.Windows.Forms.ColumnHeader
+        Me.ColumnHeader2 = New System.Windows.Forms.ColumnHeader
         Me.SuspendLayout()
         '
         'RCST_PrintPagePanelLine1

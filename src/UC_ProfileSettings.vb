@@ -14,10 +14,10 @@ Partial Friend Class UC_ProfileSettings
         Me.RCLB_PresetList.Focus()
 
 
-        Dim intVal As Integer
+        Dim columnsWidth As Integer
         Dim iCount As Integer
         Dim iSel As Integer = 0
-        Dim iRet As Integer
+        Dim spareWidth As Integer
 
         ' iSel stays 0 when no preset has CurRegSetID. If IDs repeat, the last match wins.
         For iCount = 0 To m_comObj.GetRegSetCount() - 1
@@ -30,21 +30,21 @@ Partial Friend Class UC_ProfileSettings
         Next
 
         'リストビューの幅を調整
-        intVal = Me.RCLV_PresetValue.Columns.Item(0).Width + Me.RCLV_PresetValue.Columns.Item(1).Width
+        columnsWidth = Me.RCLV_PresetValue.Columns.Item(0).Width + Me.RCLV_PresetValue.Columns.Item(1).Width
         ' Spare client width is split between the two columns in proportion to their widths. For
         ' example, columns of 100 and 150 in a client of 350 leave 100 spare, so they become 140
         ' and 210. Columns are only widened, never shrunk.
-        iRet = Me.RCLV_PresetValue.ClientRectangle.Width - intVal
-        If 0 < iRet Then
-            Dim dblRate As Double
-            Dim intMod As Integer
+        spareWidth = Me.RCLV_PresetValue.ClientRectangle.Width - columnsWidth
+        If 0 < spareWidth Then
+            Dim firstColumnRate As Double
+            Dim firstColumnExtra As Integer
 
-            dblRate = Me.RCLV_PresetValue.Columns.Item(0).Width / intVal
-            intMod = CInt(System.Math.Truncate(iRet * dblRate))
-            Me.RCLV_PresetValue.Columns.Item(0).Width += CInt(intMod)
+            firstColumnRate = Me.RCLV_PresetValue.Columns.Item(0).Width / columnsWidth
+            firstColumnExtra = CInt(System.Math.Truncate(spareWidth * firstColumnRate))
+            Me.RCLV_PresetValue.Columns.Item(0).Width += firstColumnExtra
             ' The truncated remainder goes to the second column, so the total matches the client
             ' width exactly.
-            Me.RCLV_PresetValue.Columns.Item(1).Width += (iRet - intMod)
+            Me.RCLV_PresetValue.Columns.Item(1).Width += (spareWidth - firstColumnExtra)
         End If
 
         ' Without this check, SetSelected on an empty list would throw.
@@ -53,13 +53,13 @@ Partial Friend Class UC_ProfileSettings
         End If
     End Sub
 
-    Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RCLB_PresetList.SelectedIndexChanged
+    Private Sub RCLB_PresetList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RCLB_PresetList.SelectedIndexChanged
 
-        Dim regs As RegistSetting
+        Dim preset As RegistSetting
         Dim ctl As Windows.Forms.Control
-        Dim retVal As Integer = 0
+        Dim imageSizePercent As Integer = 0
 
-        regs = m_comObj.SetRegistSetting(Me.RCLB_PresetList.SelectedIndex)
+        preset = m_comObj.SetRegistSetting(Me.RCLB_PresetList.SelectedIndex)
 
         'ロール幅/紙種類リスト更新
         If Not m_comObj.SDKSetting.RefreshRollWidthItemList(m_comObj.SDKSetting.PS_FullBleed) Then
@@ -78,10 +78,10 @@ Partial Friend Class UC_ProfileSettings
         End If
 
         '用紙サイズ
-        Dim sz As System.Drawing.Size = m_comObj.CalcRollFitSize(m_comObj.SDKSetting.PS_FullBleed, False)
+        Dim rollFitSize As System.Drawing.Size = m_comObj.CalcRollFitSize(m_comObj.SDKSetting.PS_FullBleed, False)
         Dim margin As System.Drawing.Size = m_comObj.SDKSetting.DrvMarginSize
-        Dim oW As Double
-        Dim oH As Double
+        Dim outWidthMm As Double
+        Dim outHeightMm As Double
 
         ' Both output sizes zero means the roll-fit size is shown and the scale is fixed at 100%.
         ' Otherwise the user-defined size is used.
@@ -89,38 +89,38 @@ Partial Friend Class UC_ProfileSettings
             ' When rotated, width and height trade places. The height is never shown below the
             ' driver's minimum height. Values are divided by 10 before they reach Mm2Regional.
             If m_comObj.SDKSetting.PS_Rotate90 Then
-                oW = CDbl(sz.Height) / 10
-                oH = Math.Max(CDbl(sz.Width) / 10, CDbl(m_comObj.SDKSetting.DrvUDPMinSize.Height) / 10)
+                outWidthMm = CDbl(rollFitSize.Height) / 10
+                outHeightMm = Math.Max(CDbl(rollFitSize.Width) / 10, CDbl(m_comObj.SDKSetting.DrvUDPMinSize.Height) / 10)
             Else
-                oW = CDbl(sz.Width) / 10
-                oH = Math.Max(CDbl(sz.Height) / 10, CDbl(m_comObj.SDKSetting.DrvUDPMinSize.Height) / 10)
+                outWidthMm = CDbl(rollFitSize.Width) / 10
+                outHeightMm = Math.Max(CDbl(rollFitSize.Height) / 10, CDbl(m_comObj.SDKSetting.DrvUDPMinSize.Height) / 10)
             End If
 
-            retVal = 100
+            imageSizePercent = 100
         Else
             'UDP
             If m_comObj.SDKSetting.PS_Rotate90 Then
-                oW = CDbl(sz.Height) / 10
-                oH = Math.Max(CDbl(m_comObj.SDKSetting.PS_OutPaperWidth) / 10, CDbl(m_comObj.SDKSetting.DrvUDPMinSize.Height) / 10)
+                outWidthMm = CDbl(rollFitSize.Height) / 10
+                outHeightMm = Math.Max(CDbl(m_comObj.SDKSetting.PS_OutPaperWidth) / 10, CDbl(m_comObj.SDKSetting.DrvUDPMinSize.Height) / 10)
             Else
-                oW = CDbl(sz.Width) / 10
-                oH = Math.Max(CDbl(m_comObj.SDKSetting.PS_OutPaperHeight) / 10, CDbl(m_comObj.SDKSetting.DrvUDPMinSize.Height) / 10)
+                outWidthMm = CDbl(rollFitSize.Width) / 10
+                outHeightMm = Math.Max(CDbl(m_comObj.SDKSetting.PS_OutPaperHeight) / 10, CDbl(m_comObj.SDKSetting.DrvUDPMinSize.Height) / 10)
             End If
 
             ' Width percentage of the output against the roll-fit width, both less the driver
-            ' margin. For example, OutPaperWidth 5000, margin 100 and sz.Width 10000 give 4900 *
-            ' 100 / 9900 = 49.49, which CInt rounds to 49. sz.Width must differ from margin.Width,
-            ' or the division yields infinity or NaN and CInt throws.
-            retVal = CInt(CDbl((m_comObj.SDKSetting.PS_OutPaperWidth - margin.Width) * 100) / CDbl(sz.Width - margin.Width))
+            ' margin. For example, OutPaperWidth 5000, margin 100 and rollFitSize.Width 10000
+            ' give 4900 * 100 / 9900 = 49.49, which CInt rounds to 49. rollFitSize.Width must
+            ' differ from margin.Width, or the division yields infinity or NaN and CInt throws.
+            imageSizePercent = CInt(CDbl((m_comObj.SDKSetting.PS_OutPaperWidth - margin.Width) * 100) / CDbl(rollFitSize.Width - margin.Width))
         End If
 
         Me.RCLV_PresetValue.Items.Clear()
-        Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_Driver, regs.driver))
-        Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_FileName, regs.fileName))
-        Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_Date, regs.addDate.ToString()))
-        Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_OutputSize, OutputSizeString(oW, oH)))
+        Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_Driver, preset.driver))
+        Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_FileName, preset.fileName))
+        Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_Date, preset.addDate.ToString()))
+        Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_OutputSize, OutputSizeString(outWidthMm, outHeightMm)))
         Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_RollWidth, m_comObj.SDKSetting.PS_RollWidthName))
-        Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_ImageSize, ImageSizeString(retVal)))
+        Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_ImageSize, ImageSizeString(imageSizePercent)))
         Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_Layout, LayoutSettingString()))
         Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_MediaType, m_comObj.SDKSetting.PS_MediaTypeName))
         Me.RCLV_PresetValue.Items.Add(New ProfileSettingItem(My.Resources.Resource.RCSTR_PS_ITEM_DraftPrint, DraftPrintString()))
@@ -130,18 +130,18 @@ Partial Friend Class UC_ProfileSettings
         Me.RCLV_PresetValue.Items.Item(0).Selected = True
 
         '選択したプロファイルが選択しているプリンタのものか
-        m_mainDlg.RCBTN_Next.Enabled = (regs.driver = m_comObj.SDKSetting.FriendlyNameToDriverName(m_comObj.TargetPrinter))
+        m_mainDlg.RCBTN_Next.Enabled = (preset.driver = m_comObj.SDKSetting.FriendlyNameToDriverName(m_comObj.TargetPrinter))
         Me.RCLV_PresetValue.Enabled = m_mainDlg.RCBTN_Next.Enabled
 
         For Each ctl In m_mainDlg.RCP_Preview.Controls
             ctl.Visible = m_mainDlg.RCBTN_Next.Enabled
         Next
         If m_mainDlg.RCBTN_Next.Enabled Then
-            m_mainDlg.ChangePreviewImage(retVal)
+            m_mainDlg.ChangePreviewImage(imageSizePercent)
         End If
 
         ' Load reselects the preset with this ID when the page is shown again.
-        m_mainDlg.CurRegSetID = regs.ID
+        m_mainDlg.CurRegSetID = preset.ID
     End Sub
 
 #Region "value set"
