@@ -20,13 +20,13 @@ Friend MustInherit Class ExceptionBase
         LV_ERROR = 2
     End Enum
 
-    Private m_vbIcon As MsgBoxStyle
+    Private m_icon As MsgBoxStyle
     Private Property Icon() As MsgBoxStyle
         Get
-            Return m_vbIcon
+            Return m_icon
         End Get
         Set(ByVal value As MsgBoxStyle)
-            m_vbIcon = value
+            m_icon = value
         End Set
     End Property
     Private m_caption As String
@@ -83,7 +83,7 @@ Friend MustInherit Class ExceptionBase
             Else
                 ex = Me.InnerException
             End If
-            Dim ee As ExternalException = TryCast(ex, ExternalException)
+            Dim externalException As ExternalException = TryCast(ex, ExternalException)
 
             'テンポラリパスの取得
             logfile = Environment.GetEnvironmentVariable("TEMP", EnvironmentVariableTarget.User)
@@ -99,9 +99,9 @@ Friend MustInherit Class ExceptionBase
             'ファイルの作成
             Using sw As StreamWriter = File.CreateText(logfile)
                 sw.WriteLine(ex.GetType().ToString())
-                If ee IsNot Nothing Then
+                If externalException IsNot Nothing Then
                     ' The HResult is written in hex, so -2147467259 logs as 80004005.
-                    sw.WriteLine(String.Format("HResult = {0:X}", ee.ErrorCode))
+                    sw.WriteLine(String.Format("HResult = {0:X}", externalException.ErrorCode))
                 End If
                 ' StackTrace is Nothing for an exception never thrown, so the current stack is
                 ' logged instead.

@@ -271,22 +271,22 @@ Imports System.Runtime.InteropServices
     ''' (T,F)=LEFT. Landscape moves each one step on: (F,F)=RIGHT, (T,T)=DOWN, (F,T)=LEFT, (T,F)=UP.
     ''' A changed rotation raises RotationSettingChanged.
     ''' </summary>
-    Public Sub SetUISettingFrom(ByVal data As SDKPrintSettings)
-        If (data.PS_Rotate90 = False) And (data.PS_Rotate180 = False) Then
+    Public Sub SetUISettingFrom(ByVal source As SDKPrintSettings)
+        If (source.PS_Rotate90 = False) And (source.PS_Rotate180 = False) Then
             If CommonBase.Instance.Orientation = ORIENTATION.PORTRAIT Then
                 RotationSetting = UISettingDataSet.ROTATION._UP
             Else
                 RotationSetting = UISettingDataSet.ROTATION._RIGHT
             End If
         Else
-            If (data.PS_Rotate90 = True) And (data.PS_Rotate180 = True) Then
+            If (source.PS_Rotate90 = True) And (source.PS_Rotate180 = True) Then
                 If CommonBase.Instance.Orientation = ORIENTATION.PORTRAIT Then
                     RotationSetting = UISettingDataSet.ROTATION._RIGHT
                 Else
                     RotationSetting = UISettingDataSet.ROTATION._DOWN
                 End If
             Else
-                If (data.PS_Rotate90 = False) And (data.PS_Rotate180 = True) Then
+                If (source.PS_Rotate90 = False) And (source.PS_Rotate180 = True) Then
                     If CommonBase.Instance.Orientation = ORIENTATION.PORTRAIT Then
                         RotationSetting = UISettingDataSet.ROTATION._DOWN
                     Else
@@ -302,18 +302,18 @@ Imports System.Runtime.InteropServices
             End If
         End If
 
-        NUP = data.PS_NupCount
-        NupOrder = data.PS_NupOrder
+        NUP = source.PS_NupCount
+        NupOrder = source.PS_NupOrder
         ' N-up is on only for a count of 2 or more; a count of 0 or 1 turns it off, though the
         ' count itself is still stored.
-        If 1 < data.PS_NupCount Then
+        If 1 < source.PS_NupCount Then
             IsNUP = True
         Else
             IsNUP = False
         End If
-        IsDraftPrint = data.PS_DraftPrint
-        IsSaturation = data.PS_Saturation
-        IsSkipBlankArea = data.PS_SkipBlankArea
+        IsDraftPrint = source.PS_DraftPrint
+        IsSaturation = source.PS_Saturation
+        IsSkipBlankArea = source.PS_SkipBlankArea
 
     End Sub
 
@@ -321,8 +321,7 @@ Imports System.Runtime.InteropServices
     ''' Friend so other add-in code can raise notifications for derived properties.
     ''' </summary>
     Friend Sub RaisePropertyChangedEvent(ByVal propertyName As String)
-        Dim e As New System.ComponentModel.PropertyChangedEventArgs(propertyName)
-        RaiseEvent PropertyChanged(Me, e)
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
     End Sub
 #End Region
 
@@ -752,7 +751,7 @@ Imports System.Runtime.InteropServices
                 m_nupOrder = value
             End Set
         End Property
-        Private m_nupOrder As LPSDKControllerLib.NUPORDER = CType(0, LPSDKControllerLib.NUPORDER)
+        Private m_nupOrder As LPSDKControllerLib.NUPORDER = LPSDKControllerLib.NUPORDER._NUPORDER_None
 
         Public Property IsSkipBlankArea() As Boolean
             Get
@@ -839,18 +838,18 @@ Imports System.Runtime.InteropServices
         ''' Overwrites every field of the target, RegSetID included. A new field must be added here
         ''' or commit, rollback, push and pop will drop it.
         ''' </summary>
-        Public Sub CopyTo(ByVal instance As UISettingDataSet)
-            instance.RotationSetting = RotationSetting
-            instance.NUP = NUP
-            instance.NUPOrder = NUPOrder
-            instance.IsSkipBlankArea = IsSkipBlankArea
-            instance.IsDraftPrint = IsDraftPrint
-            instance.IsSaturation = IsSaturation
-            instance.IsBinding = IsBinding
-            instance.BindDirection = BindDirection
-            instance.BinderWidthSetting = BinderWidthSetting
-            instance.BannerPaperLength = Me.BannerPaperLength
-            instance.RegSetID = Me.RegSetID
+        Public Sub CopyTo(ByVal target As UISettingDataSet)
+            target.RotationSetting = RotationSetting
+            target.NUP = NUP
+            target.NUPOrder = NUPOrder
+            target.IsSkipBlankArea = IsSkipBlankArea
+            target.IsDraftPrint = IsDraftPrint
+            target.IsSaturation = IsSaturation
+            target.IsBinding = IsBinding
+            target.BindDirection = BindDirection
+            target.BinderWidthSetting = BinderWidthSetting
+            target.BannerPaperLength = Me.BannerPaperLength
+            target.RegSetID = Me.RegSetID
         End Sub
 
     End Class

@@ -16,7 +16,7 @@ Friend Class SDKPrintSettings
     Private m_drvUDPMaxSize As System.Drawing.Size
     Private m_drvMarginSize As System.Drawing.Size
 
-    Private m_paperSizeID As UInt32
+    Private m_srcPaperSizeID As UInt32
     Private m_RollWidthItemList As RollWidthItemList
     Private m_uiRollWidthMm10 As UInt32
     Private m_bFullBleed As Boolean
@@ -30,7 +30,7 @@ Friend Class SDKPrintSettings
     Private m_iOutPaperWidth As Int32
     Private m_iOutPaperHeight As Int32
     Private m_lmNup As LAYOUTMODE
-    Private m_noNupOrder As NUPORDER
+    Private m_nupOrder As NUPORDER
     Private m_bIsPreview As Boolean
     Private m_bIsSkipBlankArea As Boolean
     Private m_bDraftPrint As Boolean
@@ -63,23 +63,23 @@ Friend Class SDKPrintSettings
     ''' SrcPaperSizeID stay as they are in the target, so PS_RollWidthName and PS_MediaTypeName
     ''' resolve against the target's own lists.
     ''' </summary>
-    Public Sub CopyTo(ByVal copyTo As SDKPrintSettings)
-        copyTo.PS_Copies = Me.PS_Copies
-        copyTo.PS_FullBleed = Me.PS_FullBleed
-        copyTo.PS_InPaperHeight = Me.PS_InPaperHeight
-        copyTo.PS_InPaperWidth = Me.PS_InPaperWidth
-        copyTo.PS_MediaType = Me.PS_MediaType
-        copyTo.PS_Nup = Me.PS_Nup
-        copyTo.PS_NupOrder = Me.PS_NupOrder
-        copyTo.PS_OutPaperHeight = Me.PS_OutPaperHeight
-        copyTo.PS_OutPaperWidth = Me.PS_OutPaperWidth
-        copyTo.PS_Preview = Me.PS_Preview
-        copyTo.PS_RollWidthMm10 = Me.PS_RollWidthMm10
-        copyTo.PS_Rotate180 = Me.PS_Rotate180
-        copyTo.PS_Rotate90 = Me.PS_Rotate90
-        copyTo.PS_SkipBlankArea = Me.PS_SkipBlankArea
-        copyTo.PS_DraftPrint = Me.PS_DraftPrint
-        copyTo.PS_Saturation = Me.PS_Saturation
+    Public Sub CopyTo(ByVal target As SDKPrintSettings)
+        target.PS_Copies = Me.PS_Copies
+        target.PS_FullBleed = Me.PS_FullBleed
+        target.PS_InPaperHeight = Me.PS_InPaperHeight
+        target.PS_InPaperWidth = Me.PS_InPaperWidth
+        target.PS_MediaType = Me.PS_MediaType
+        target.PS_Nup = Me.PS_Nup
+        target.PS_NupOrder = Me.PS_NupOrder
+        target.PS_OutPaperHeight = Me.PS_OutPaperHeight
+        target.PS_OutPaperWidth = Me.PS_OutPaperWidth
+        target.PS_Preview = Me.PS_Preview
+        target.PS_RollWidthMm10 = Me.PS_RollWidthMm10
+        target.PS_Rotate180 = Me.PS_Rotate180
+        target.PS_Rotate90 = Me.PS_Rotate90
+        target.PS_SkipBlankArea = Me.PS_SkipBlankArea
+        target.PS_DraftPrint = Me.PS_DraftPrint
+        target.PS_Saturation = Me.PS_Saturation
     End Sub
 
     Public Property SDKObj() As IController
@@ -120,10 +120,10 @@ Friend Class SDKPrintSettings
 
     Public Property SrcPaperSizeID() As UInt32
         Get
-            Return m_paperSizeID
+            Return m_srcPaperSizeID
         End Get
         Set(ByVal valPaperSizeID As UInt32)
-            m_paperSizeID = valPaperSizeID
+            m_srcPaperSizeID = valPaperSizeID
         End Set
     End Property
 
@@ -140,7 +140,7 @@ Friend Class SDKPrintSettings
             ' The list is rebuilt when it is empty or was built for the other bNoMargin value. On
             ' failure this returns Nothing while the field keeps its old items.
             If m_RollWidthItemList.Count = 0 Or _
-                m_RollWidthItemList.m_isFullBleedList <> bNoMargin Then
+                m_RollWidthItemList.IsFullBleedList <> bNoMargin Then
                 If Not RefreshRollWidthItemList(bNoMargin) Then
                     Return Nothing
                 End If
@@ -153,7 +153,7 @@ Friend Class SDKPrintSettings
         ' 初期化
         Dim i As Integer = 0
         Dim dwCount As UInt32
-        Dim strRollList() As String
+        Dim strRollWidthNames() As String
 
         ' CInt of a Boolean gives -1 for True and 0 for False, and that is the value the SDK
         ' receives.
@@ -168,23 +168,23 @@ Friend Class SDKPrintSettings
             Return False
         End If
 
-        ReDim strRollList(nLastIndex)
-        If Not SDKObj.EnumRollWidthName(strRollList, dwCount, CInt(bNoMargin)) Then
+        ReDim strRollWidthNames(nLastIndex)
+        If Not SDKObj.EnumRollWidthName(strRollWidthNames, dwCount, CInt(bNoMargin)) Then
             Return False
         End If
 
         ' The list is cleared only after all three SDK calls succeed, so a failed refresh keeps
         ' the previous items and their flag.
         m_RollWidthItemList.Clear()
-        m_RollWidthItemList.m_isFullBleedList = bNoMargin
+        m_RollWidthItemList.IsFullBleedList = bNoMargin
 
         ' Widths and names are paired by index, so both enumerations have to come back in the same
         ' order.
         For i = 0 To nLastIndex
-            Dim bItem As RollWidthItem = New RollWidthItem
-            bItem.strRollWidth = strRollList(i)
-            bItem.uiRollWidth = dwWidth(i)
-            m_RollWidthItemList.Add(bItem)
+            Dim item As RollWidthItem = New RollWidthItem
+            item.strRollWidthName = strRollWidthNames(i)
+            item.uiRollWidth = dwWidth(i)
+            m_RollWidthItemList.Add(item)
         Next
 
         Return True
@@ -205,11 +205,11 @@ Friend Class SDKPrintSettings
                 Return Nothing
             End If
 
-            For Each bItem As RollWidthItem In m_RollWidthItemList
+            For Each item As RollWidthItem In m_RollWidthItemList
                 ' Matches by stored width; the first item with that width wins, and Nothing is
                 ' returned when none matches, e.g. before a list has been loaded.
-                If m_uiRollWidthMm10 = bItem.uiRollWidth Then
-                    Return bItem.strRollWidth
+                If m_uiRollWidthMm10 = item.uiRollWidth Then
+                    Return item.strRollWidthName
                 End If
             Next
 
@@ -222,9 +222,9 @@ Friend Class SDKPrintSettings
 
             ' An unknown name leaves PS_RollWidthMm10 unchanged; a duplicate name takes the first
             ' item's width.
-            For Each bItem As RollWidthItem In m_RollWidthItemList
-                If strRollWidthName = bItem.strRollWidth Then
-                    m_uiRollWidthMm10 = bItem.uiRollWidth
+            For Each item As RollWidthItem In m_RollWidthItemList
+                If strRollWidthName = item.strRollWidthName Then
+                    m_uiRollWidthMm10 = item.uiRollWidth
                     Exit Property
                 End If
             Next
@@ -264,7 +264,7 @@ Friend Class SDKPrintSettings
             ' Same cache rule as PS_RollWidthItemList, but a failed refresh also clears the list,
             ' so a half-filled list is never returned or reused.
             If m_MediaTypeItems.Count = 0 Or _
-                m_MediaTypeItems.m_isFullBleedList <> bNoMargin Then
+                m_MediaTypeItems.IsFullBleedList <> bNoMargin Then
                 ' リストを再アップデート
                 If Not RefreshMediaTypeList(bNoMargin) Then
                     m_MediaTypeItems.Clear()
@@ -286,11 +286,11 @@ Friend Class SDKPrintSettings
 
         Dim last As Integer = CInt(mediaTypeCount - 1)
 
-        Dim srcDriverInfo As MEDIATYPEEXINFO_COM = Nothing
+        Dim mediaTypeInfo As MEDIATYPEEXINFO_COM = Nothing
 
         ' リストを初期化
         m_MediaTypeItems.Clear()
-        m_MediaTypeItems.m_isFullBleedList = isFullBleed
+        m_MediaTypeItems.IsFullBleedList = isFullBleed
 
         ' The list was cleared before this loop, so a failure part way through leaves only the
         ' items read so far; PS_MediaTypeItemList clears it in that case.
@@ -298,7 +298,7 @@ Friend Class SDKPrintSettings
             Try
                 ' Items are read by index 0 to count - 1; a False return or any exception ends the
                 ' refresh with False.
-                If Not SDKObj.GetMediaTypeDetailInfoIdx(CUInt(i), srcDriverInfo) Then
+                If Not SDKObj.GetMediaTypeDetailInfoIdx(CUInt(i), mediaTypeInfo) Then
                     Return False
                 End If
             Catch ex As Exception
@@ -306,21 +306,21 @@ Friend Class SDKPrintSettings
             End Try
 
             ' Add to list if possible
-            If 1 = (srcDriverInfo.flagSupportedPaperSource And MEDIATYPEEX_SUPPORTED_PAPERSOURCE_FLAG.MEDIATYPEEX_SUPPORTEDPS_ROLL) Then
+            If 1 = (mediaTypeInfo.flagSupportedPaperSource And MEDIATYPEEX_SUPPORTED_PAPERSOURCE_FLAG.MEDIATYPEEX_SUPPORTEDPS_ROLL) Then
                 ' An item gets here only when its masked paper-source flag equals 1. With
                 ' isFullBleed, its masked full-bleed attribute must also equal 1.
                 If isFullBleed Then
                     ' Get only full bleed supported media
-                    If 1 = (srcDriverInfo.flagAttribute And MEDIATYPEEX_ATTRIBUTE_FLAG.MEDIATYPEEX_ATTRIBUTE_FULLBLEED) Then
+                    If 1 = (mediaTypeInfo.flagAttribute And MEDIATYPEEX_ATTRIBUTE_FLAG.MEDIATYPEEX_ATTRIBUTE_FULLBLEED) Then
                         Dim item As MediaTypeItem = New MediaTypeItem
-                        item.uiMediaID = srcDriverInfo.dwMediaID
-                        item.strMediaName = srcDriverInfo.strName
+                        item.uiMediaID = mediaTypeInfo.dwMediaID
+                        item.strMediaName = mediaTypeInfo.strName
                         m_MediaTypeItems.Add(item)
                     End If
                 Else
                     Dim item As MediaTypeItem = New MediaTypeItem
-                    item.uiMediaID = srcDriverInfo.dwMediaID
-                    item.strMediaName = srcDriverInfo.strName
+                    item.uiMediaID = mediaTypeInfo.dwMediaID
+                    item.strMediaName = mediaTypeInfo.strName
                     m_MediaTypeItems.Add(item)
                 End If
             End If
@@ -343,9 +343,9 @@ Friend Class SDKPrintSettings
                 Return Nothing
             End If
 
-            For Each bItem As MediaTypeItem In m_MediaTypeItems
-                If m_uiMediaType = bItem.uiMediaID Then
-                    Return bItem.strMediaName
+            For Each item As MediaTypeItem In m_MediaTypeItems
+                If m_uiMediaType = item.uiMediaID Then
+                    Return item.strMediaName
                 End If
             Next
 
@@ -358,9 +358,9 @@ Friend Class SDKPrintSettings
 
             ' Same as the roll width setter: an unknown name leaves PS_MediaType unchanged, and a
             ' duplicate takes the first item.
-            For Each bItem As MediaTypeItem In m_MediaTypeItems
-                If strMediaTypeName = bItem.strMediaName Then
-                    m_uiMediaType = bItem.uiMediaID
+            For Each item As MediaTypeItem In m_MediaTypeItems
+                If strMediaTypeName = item.strMediaName Then
+                    m_uiMediaType = item.uiMediaID
                     Exit Property
                 End If
             Next
@@ -464,10 +464,10 @@ Friend Class SDKPrintSettings
 
     Public Property PS_NupOrder() As NUPORDER
         Get
-            Return m_noNupOrder
+            Return m_nupOrder
         End Get
         Set(ByVal value As NUPORDER)
-            m_noNupOrder = value
+            m_nupOrder = value
         End Set
     End Property
 
@@ -532,25 +532,25 @@ Friend Class SDKPrintSettings
         '"iPFPlugInDstPaper" ... COM実行前（印刷前）一杯に設定
         '"iPFPlugInSrcPaper" ... 必要な時のみ対象に記入
         Dim UDPNames() As String = _
-            {"iPFPlugInDstPaper4Word", _
-            "iPFPlugInSrcPaper4Excel", "iPFPlugInDstPaper4Excel", _
-            "iPFPlugInSrcPaper4PPT", "iPFPlugInDstPaper4PPT", _
-            "iPFPlugInDmyPaper4All"}
-        Dim iniResult As UPSA_RESULT
+            {Constants.UDP.DstPaperSizeName4Word, _
+            Constants.UDP.SrcPaperSizeName4Excel, Constants.UDP.DstPaperSizeName4Excel, _
+            Constants.UDP.SrcPaperSizeName4PowerPoint, Constants.UDP.DstPaperSizeName4PowerPoint, _
+            Constants.UDP.DmyPaperSizeName4All}
+        Dim allocateResult As UPSA_RESULT
 
         ' The count 6 must equal the length of UDPNames. The names and the registry path must
         ' match those in UserPaparSpaceFree, which frees what this allocates.
-        iniResult = SDKObj.UserPaparSpaceAllocate(UDPNames, 6, "Software\Selnevel\iPF PrintPlug-In\TempUserSize")
+        allocateResult = SDKObj.UserPaparSpaceAllocate(UDPNames, 6, Constants.Reg.TEMPUSERSIZE_PATH)
 
         ' 致命的なエラー
-        If UPSA_RESULT.UPSA_ERROR = iniResult Then
+        If UPSA_RESULT.UPSA_ERROR = allocateResult Then
             Throw New ExceptionCriticalError
         End If
 
         ' アプリケーションを起動しようとしている時に、UDPレジストリが
         ' 残っている時の警告画面表示は、シーケンス上のプリンタディバ
         ' イスの接続前に表示。
-        If UPSA_RESULT.UPSA_NG_RECONNECT = iniResult Then
+        If UPSA_RESULT.UPSA_NG_RECONNECT = allocateResult Then
             Throw New ExceptionAlreadyError
         End If
 
@@ -560,35 +560,34 @@ Friend Class SDKPrintSettings
         Dim result As Boolean = True
         ' リリース
         Dim UDPNames() As String = _
-                    {"iPFPlugInDstPaper4Word", _
-                    "iPFPlugInSrcPaper4Excel", "iPFPlugInDstPaper4Excel", _
-                    "iPFPlugInSrcPaper4PPT", "iPFPlugInDstPaper4PPT", _
-                    "iPFPlugInDmyPaper4All"}
+                    {Constants.UDP.DstPaperSizeName4Word, _
+                    Constants.UDP.SrcPaperSizeName4Excel, Constants.UDP.DstPaperSizeName4Excel, _
+                    Constants.UDP.SrcPaperSizeName4PowerPoint, Constants.UDP.DstPaperSizeName4PowerPoint, _
+                    Constants.UDP.DmyPaperSizeName4All}
         Try
-            result = SDKObj.UserPaparSpaceFree(UDPNames, 6, "Software\Selnevel\iPF PrintPlug-In\TempUserSize")
+            result = SDKObj.UserPaparSpaceFree(UDPNames, 6, Constants.Reg.TEMPUSERSIZE_PATH)
         Catch ex As Exception
             Throw New ExceptionCriticalError(ex)
         End Try
 
         ' レジストリから全キーを取得する
         Dim regKey As Microsoft.Win32.RegistryKey
-        regKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Selnevel\iPF PrintPlug-In\TempUserSize")
+        regKey = My.Computer.Registry.CurrentUser.OpenSubKey(Constants.Reg.TEMPUSERSIZE_PATH)
         If regKey IsNot Nothing Then
             Try
-                ' Each subkey under this path names a printer. After the call above frees the
+                ' Each subkey under this path names a printer driver. After the call above frees the
                 ' current printer, control is moved to each listed printer in turn and freed
                 ' again, and it is not moved back afterwards.
-                Dim printerNames() As String = regKey.GetSubKeyNames
-                For Each printerName As String In printerNames
-                    Dim masterPrinterName As String = ""
-                    SDKObj.DriverNameToFirstFindFriendlyName(printerName, masterPrinterName)
+                For Each driverName As String In regKey.GetSubKeyNames
+                    Dim friendlyName As String = ""
+                    SDKObj.DriverNameToFirstFindFriendlyName(driverName, friendlyName)
                     ' Registry key names cannot contain "\", so the subkeys hold "!" in its place,
                     ' and it is turned back into "\" before the printer is selected.
-                    SDKObj.SetControlTo(masterPrinterName.Replace("!", "\"))
+                    SDKObj.SetControlTo(friendlyName.Replace("!", "\"))
                     Try
                         ' And, not AndAlso, so every printer is still freed after one fails;
                         ' result ends False if any single free failed.
-                        result = result And SDKObj.UserPaparSpaceFree(UDPNames, 6, "Software\Selnevel\iPF PrintPlug-In\TempUserSize")
+                        result = result And SDKObj.UserPaparSpaceFree(UDPNames, 6, Constants.Reg.TEMPUSERSIZE_PATH)
                     Catch ex As Exception
                         Throw New ExceptionCriticalError(ex)
                     End Try
@@ -601,8 +600,7 @@ Friend Class SDKPrintSettings
         ' An incomplete free only shows a message box and returns. Only an exception from the SDK
         ' stops the loop, and the Finally above still closes the key.
         If result = False Then
-            Dim repairException As New ExceptionUDPRecoverIncomplete
-            repairException.ShowErrMsgBox()
+            Call New ExceptionUDPRecoverIncomplete().ShowErrMsgBox()
         End If
 
     End Sub
@@ -668,11 +666,11 @@ Friend Class SDKPrintSettings
         End If
 
         ' "Nup" is from Office Object's point of view
-        Dim nl As AVAILABLENUPORDER = Nothing
+        Dim availableOrders As AVAILABLENUPORDER = Nothing
         ' Layout and order are sent for more than one page per sheet, and also for an unlisted
         ' mode, where PS_NupCount is 0. A count of 1 sends neither.
         If 1 <> PS_NupCount Then
-            If Not SDKObj.SetLayout(PS_Nup, nl) Then
+            If Not SDKObj.SetLayout(PS_Nup, availableOrders) Then
                 Return False
             End If
             If Not SDKObj.SetLayoutOrder(PS_NupOrder) Then
@@ -873,7 +871,7 @@ Friend Class SDKPrintSettings
     ''' </summary>
     Public Function StartPrintSetting(ByVal targetPrinter As String) As Boolean
 
-        Dim emptySize As SDKSIZE
+        Dim marginSize As SDKSIZE
         Dim maxSize As SDKSIZE
         Dim minSize As SDKSIZE
         Try
@@ -889,13 +887,13 @@ Friend Class SDKPrintSettings
         RefreshRollWidthItemList()
         RefreshMediaTypeList()
 
-        If Not SDKObj.GetUDPSizeLimit(minSize, maxSize, emptySize) Then
+        If Not SDKObj.GetUDPSizeLimit(minSize, maxSize, marginSize) Then
             Throw New ExceptionCriticalError
         End If
 
         Me.DrvUDPMinSize = New System.Drawing.Size(CInt(minSize.width), CInt(minSize.height))
         Me.DrvUDPMaxSize = New System.Drawing.Size(CInt(maxSize.width), CInt(maxSize.height))
-        Me.DrvMarginSize = New System.Drawing.Size(CInt(emptySize.width), CInt(emptySize.height))
+        Me.DrvMarginSize = New System.Drawing.Size(CInt(marginSize.width), CInt(marginSize.height))
 
         Return True
     End Function
@@ -924,14 +922,14 @@ End Class
 <System.Runtime.InteropServices.ComVisible(False)> _
 Friend Class RollWidthItem
     Public uiRollWidth As UInt32
-    Public strRollWidth As String
+    Public strRollWidthName As String
 
     ''' <summary>
     ''' A Windows Forms list shows ToString when no DisplayMember is set, so this name is what it
     ''' displays.
     ''' </summary>
     Overloads Overrides Function ToString() As String
-        Return strRollWidth
+        Return strRollWidthName
     End Function
 End Class
 <System.Runtime.InteropServices.ComVisible(False)> _
@@ -942,10 +940,10 @@ Friend Class RollWidthItemList
     ''' Records the bNoMargin value the list was built for; the list properties compare it to decide
     ''' whether to rebuild.
     ''' </summary>
-    Public m_isFullBleedList As Boolean
+    Public IsFullBleedList As Boolean
 
     Sub New(ByVal isFullBleedList As Boolean)
-        m_isFullBleedList = isFullBleedList
+        Me.IsFullBleedList = isFullBleedList
     End Sub
 
 End Class
@@ -963,10 +961,10 @@ End Class
 Friend Class MediaTypeItemList
     Inherits List(Of MediaTypeItem)
 
-    Public m_isFullBleedList As Boolean
+    Public IsFullBleedList As Boolean
 
     Sub New(ByVal isFullBleedList As Boolean)
-        m_isFullBleedList = isFullBleedList
+        Me.IsFullBleedList = isFullBleedList
     End Sub
 
 End Class
