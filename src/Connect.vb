@@ -272,12 +272,10 @@ Partial Public Class ConnectMain : Implements IExt, IRbn
     ''' <returns></returns>
     ''' <remarks></remarks>
     Private Shared Function InitLocaleFromDriver() As String
-        Const REG_KEY As String = Constants.Reg.DRV_LOCALE_SUBKEYNAME
-        Const REG_VALUE As String = Constants.Reg.DRV_LOCALE_VALNAME
 
         Dim localeInfo As String = Nothing
         Dim langCode As String
-        localeInfo = CStr(Win32Registry.GetValue(WIN32API.ROOTKEY.HKLM, REG_KEY, REG_VALUE, OSEnv.IsWow64Cur()))
+        localeInfo = CStr(Win32Registry.GetValue(WIN32API.ROOTKEY.HKLM, Constants.Reg.DRV_LOCALE_SUBKEYNAME, Constants.Reg.DRV_LOCALE_VALNAME, OSEnv.IsWow64Cur()))
         ' In VB string comparison Nothing equals the empty string, so a missing value and an
         ' empty value both throw and trigger the fallback.
         If localeInfo = Nothing Then
